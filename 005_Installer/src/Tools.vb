@@ -344,7 +344,7 @@ Public Class Tools
         Try
             Dim EXECMD As String
 
-            EXECMD = Chr(34) & FileName & Chr(34)
+            EXECMD = FileName
             Dim ARGS As String
             ARGS = Arguments
 
@@ -355,8 +355,7 @@ Public Class Tools
             TI.FileName = EXECMD
             TI.Arguments = ARGS
             TI.CreateNoWindow = True
-            ' The file name is quoted so that paths with spaces start correctly. The call blocks
-            ' until the program exits, and start errors are logged, not raised.
+            ' The call blocks until the program exits, and start errors are logged, not raised.
             TI.UseShellExecute = True
             TI.WindowStyle = ProcessWindowStyle.Normal
 
@@ -373,7 +372,7 @@ Public Class Tools
         Try
             Dim EXECMD As String
 
-            EXECMD = Chr(34) & FileName & Chr(34)
+            EXECMD = FileName
             Dim ARGS As String
             ARGS = Arguments
 
@@ -661,8 +660,7 @@ Public Class Tools
             ' Taskbar progress is used from version 6.1 on. All errors are swallowed, so a missing
             ' taskbar only loses the display.
             If Not Left(My.Computer.Info.OSVersion.ToString, 3) < "6.1" Then
-                Dim TaskbarList As TaskbarLib.TaskbarList = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("56FDF344-FD6D-11D0-958A-006097C9A090"))), TaskbarLib.TaskbarList)
-                TaskbarList = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("56FDF344-FD6D-11D0-958A-006097C9A090"))), TaskbarLib.TaskbarList)
+                Dim TaskbarList As TaskbarLib.TaskbarList = New TaskbarLib.TaskbarList
                 ' "inst" drives frmInstallation and "wua" drives frmStatusWUA. Other values do
                 ' nothing.
                 If LCase(VerfahrenAnzeige) = "inst" Then

@@ -304,9 +304,9 @@ Public Class Klasse_BGW
                 Klasse_WUA.RegSchreiben("Software\Solvaren\GWC.NET", "AlteZielsysteme", "1")
             End If
 
-            If frmWillkommen.optPortable.Checked = True Then
+            If Austausch_Modulübergreifend.Verwendungsart = "portable" Then
 
-                If frmWillkommen.optPortable.Checked = True Then
+                If Austausch_Modulübergreifend.Verwendungsart = "portable" Then
 
                     Dim portordner = New IO.DirectoryInfo(My.Application.Info.DirectoryPath & "\Updates")
                     '*** nach den Tests folgende Dateien: Updates.csv, *.cab,  exe`s, und DLL kopieren, sowie Exclude.txt löschen
@@ -352,7 +352,7 @@ Public Class Klasse_BGW
                 '*** WSUS Portable Ordner setzen
                 Dim writer_portable As New IO.StreamWriter(My.Application.Info.DirectoryPath.ToString & "\Portable.txt")
 
-                If frmPortable.optWSUS.Checked = True Then
+                If Austausch_Modulübergreifend.Quelle = "Windows Server Update Services" Then
                     writer_portable.WriteLine("WSUS")
                     writer_portable.Close()
                     Klasse_WUA.RegSchreiben("Software\Solvaren\tmpSetup", "AlteZielsysteme", Klasse_WUA.RegLesen("Software\Solvaren\GWC.NET", "AlteZielsysteme"))
@@ -361,7 +361,7 @@ Public Class Klasse_BGW
                     End
                 End If
 
-                If frmPortable.optWUA.Checked = True Then
+                If Austausch_Modulübergreifend.Quelle = "Windows Update Agent" Then
                     writer_portable.WriteLine("WUA")
                     writer_portable.Close()
                     frmSchritt4.Close()
@@ -370,7 +370,7 @@ Public Class Klasse_BGW
             End If
 
 
-            If frmWillkommen.optPortable.Checked = False Then
+            If Austausch_Modulübergreifend.Verwendungsart <> "portable" Then
 
                 TaskbarAnzeige("wua", "ende", 0, 0)
 
@@ -1064,8 +1064,7 @@ Public Class Klasse_BGW
             objUpdatesNeu = objWSUS.Search("Type='Software'")
 
             '*** Hilfsklasse zum Kopieren von Kollektionen
-            Dim rlist As Guid = New Guid("13639463-00DB-4646-803D-528026140D88")
-            updColl = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(rlist)), WUApiLib.UpdateCollection)
+            updColl = New WUApiLib.UpdateCollection
 
             i = 0
             k = 0

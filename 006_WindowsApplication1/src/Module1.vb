@@ -82,7 +82,7 @@ Module Module1
             ' up by that language.
             Sprache_GUI.SpracheGUIinArrayEinlesen()
 
-            Dim Initialisierung As New MyPrograminitialization(New frmBegrüßung, New frmWillkommen)
+            Dim Initialisierung As New MyPrograminitialization(New frmBegrüßung, frmWillkommen)
 
         End If
 

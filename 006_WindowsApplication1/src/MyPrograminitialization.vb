@@ -11,11 +11,9 @@ Public Class MyPrograminitialization
             Dim uiContext As TaskbarLib.TaskbarList
 
             Try
-                ' CLSID of the shell TaskbarList object.
-                Dim guid As New Guid("56FDF344-FD6D-11D0-958A-006097C9A090")
-                uiContext = Activator.CreateInstance(Type.GetTypeFromCLSID(guid))
-                guid = New Guid("56FDF344-FD6D-11D0-958A-006097C9A090")
-                uiContext = Activator.CreateInstance(Type.GetTypeFromCLSID(guid))
+                ' The shell TaskbarList object.
+                uiContext = New TaskbarLib.TaskbarList
+                uiContext = New TaskbarLib.TaskbarList
                 ' Compares the first three characters of the version as text, not as a number.
                 If Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString(), 3) >= "6.1" Then
                     uiContext.SetProgressValue(CInt(frmBegrüßung.Handle), CULng(loader), 100)

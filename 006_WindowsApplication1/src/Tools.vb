@@ -18,7 +18,7 @@ Public Class Tools
 
         Dim ProcInfo As New ProcessStartInfo
         Dim Proc As Process
-        ProcInfo.FileName = mFileName
+        ProcInfo.FileName = mFileName.Trim(Chr(34))
         ProcInfo.Arguments = mArguments
         ProcInfo.CreateNoWindow = True
         ProcInfo.UseShellExecute = True
@@ -139,10 +139,8 @@ Public Class Tools
 
 
     Function LeseShellLinkPath(ByVal datei As String) As String
-        ' CLSID von Shell32.
-        Dim CLSID_Shell = New Guid("13709620-C279-11CE-A49E-444553540000")
         ' Shell instanziieren.
-        Dim shell As Shell32.Shell = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(CLSID_Shell)), Shell32.Shell)
+        Dim shell As Shell32.Shell = New Shell32.Shell
         ' Ordner und Objekt aus Pfad isolieren
         Dim objektpfad As String = datei
         ' Splits at the last backslash, e.g. "C:\Links\App.lnk" becomes "C:\Links" and "App.lnk".

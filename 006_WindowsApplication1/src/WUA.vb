@@ -7,10 +7,7 @@ Public Class WUA
         Dim WUAInfo As WUApiLib.WindowsUpdateAgentInfo
         Dim Version As String
         Try
-            ' COM class ID used to create the WindowsUpdateAgentInfo object without a registered
-            ' type reference.
-            Dim CLSID_WUAInfo As New Guid("C2E88C2F-6F5B-4AAA-894B-55C847AD3A2D")
-            WUAInfo = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(CLSID_WUAInfo)), WUApiLib.WindowsUpdateAgentInfo)
+            WUAInfo = New WUApiLib.WindowsUpdateAgentInfo
             Version = CStr(WUAInfo.GetInfo("ProductVersionString"))
             WUVersion = Version
         Catch ex As Exception

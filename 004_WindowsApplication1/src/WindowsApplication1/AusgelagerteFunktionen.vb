@@ -133,6 +133,30 @@ Public Class AusgelagerteFunktionen
 
     End Function
 
+    ''' <summary>
+    ''' Fills frmEinstellung.lbSprachen with the display names of all cultures, in the order the
+    ''' culture list returns them.
+    ''' </summary>
+    Public Function frmEinstellung_KulturenLaden() As Boolean
+        frmEinstellung.lbSprachen.Items.Clear()
+        For Each Kultur In Globalization.CultureInfo.GetCultures(Globalization.CultureTypes.AllCultures)
+            frmEinstellung.lbSprachen.Items.Add(Kultur.DisplayName.ToString)
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Fills frmEinstellung.lbSprachenAusgewählt with the cultures of the languages stored under
+    ''' "Sprachen" (three-letter Windows names separated by ";", e.g. "DEU;ENU").
+    ''' </summary>
+    Public Function frmEinstellung_GewählteSprachenLaden() As Boolean
+        frmEinstellung.lbSprachenAusgewählt.Items.Clear()
+        For Each Sprache As String In Split(Tool.RegLesen("Software\Solvaren\GWC.NET", "Sprachen"), ";")
+            For Each Kultur In Globalization.CultureInfo.GetCultures(Globalization.CultureTypes.AllCultures)
+                If Kultur.ThreeLetterWindowsLanguageName = Sprache Then frmEinstellung.lbSprachenAusgewählt.Items.Add(Kultur.DisplayName.ToString)
+            Next
+        Next
+    End Function
+
     Public Sub Einstellungen_Lesen_Allgemein(Aktion As String)
 
         Dim Info As System.Globalization.CultureInfo

@@ -28,7 +28,7 @@ Partial Friend Class BGW_Funktionen
         Dim DISMsw As StreamWriter
         ' "Mount" is appended with no separator, so the "Ziel" registry value must end with a
         ' backslash. For example, "D:\GWC\" gives D:\GWC\Mount.
-        ZielMount = RegLesen("Software\Solvaren\GWC.NET", "Ziel") & "Mount"
+        ZielMount = Tool.RegLesen("Software\Solvaren\GWC.NET", "Ziel") & "Mount"
         ' The path is wrapped in quotes so that a mount path with spaces stays one token after
         ' /image: and in the batch file.
         ZielMount = Chr(34) + ZielMount + Chr(34)
@@ -54,9 +54,9 @@ Partial Friend Class BGW_Funktionen
         Try
             ' If BitVersion is Nothing, ToString throws here. The exception is logged and
             ' integration goes on.
-            EventLog(Austausch_Modulübergreifend.BitVersion.ToString)
+            Tool.EventLog(Austausch_Modulübergreifend.BitVersion.ToString)
         Catch ex As Exception
-            EventLog(ex.ToString)
+            Tool.EventLog(ex.ToString)
         End Try
 
 
@@ -88,14 +88,14 @@ Partial Friend Class BGW_Funktionen
 
                     ' The full path is passed in lower case, so entries that KBAusgeschlossen
                     ' matches against must be lower case too.
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
                         ' The package path is quoted so folders with spaces reach DISM as one
                         ' /packagepath value.
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
                 Next
 
@@ -110,12 +110,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
                 Next
 
@@ -129,12 +129,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
                 Next
             End If
@@ -148,12 +148,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
 
                 Next
@@ -168,12 +168,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
 
                 Next
@@ -188,12 +188,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
                 Next
             End If
@@ -215,12 +215,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
 
                 Next
@@ -232,12 +232,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
 
                 Next
@@ -249,12 +249,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
 
                 Next
@@ -268,12 +268,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
 
                 Next
@@ -288,12 +288,12 @@ Partial Friend Class BGW_Funktionen
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
                     If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
-                    Dim IstKBAusgeschlossen As Boolean = KBAusgeschlossen(kleineDatei.FullName.ToLower)
+                    Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
-                        ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
-                        EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
+                        Tool.ProgrammAusführen(Dism, "/image:" & ZielMount & " /add-package /packagepath:" & Chr(34) & kleineDatei.FullName.ToString & Chr(34))
+                        Tool.EventLog(kleineDatei.FullName.ToString & " " & Sprache & SpracheGUI.GetText(SpracheDiesesSystem, 598))
                     Else
-                        EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) & " " & kleineDatei.FullName.ToString)
                     End If
 
                 Next
@@ -323,7 +323,7 @@ Partial Friend Class BGW_Funktionen
         ' and the file may still be locked.
         DISMsw.Close()
         DISMsw = Nothing
-        ProgrammAusführen(System.Environment.GetEnvironmentVariable("temp").ToString & "\Integration.bat", "")
+        Tool.ProgrammAusführen(System.Environment.GetEnvironmentVariable("temp").ToString & "\Integration.bat", "")
         ' Clearing the flag makes the next run use Austausch_Modulübergreifend.Updates again
         ' unless the flag is set anew.
         GWC.IsSuchbegriffVerwenden = False

@@ -18,9 +18,9 @@ Partial Friend Class BGW_Funktionen
 
         Dim bgw_treiber As BackgroundWorker = CType(sender_treiber, BackgroundWorker)
 
-        RemoveHandler bgw_treiber.DoWork, AddressOf BGW_Funktionen.bgw_TreiberEntpacken
-        RemoveHandler bgw_treiber.ProgressChanged, AddressOf BGW_Funktionen.bgw_TreiberEntpacken_Fortschritt
-        RemoveHandler bgw_treiber.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_TreiberEntpacken_Ende
+        RemoveHandler bgw_treiber.DoWork, AddressOf Me.bgw_TreiberEntpacken
+        RemoveHandler bgw_treiber.ProgressChanged, AddressOf Me.bgw_TreiberEntpacken_Fortschritt
+        RemoveHandler bgw_treiber.RunWorkerCompleted, AddressOf Me.bgw_TreiberEntpacken_Ende
 
 
         ' The remote branch runs only when the target is not this machine; the names are compared
@@ -67,9 +67,9 @@ Partial Friend Class BGW_Funktionen
 
         Dim bgw_treiber As BackgroundWorker = New BackgroundWorker
 
-        AddHandler bgw_treiber.DoWork, AddressOf BGW_Funktionen.bgw_TreiberEntpacken
-        AddHandler bgw_treiber.ProgressChanged, AddressOf BGW_Funktionen.bgw_TreiberEntpacken_Fortschritt
-        AddHandler bgw_treiber.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_TreiberEntpacken_Ende
+        AddHandler bgw_treiber.DoWork, AddressOf Me.bgw_TreiberEntpacken
+        AddHandler bgw_treiber.ProgressChanged, AddressOf Me.bgw_TreiberEntpacken_Fortschritt
+        AddHandler bgw_treiber.RunWorkerCompleted, AddressOf Me.bgw_TreiberEntpacken_Ende
 
 
         bgw_treiber.WorkerReportsProgress = True
@@ -152,9 +152,9 @@ Partial Friend Class BGW_Funktionen
 
         Dim bgw_treiberentpacken As BackgroundWorker = CType(sender_treiberentpacken, BackgroundWorker)
 
-        RemoveHandler bgw_treiberentpacken.DoWork, AddressOf BGW_Funktionen.bgw_TreiberEntpacken
-        RemoveHandler bgw_treiberentpacken.ProgressChanged, AddressOf BGW_Funktionen.bgw_TreiberEntpacken_Fortschritt
-        RemoveHandler bgw_treiberentpacken.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_TreiberEntpacken_Ende
+        RemoveHandler bgw_treiberentpacken.DoWork, AddressOf Me.bgw_TreiberEntpacken
+        RemoveHandler bgw_treiberentpacken.ProgressChanged, AddressOf Me.bgw_TreiberEntpacken_Fortschritt
+        RemoveHandler bgw_treiberentpacken.RunWorkerCompleted, AddressOf Me.bgw_TreiberEntpacken_Ende
 
         ' Setting Maximum equal to Value leaves the bar full, since the shifted range is no longer
         ' needed.
@@ -230,9 +230,9 @@ Partial Friend Class BGW_Funktionen
             Austausch.GesamtAnzahl = files
 
             Dim bgw_datenübernehmen As BackgroundWorker = New BackgroundWorker
-            AddHandler bgw_datenübernehmen.DoWork, AddressOf BGW_Funktionen.bgw_Daten_übernehmen
-            AddHandler bgw_datenübernehmen.ProgressChanged, AddressOf BGW_Funktionen.bgw_Daten_übernehmen_Fortschritt
-            AddHandler bgw_datenübernehmen.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_Daten_übernehmen_Ende
+            AddHandler bgw_datenübernehmen.DoWork, AddressOf Me.bgw_Daten_übernehmen
+            AddHandler bgw_datenübernehmen.ProgressChanged, AddressOf Me.bgw_Daten_übernehmen_Fortschritt
+            AddHandler bgw_datenübernehmen.RunWorkerCompleted, AddressOf Me.bgw_Daten_übernehmen_Ende
             bgw_datenübernehmen.WorkerReportsProgress = True
             bgw_datenübernehmen.WorkerSupportsCancellation = True
 
@@ -303,9 +303,9 @@ Partial Friend Class BGW_Funktionen
     Private Sub bgw_Daten_übernehmen_Ende(ByVal sender_datenübernehmen As Object, ByVal e As RunWorkerCompletedEventArgs)
         Dim bgw_datenübernehmen As BackgroundWorker = CType(sender_datenübernehmen, BackgroundWorker)
 
-        RemoveHandler bgw_datenübernehmen.DoWork, AddressOf BGW_Funktionen.bgw_Daten_übernehmen
-        RemoveHandler bgw_datenübernehmen.ProgressChanged, AddressOf BGW_Funktionen.bgw_Daten_übernehmen_Fortschritt
-        RemoveHandler bgw_datenübernehmen.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_Daten_übernehmen_Ende
+        RemoveHandler bgw_datenübernehmen.DoWork, AddressOf Me.bgw_Daten_übernehmen
+        RemoveHandler bgw_datenübernehmen.ProgressChanged, AddressOf Me.bgw_Daten_übernehmen_Fortschritt
+        RemoveHandler bgw_datenübernehmen.RunWorkerCompleted, AddressOf Me.bgw_Daten_übernehmen_Ende
 
         Tool.ProgressbarAuswählen("continuous", False, 0, 0)
 
@@ -324,9 +324,9 @@ Partial Friend Class BGW_Funktionen
 
         Dim bgw_updateverzeichnisneuanlegen As BackgroundWorker = New BackgroundWorker
 
-        AddHandler bgw_updateverzeichnisneuanlegen.DoWork, AddressOf BGW_Funktionen.bgw_UpdateverzeichnisNeuAnlegen
-        AddHandler bgw_updateverzeichnisneuanlegen.ProgressChanged, AddressOf BGW_Funktionen.bgw_UpdateverzeichnisNeuAnlegen_Fortschritt
-        AddHandler bgw_updateverzeichnisneuanlegen.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_UpdateverzeichnisNeuAnlegen_Ende
+        AddHandler bgw_updateverzeichnisneuanlegen.DoWork, AddressOf Me.bgw_UpdateverzeichnisNeuAnlegen
+        AddHandler bgw_updateverzeichnisneuanlegen.ProgressChanged, AddressOf Me.bgw_UpdateverzeichnisNeuAnlegen_Fortschritt
+        AddHandler bgw_updateverzeichnisneuanlegen.RunWorkerCompleted, AddressOf Me.bgw_UpdateverzeichnisNeuAnlegen_Ende
         bgw_updateverzeichnisneuanlegen.WorkerReportsProgress = True
         bgw_updateverzeichnisneuanlegen.WorkerSupportsCancellation = True
 
@@ -437,9 +437,9 @@ Partial Friend Class BGW_Funktionen
     Private Sub bgw_UpdateverzeichnisNeuAnlegen_Ende(ByVal sender_updateverzeichnisneuanlegen As Object, ByVal e As RunWorkerCompletedEventArgs)
         Dim bgw_datenübernehmen As BackgroundWorker = CType(sender_updateverzeichnisneuanlegen, BackgroundWorker)
 
-        RemoveHandler bgw_datenübernehmen.DoWork, AddressOf BGW_Funktionen.bgw_Daten_übernehmen
-        RemoveHandler bgw_datenübernehmen.ProgressChanged, AddressOf BGW_Funktionen.bgw_Daten_übernehmen_Fortschritt
-        RemoveHandler bgw_datenübernehmen.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_Daten_übernehmen_Ende
+        RemoveHandler bgw_datenübernehmen.DoWork, AddressOf Me.bgw_Daten_übernehmen
+        RemoveHandler bgw_datenübernehmen.ProgressChanged, AddressOf Me.bgw_Daten_übernehmen_Fortschritt
+        RemoveHandler bgw_datenübernehmen.RunWorkerCompleted, AddressOf Me.bgw_Daten_übernehmen_Ende
 
         Tool.ProgressbarAuswählen("continuous", False, Austausch.GesamtAnzahl, 0)
 
@@ -485,8 +485,8 @@ Partial Friend Class BGW_Funktionen
         Dim bgw_ScanSoftwareButtonKlick As BackgroundWorker = New BackgroundWorker
         bgw_ScanSoftwareButtonKlick.WorkerSupportsCancellation = True
 
-        AddHandler bgw_ScanSoftwareButtonKlick.DoWork, AddressOf BGW_Funktionen.bgw_ScanSoftware
-        AddHandler bgw_ScanSoftwareButtonKlick.RunWorkerCompleted, AddressOf BGW_Funktionen.bgw_ScanSoftware_Ende
+        AddHandler bgw_ScanSoftwareButtonKlick.DoWork, AddressOf Me.bgw_ScanSoftware
+        AddHandler bgw_ScanSoftwareButtonKlick.RunWorkerCompleted, AddressOf Me.bgw_ScanSoftware_Ende
 
         ' For any other Aktion value, the window title stays unchanged.
         Select Case GWC.Aktion

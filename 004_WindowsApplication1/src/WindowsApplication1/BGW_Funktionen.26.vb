@@ -5,7 +5,6 @@ Imports System.Threading
 
 Namespace WindowsApplication1
 Partial Friend Class BGW_Funktionen
-    Private Property ClientWUA As Net.WebClient
 
 #Region "Scanen"
     Private Sub bgw_ScanSoftware_Ende(sender_scan As Object, e As RunWorkerCompletedEventArgs)

@@ -476,7 +476,7 @@ Partial Class BGW_Funktionen
 
         ' Counts only top-level files in the update directory. The count becomes the progress
         ' maximum.
-        Dim files = From file In dir.EnumerateFiles("*.*", SearchOption.TopDirectoryOnly) Select file
+        Dim files = From file In dir.EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select file
         AnzahlDateien = files.Count
         Austausch.GesamtAnzahl = 0
         Austausch.GesamtAnzahl = AnzahlDateien
@@ -494,7 +494,7 @@ Partial Class BGW_Funktionen
         Dim bgw As System.ComponentModel.BackgroundWorker = sender_Rohdaten
         Dim dir As New DirectoryInfo(System.IO.Path.GetDirectoryName(GWC.UpdatesCSV))
 
-        Dim files = From file In dir.EnumerateFiles("*.*", SearchOption.TopDirectoryOnly) Select file
+        Dim files = From file In dir.EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select file
         Austausch.Anzahl = 0
         For Each File As FileInfo In files
 

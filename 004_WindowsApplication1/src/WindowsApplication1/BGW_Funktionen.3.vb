@@ -435,19 +435,19 @@ Partial Class BGW_Funktionen
         frmWillkommen2.Text = "Get WSUS Content .NET"
 
 
-        frmWillkommen2.Text = SpracheGuiArray.Item(231)       'Fehlende Updates
-        frmWillkommen2.Label59.Text = SpracheGuiArray.Item(232)        'Fehlende Updates kopieren
-        frmWillkommen2.Label57.Text = SpracheGuiArray.Item(233)        '1.Auf dem System <UserName> bei <Computername> mit der angemeldet
-        frmWillkommen2.GroupBox4.Text = SpracheGuiArray.Item(234)       'Anwendungsgebiet
-        frmWillkommen2.GroupBox5.Text = SpracheGuiArray.Item(235)        'Kopiervorgang
-        frmWillkommen2.Label70.Text = SpracheGuiArray.Item(236)         '4.USB-Stick auffrischen --> Dateien die auf dem USB-Stick vorhanden sind, werden geprüft
-        frmWillkommen2.Label69.Text = SpracheGuiArray.Item(237)        '3.WSUS-Dateien suchen(mehrere Computer)
-        frmWillkommen2.Label68.Text = SpracheGuiArray.Item(238)        '2.WSUS-Dateien suchen --> Dateien suchen
-        frmWillkommen2.Label65.Text = SpracheGuiArray.Item(239)        'Dateien werden entpackt in ein temporäres Verzeichnis und das letzte Update für das Betriebsystem <Windowsversion x64> anzeigen
-        frmWillkommen2.Label64.Text = SpracheGuiArray.Item(240)        '2.Für alle Updates ein Unterverzeichnis anlegen
-        frmWillkommen2.Label63.Text = SpracheGuiArray.Item(241)        '1.Version neuer als
-        frmWillkommen2.Label60.Text = SpracheGuiArray.Item(46)      'Nicht anzeigen
-        frmWillkommen2.lnkAuffrischenUSBStick.Text = SpracheGuiArray.Item(453)        'USB Auffrischen
+        frmWillkommen2.Text = SpracheGuiArray(231)       'Fehlende Updates
+        frmWillkommen2.Label59.Text = SpracheGuiArray(232)        'Fehlende Updates kopieren
+        frmWillkommen2.Label57.Text = SpracheGuiArray(233)        '1.Auf dem System <UserName> bei <Computername> mit der angemeldet
+        frmWillkommen2.GroupBox4.Text = SpracheGuiArray(234)       'Anwendungsgebiet
+        frmWillkommen2.GroupBox5.Text = SpracheGuiArray(235)        'Kopiervorgang
+        frmWillkommen2.Label70.Text = SpracheGuiArray(236)         '4.USB-Stick auffrischen --> Dateien die auf dem USB-Stick vorhanden sind, werden geprüft
+        frmWillkommen2.Label69.Text = SpracheGuiArray(237)        '3.WSUS-Dateien suchen(mehrere Computer)
+        frmWillkommen2.Label68.Text = SpracheGuiArray(238)        '2.WSUS-Dateien suchen --> Dateien suchen
+        frmWillkommen2.Label65.Text = SpracheGuiArray(239)        'Dateien werden entpackt in ein temporäres Verzeichnis und das letzte Update für das Betriebsystem <Windowsversion x64> anzeigen
+        frmWillkommen2.Label64.Text = SpracheGuiArray(240)        '2.Für alle Updates ein Unterverzeichnis anlegen
+        frmWillkommen2.Label63.Text = SpracheGuiArray(241)        '1.Version neuer als
+        frmWillkommen2.Label60.Text = SpracheGuiArray(46)      'Nicht anzeigen
+        frmWillkommen2.lnkAuffrischenUSBStick.Text = SpracheGuiArray(453)        'USB Auffrischen
         If GWC.SpracheDiesesSystem = "ENU" Then
             frmWillkommen2.cmbAuswahlUSBStick.Width = 129
         Else
@@ -455,14 +455,14 @@ Partial Class BGW_Funktionen
         End If
 
 
-        frmWillkommen2.txtSuchGefundenNeu.Text = SpracheGuiArray.Item(245)       'Suche
-        frmWillkommen2.txtSuchKopierenNeu.Text = SpracheGuiArray.Item(245)       'Suche
+        frmWillkommen2.txtSuchGefundenNeu.Text = SpracheGuiArray(245)       'Suche
+        frmWillkommen2.txtSuchKopierenNeu.Text = SpracheGuiArray(245)       'Suche
 
 
         ' Only the values 0, 1 and 2 set the subtitle; any other Installationsart leaves it
         ' unchanged.
-        If GWC.Installationsart = 0 Then frmWillkommen2.lblUntertitel.Text = GWC.UntertitelNachher & SpracheGuiArray.Item(242) & " " & SpracheGUI.GetText(Module1.SpracheDiesesSystem, 439) '"auf diesem Computer (online)"
-        If GWC.Installationsart = 1 Then frmWillkommen2.lblUntertitel.Text = GWC.UntertitelNachher & SpracheGuiArray.Item(242) & " " & SpracheGUI.GetText(Module1.SpracheDiesesSystem, 440) '"auf diesem Computer (offline)"
+        If GWC.Installationsart = 0 Then frmWillkommen2.lblUntertitel.Text = GWC.UntertitelNachher & SpracheGuiArray(242) & " " & SpracheGUI.GetText(Module1.SpracheDiesesSystem, 439) '"auf diesem Computer (online)"
+        If GWC.Installationsart = 1 Then frmWillkommen2.lblUntertitel.Text = GWC.UntertitelNachher & SpracheGuiArray(242) & " " & SpracheGUI.GetText(Module1.SpracheDiesesSystem, 440) '"auf diesem Computer (offline)"
         If GWC.Installationsart = 2 Then frmWillkommen2.lblUntertitel.Text = GWC.UntertitelVorher
 
         GWC.Aktion = "dateien_kopieren"

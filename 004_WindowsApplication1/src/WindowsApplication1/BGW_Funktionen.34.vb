@@ -50,11 +50,11 @@ Partial Class BGW_Funktionen
                         _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\")
                         _RegistryKey.DeleteSubKeyTree("OSUpgrade")
                     Catch ex As Exception
-                        EventLog(ex.Message.ToString)
+                        Tool.EventLog(ex.Message.ToString)
                     End Try
                     ' gpupdate runs even when the deletion failed, and the method then ends
                     ' without a wuauclt call.
-                    ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
+                    Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
                     Exit Sub
                 Else
                     Try
@@ -109,7 +109,7 @@ Partial Class BGW_Funktionen
                                         ' read a key that was already removed.
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         ' Each export has its own Try, so a failure to start one
@@ -119,35 +119,35 @@ Partial Class BGW_Funktionen
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_CLASSES_ROOT\GWX\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_3.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_CLASSES_ROOT\ms-gwx\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_4.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\GWX\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_5.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\ms-gwx\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_6.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         'Gilt für Win7 und Win81
@@ -155,10 +155,10 @@ Partial Class BGW_Funktionen
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                 Catch ex As Exception
-                                    EventLog(ex.Message.ToString)
+                                    Tool.EventLog(ex.Message.ToString)
                                 End Try
                             End If
 
@@ -180,7 +180,7 @@ Partial Class BGW_Funktionen
                                     pk_1.Kill()
                                 Next
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
 
                             End Try
                             Try
@@ -188,42 +188,42 @@ Partial Class BGW_Funktionen
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Policies\Microsoft\Windows\GWX\")
                                 _RegistryKey.SetValue("DisableGWX", "1", Microsoft.Win32.RegistryValueKind.DWord)
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("GWX\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("ms-gwx\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\GWX\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\ms-gwx\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Gilt für Windows 7/8.1
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\")
                                 _RegistryKey.DeleteSubKeyTree("{18abebc9-83ec-435f-8f15-6d1e9187c999}")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
 
@@ -240,15 +240,15 @@ Partial Class BGW_Funktionen
                                     _DirInfo.Delete(True)
                                 End If
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
                             ' This path ends with Exit Sub, so the general gpupdate/wuauclt call
                             ' at the end of the local branch is not reached from here.
-                            ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
+                            Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
                             If Not Strings.Left(BSVersionWMI, 4) < "10.0" Then
 
-                                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/detectnow")
+                                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/detectnow")
                             End If
                             Exit Sub
                         Else
@@ -315,9 +315,9 @@ Partial Class BGW_Funktionen
                         _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\")
                         _RegistryKey.DeleteSubKeyTree("OSUpgrade")
                     Catch ex As Exception
-                        EventLog(ex.Message.ToString)
+                        Tool.EventLog(ex.Message.ToString)
                     End Try
-                    ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
+                    Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
                     Exit Sub
                 Else
                     Try
@@ -353,42 +353,42 @@ Partial Class BGW_Funktionen
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Microsoft\Windows\GWX " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_2.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_CLASSES_ROOT\GWX\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_3.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_CLASSES_ROOT\ms-gwx\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_4.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\GWX\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_5.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         myProcessStartInfo.Arguments = "export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\ms-gwx\shell\open\command " & Chr(34) & My.Application.Info.DirectoryPath.ToString & "\GetWin10_6.reg" & Chr(34)
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                     Try
                                         'Gilt für Win7 und Win81
@@ -396,10 +396,10 @@ Partial Class BGW_Funktionen
                                         myProcess = Process.Start(myProcessStartInfo)
                                         myProcess.WaitForExit()
                                     Catch ex As Exception
-                                        EventLog(ex.Message.ToString)
+                                        Tool.EventLog(ex.Message.ToString)
                                     End Try
                                 Catch ex As Exception
-                                    EventLog(ex.Message.ToString)
+                                    Tool.EventLog(ex.Message.ToString)
                                 End Try
                             End If
 
@@ -418,7 +418,7 @@ Partial Class BGW_Funktionen
                                     pk_1.Kill()
                                 Next
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
 
                             End Try
                             Try
@@ -426,42 +426,42 @@ Partial Class BGW_Funktionen
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Policies\Microsoft\Windows\GWX\")
                                 _RegistryKey.SetValue("DisableGWX", "1", Microsoft.Win32.RegistryValueKind.DWord)
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("GWX\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("ms-gwx\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\GWX\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\ms-gwx\shell\open\")
                                 _RegistryKey.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Gilt für Windows 7/8.1
                                 _RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\")
                                 _RegistryKey.DeleteSubKeyTree("{18abebc9-83ec-435f-8f15-6d1e9187c999}")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 Dim _Pfad As String = Path.GetPathRoot(Environment.GetEnvironmentVariable("windir"))
@@ -473,13 +473,13 @@ Partial Class BGW_Funktionen
 
                                 End If
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
-                            ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
+                            Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
                             If Not Strings.Left(BSVersionWMI, 4) < "10.0" Then
 
-                                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/detectnow")
+                                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/detectnow")
                             End If
                             Exit Sub
                         Else
@@ -523,10 +523,10 @@ Partial Class BGW_Funktionen
             ' This is reached only when the settings were written, or when the bit count is
             ' neither 32 nor 64. The default and upgrade-blocking paths have already left with
             ' Exit Sub.
-            ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
+            Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\gpupdate.exe", "/force")
             If Not Strings.Left(BSVersionWMI, 4) < "10.0" Then
 
-                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/detectnow")
+                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/detectnow")
             End If
         End If
 
@@ -543,22 +543,22 @@ Partial Class BGW_Funktionen
                 ' If the PsExec licence has not been confirmed yet, PsExec is started once in a
                 ' visible window, followed by a two-second pause before the hidden calls below.
                 If GWC.SysinternalsPsExecEulaBestätigt = False Then
-                    ProgrammAusführenSichtbar(_psexec, "")
+                    Tool.ProgrammAusführenSichtbar(_psexec, "")
                     System.Threading.Thread.Sleep(2000)
                 End If
 
                 'Remoteregistry muss Aktiv sein auf dem Remote-Computer
-                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
+                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
 
                 'Bestätigung durch "-s" wird übergangen
-                ProgrammAusführen(_psexec, "-s -d \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
+                Tool.ProgrammAusführen(_psexec, "-s -d \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
             Catch ex As Exception
 
                 'Remoteregistry muss Aktiv sein auf dem Remote-Computer
-                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
+                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
 
                 'Bestätigung durch "-s" wird übergangen
-                ProgrammAusführen(_psexec, "-s -d \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
+                Tool.ProgrammAusführen(_psexec, "-s -d \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
                 ' Starting the service is tried a second time before the error is rethrown. The
                 ' remote part then ends here, and nothing is changed on the target.
                 Throw ex
@@ -605,11 +605,11 @@ Partial Class BGW_Funktionen
 
             Dim _Befehlszeile As String = Chr(34) & My.Application.Info.DirectoryPath & "\psexec.exe" & Chr(34)
 
-            ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
+            Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
             ' These calls use the remote administrator account. The password goes through
             ' ArgumentQuotieren, so quotes, backslashes or spaces in it reach PsExec as one
             ' argument.
-            ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
+            Tool.ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
 
             Try
 
@@ -623,7 +623,7 @@ Partial Class BGW_Funktionen
                     ' reg.exe runs on the remote computer, so C:\WU-Settings.reg is created there,
                     ' not on this PC. -d makes PsExec return without waiting for the export to
                     ' finish.
-                    ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate C:\WU-Settings.reg")
+                    Tool.ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate C:\WU-Settings.reg")
                 End If
 
                 'Task 02: Win64-Bit-Betriebssystem
@@ -634,7 +634,7 @@ Partial Class BGW_Funktionen
                 If _Bitversion = 64 Then
                     ' This is the 64-bit counterpart of the export above. It reads the Wow6432Node
                     ' policy key that the 64-bit branch below writes.
-                    ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\WindowsUpdate C:\WU-Settings.reg")
+                    Tool.ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\WindowsUpdate C:\WU-Settings.reg")
                 End If
 
 
@@ -651,7 +651,7 @@ Partial Class BGW_Funktionen
                 _RegistryKey_Result_wu = _RegistryKey_Remote.CreateSubKey("SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate\AU\")
                 _RegistryKey_Result_wu32 = _RegistryKey_Remote.CreateSubKey("SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\WindowsUpdate\AU\")
             Catch ex As Exception
-                EventLog(ex.Message.ToString)
+                Tool.EventLog(ex.Message.ToString)
             End Try
 
             If _Bitversion = 32 Then
@@ -666,11 +666,11 @@ Partial Class BGW_Funktionen
                         _RegistryKey_Result_wu = _RegistryKey_Remote.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\")
                         _RegistryKey_Result_wu.DeleteSubKeyTree("OSUpgrade")
                     Catch ex1 As Exception
-                        EventLog(ex1.Message.ToString)
+                        Tool.EventLog(ex1.Message.ToString)
                     End Try
                     ' This PsExec call runs under the current account, without -u and -p. Exit Sub
                     ' skips the credentialed gpupdate at the end and the Close of the remote key.
-                    ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
+                    Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
                     Exit Sub
 
                 Else
@@ -699,58 +699,58 @@ Partial Class BGW_Funktionen
                                 ' The exports are written to C:\ on the remote computer. There is
                                 ' no existence check for an earlier copy, so each run creates them
                                 ' again.
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\OSUpgrade C:\GetWin10_1.reg")
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\OSUpgrade C:\GetWin10_1.reg")
 
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Microsoft\Windows\GWX C:\GetWin10_2.reg")
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Microsoft\Windows\GWX C:\GetWin10_2.reg")
 
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\GWX\shell\open\command C:\GetWin10_3.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\GWX\shell\open\command C:\GetWin10_3.reg" & Chr(34))
 
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\ms-gwx\shell\open\command C:\GetWin10_4.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\ms-gwx\shell\open\command C:\GetWin10_4.reg" & Chr(34))
 
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\GWX\shell\open\command C:\GetWin10_5.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\GWX\shell\open\command C:\GetWin10_5.reg" & Chr(34))
 
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
 
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\ms-gwx\shell\open\command C:\GetWin10_6.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\ms-gwx\shell\open\command C:\GetWin10_6.reg" & Chr(34))
 
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\{18abebc9-83ec-435f-8f15-6d1e9187c999} C:\GetWin10_7.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\{18abebc9-83ec-435f-8f15-6d1e9187c999} C:\GetWin10_7.reg" & Chr(34))
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
                             Try
                                 ' taskkill is started on this PC and targets the remote computer
                                 ' through /s with the current account. Errors from taskkill are
                                 ' not turned into exceptions.
-                                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWXUX.exe")
-                                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWX.exe")
+                                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWXUX.exe")
+                                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWX.exe")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX
@@ -759,7 +759,7 @@ Partial Class BGW_Funktionen
 
                                 _RegistryKey_Result.SetValue("DisableGWX", "1", Microsoft.Win32.RegistryValueKind.DWord)
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -767,7 +767,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("GWX\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -775,7 +775,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("ms-gwx\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -783,7 +783,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("SOFTWARE\Classes\GWX\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -791,7 +791,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("SOFTWARE\Classes\ms-gwx\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Gilt für Windows 7 und 81
@@ -799,16 +799,16 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\")
                                 _RegistryKey_Result.DeleteSubKeyTree("{18abebc9-83ec-435f-8f15-6d1e9187c999}")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
 
                             ' The refresh runs without credentials, and Exit Sub leaves before the
                             ' remote key is closed.
-                            ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
+                            Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
                             If Not Strings.Left(BSVersionWMI, 4) < "10.0" Then
 
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " wuauclt.exe /detectnow")
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " wuauclt.exe /detectnow")
 
                             End If
                             Exit Sub
@@ -864,12 +864,12 @@ Partial Class BGW_Funktionen
                         _RegistryKey_Result_wu32 = _RegistryKey_Remote.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\")
                         _RegistryKey_Result_wu32.DeleteSubKeyTree("OSUpgrade")
                     Catch ex2 As Exception
-                        EventLog(ex2.Message.ToString)
+                        Tool.EventLog(ex2.Message.ToString)
 
                     End Try
                     ' This is the same refresh without credentials as in the 32-bit default path,
                     ' followed by Exit Sub.
-                    ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
+                    Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
                     Exit Sub
 
                 Else
@@ -893,51 +893,51 @@ Partial Class BGW_Funktionen
 
                             End Try
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\OSUpgrade C:\GetWin10_1.reg")
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\OSUpgrade C:\GetWin10_1.reg")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Microsoft\Windows\GWX C:\GetWin10_2.reg")
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Microsoft\Windows\GWX C:\GetWin10_2.reg")
 
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\GWX\shell\open\command C:\GetWin10_3.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\GWX\shell\open\command C:\GetWin10_3.reg" & Chr(34))
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
-                            End Try
-
-                            Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\ms-gwx\shell\open\command C:\GetWin10_4.reg" & Chr(34))
-                            Catch ex As Exception
-                                EventLog(ex.Message.ToString)
-                            End Try
-                            Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\GWX\shell\open\command C:\GetWin10_5.reg" & Chr(34))
-                            Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
                             Try
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\ms-gwx\shell\open\command C:\GetWin10_6.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_CLASSES_ROOT\ms-gwx\shell\open\command C:\GetWin10_4.reg" & Chr(34))
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
+                            End Try
+                            Try
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\GWX\shell\open\command C:\GetWin10_5.reg" & Chr(34))
+                            Catch ex As Exception
+                                Tool.EventLog(ex.Message.ToString)
+                            End Try
+
+                            Try
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Classes\ms-gwx\shell\open\command C:\GetWin10_6.reg" & Chr(34))
+                            Catch ex As Exception
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
                             Try
                                 'Gilt für Win7 und Win81
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\{18abebc9-83ec-435f-8f15-6d1e9187c999} C:\GetWin10_7.reg" & Chr(34))
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " reg.exe export HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\{18abebc9-83ec-435f-8f15-6d1e9187c999} C:\GetWin10_7.reg" & Chr(34))
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
 
                             Try
-                                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWXUX.exe")
-                                ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWX.exe")
+                                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWXUX.exe")
+                                Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\taskkill.exe", "/s " & _Remote_Computer & " /IM GWX.exe")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX
@@ -946,7 +946,7 @@ Partial Class BGW_Funktionen
 
                                 _RegistryKey_Result.SetValue("DisableGWX", "1", Microsoft.Win32.RegistryValueKind.DWord)
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -954,7 +954,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("GWX\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -962,7 +962,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("ms-gwx\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -970,7 +970,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("SOFTWARE\Classes\GWX\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Open RemoteKey GWX\Shell\open\command REG_SZ
@@ -978,7 +978,7 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("SOFTWARE\Classes\ms-gwx\shell\open\")
                                 _RegistryKey_Result.DeleteSubKeyTree("command")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
                             Try
                                 'Gilt für Windows 7 und 81
@@ -986,12 +986,12 @@ Partial Class BGW_Funktionen
                                 Dim _RegistryKey_Result As Microsoft.Win32.RegistryKey = _RegistryKey_Remote1.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\WINEVT\Publishers\")
                                 _RegistryKey_Result.DeleteSubKeyTree("{18abebc9-83ec-435f-8f15-6d1e9187c999}")
                             Catch ex As Exception
-                                EventLog(ex.Message.ToString)
+                                Tool.EventLog(ex.Message.ToString)
                             End Try
-                            ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
+                            Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " gpupdate.exe /force")
                             If Not Strings.Left(BSVersionWMI, 4) < "10.0" Then
 
-                                ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " wuauclt.exe /detectnow")
+                                Tool.ProgrammAusführen(_psexec, "-s -d \\" & _Remote_Computer & " wuauclt.exe /detectnow")
 
                             End If
                             Exit Sub
@@ -1034,10 +1034,10 @@ Partial Class BGW_Funktionen
             ' This is reached only after the schedule values were written. The refresh uses the
             ' administrator account and the quoted password, unlike the refresh calls in the
             ' blocking and default paths.
-            ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & _Remote_Computer & " gpupdate.exe /force")
+            Tool.ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & _Remote_Computer & " gpupdate.exe /force")
             If Not Strings.Left(BSVersionWMI, 4) < "10.0" Then
 
-                ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & _Remote_Computer & " wuauclt.exe /detectnow")
+                Tool.ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & _Remote_Computer & " wuauclt.exe /detectnow")
             End If
             ' The remote hive is closed only on this path. Every earlier Exit Sub leaves it open.
             _RegistryKey_Remote.Close()

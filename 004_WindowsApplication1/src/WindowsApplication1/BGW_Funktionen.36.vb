@@ -98,7 +98,7 @@ Partial Friend Class BGW_Funktionen
         Try
             ' If the file is missing or a line has fewer than six fields, the exception is
             ' swallowed. Lines read before that point stay appended.
-            Using parser As FileIO.TextFieldParser = New FileIO.TextFieldParser(BELSATEC.UpdatesCSV)
+            Using parser As FileIO.TextFieldParser = New FileIO.TextFieldParser(GWC.UpdatesCSV)
                 parser.TextFieldType = FileIO.FieldType.Delimited
                 parser.SetDelimiters(";")
                 Dim sp() As String
@@ -106,7 +106,7 @@ Partial Friend Class BGW_Funktionen
                     sp = parser.ReadFields()
                     ' This appends to the existing value, so calling it again accumulates records.
                     ' Only the first six fields are kept, rejoined with ";" and ended with vbCr.
-                    BELSATEC.UpdatesBisherErfasst = BELSATEC.UpdatesBisherErfasst & sp(0) & ";" & sp(1) & ";" & sp(2) & ";" & sp(3) & ";" & sp(4) & ";" & sp(5) & vbCr
+                    GWC.UpdatesBisherErfasst = GWC.UpdatesBisherErfasst & sp(0) & ";" & sp(1) & ";" & sp(2) & ";" & sp(3) & ";" & sp(4) & ";" & sp(5) & vbCr
                 End While
             End Using
         Catch ex As Exception
@@ -135,9 +135,9 @@ Partial Friend Class BGW_Funktionen
         Dim Meldung As String
         ' The checks apply only to a custom proxy. Address, port, user name and password are
         ' tested in that order, and only the first missing one is reported.
-        If BELSATEC.IsProxySetup = True Then
-            If BELSATEC.ProxyEinstellungenStandard = False Then
-                If BELSATEC.SetupProxyAdresse = "" Then
+        If GWC.IsProxySetup = True Then
+            If GWC.ProxyEinstellungenStandard = False Then
+                If GWC.SetupProxyAdresse = "" Then
                     Meldung = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 86), MsgBoxStyle.Information, "Information")
                     ' Before returning, the navigation buttons are re-enabled so the user can
                     ' correct the settings. No worker is started.
@@ -146,21 +146,21 @@ Partial Friend Class BGW_Funktionen
                     frmWillkommen2.btnEnde.Enabled = True
                     Exit Sub
                 End If
-                If BELSATEC.SetupProxyPort = "" Then
+                If GWC.SetupProxyPort = "" Then
                     Meldung = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 87), MsgBoxStyle.Information, "Information")
                     frmWillkommen2.btnWeiter.Enabled = True
                     frmWillkommen2.btnZurück.Enabled = True
                     frmWillkommen2.btnEnde.Enabled = True
                     Exit Sub
                 End If
-                If BELSATEC.SetupProxyBenutzername = "" Then
+                If GWC.SetupProxyBenutzername = "" Then
                     Meldung = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1353), MsgBoxStyle.Information, "Information")
                     frmWillkommen2.btnWeiter.Enabled = True
                     frmWillkommen2.btnZurück.Enabled = True
                     frmWillkommen2.btnEnde.Enabled = True
                     Exit Sub
                 End If
-                If BELSATEC.SetupProxyKennwort = "" Then
+                If GWC.SetupProxyKennwort = "" Then
                     Meldung = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1354), MsgBoxStyle.Information, "Information")
                     frmWillkommen2.btnWeiter.Enabled = True
                     frmWillkommen2.btnZurück.Enabled = True

@@ -141,7 +141,7 @@ Label:
         Dim Updateverzeichnis1 As New DirectoryInfo(GWC.UpdateverzeichnisMitBackShlash)
         ' Only the top level of the update folder is checked. Files in subfolders never become
         ' delete candidates.
-        Dim Dateien = From file In New DirectoryInfo(Updateverzeichnis1.ToString()).EnumerateFiles("*.*", SearchOption.TopDirectoryOnly) Select file
+        Dim Dateien = From file In New DirectoryInfo(Updateverzeichnis1.ToString()).EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select file
         For Each dateieung In Dateien
             Dim Vorhanden As Boolean = False
             Using parser2 As FileIO.TextFieldParser = New FileIO.TextFieldParser(Environment.GetEnvironmentVariable("temp").ToString & "\Veraltet.txt")

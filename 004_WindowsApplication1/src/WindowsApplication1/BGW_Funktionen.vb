@@ -32,6 +32,12 @@ Partial Friend Class BGW_Funktionen
     Private WithEvents ClientWUA_Automatisch As New WebClient
     Private WithEvents ClientWUA As New WebClient
     Private Downloadeinträge(10000) As String
+    ' Positions of the WUA pages in frmWillkommen2.TabControl1 (the same pages the task start selects by number).
+    Private Enum IndexPositionWUA
+        WUA_Start = 2
+        Verzeichnis_aufbereiten = 4
+        Kopiervorgang = 5
+    End Enum
 #End Region
 
     Private Tool As New Tools
@@ -100,8 +106,8 @@ Partial Friend Class BGW_Funktionen
         Dim Dateiendung As String
         ' The query is lazy, so the directory is read only when the loop below runs. GesamtAnzahl
         ' is a separate enumeration taken now.
-        Dim Dateiliste As Object = From file In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", SearchOption.TopDirectoryOnly) Select file
-        Dim GesamtAnzahl = (From files In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", SearchOption.TopDirectoryOnly) Select files).Count
+        Dim Dateiliste As Object = From file In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select file
+        Dim GesamtAnzahl = (From files In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select files).Count
         Dim Anzahl As Integer
         Dim i As Integer
         Dim Verw As New Verwaltung
@@ -311,8 +317,8 @@ Partial Friend Class BGW_Funktionen
 
         Austausch.Sonstiges = "rest"
         ' Anfang, Dateien wurden eingelesen und komplett überprüft
-        Dateiliste = From file In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", SearchOption.TopDirectoryOnly) Select file
-        GesamtAnzahl = (From files In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", SearchOption.TopDirectoryOnly) Select files).Count
+        Dateiliste = From file In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select file
+        GesamtAnzahl = (From files In New DirectoryInfo(Verzeichnis.ToString).EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select files).Count
 
         Austausch.GesamtAnzahl = GesamtAnzahl
         Austausch.Anzahl = 0

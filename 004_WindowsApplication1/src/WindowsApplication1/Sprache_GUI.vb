@@ -1010,5 +1010,16 @@ Public Class Sprache_GUI
 
     End Sub
 
+    'Gewählte Sprache der Programm-Oberfläche speichern
+    Sub SpracheGUIAuswahlRegistrySchreiben()
+
+        ' Stored like the start window stores it: the chosen language and the LCID of the
+        ' installed UI culture, for example "ENU;1031". The caller takes the chosen language back
+        ' from Sonstiges.
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "GUI", SpracheDiesesSystem & ";" & CultureInfo.InstalledUICulture.LCID.ToString)
+        Austausch_Modulübergreifend.Sonstiges = SpracheDiesesSystem
+
+    End Sub
+
 End Class
 End Namespace

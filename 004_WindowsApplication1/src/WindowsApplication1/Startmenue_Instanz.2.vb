@@ -93,7 +93,7 @@ Partial Public Class Startmenue_Instanz
 
                     frmWillkommen2.Label7.Text = SpracheGuiArray(675)
 
-                    Art = Nothing
+                    Austausch_Modulübergreifend.Art = Nothing
                     frmWillkommen2.rtbText.Enabled = True
                     'Radiobuttons Updateart festlegen
                     frmWillkommen2.optLokal.Checked = True
@@ -224,13 +224,13 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.optProduktDVDkopieren.Checked = True
                     frmWillkommen2.optProduktDVDbereitsKopiert.Checked = False
 
-                    UntertitelVorher = frmWillkommen2.lblUntertitel.Text
+                    GWC.UntertitelVorher = frmWillkommen2.lblUntertitel.Text
 
                     ' This only runs when a copied setup image already sits under DVD\sources in
                     ' the update directory. The copy is compared with the same file on each drive
                     ' letter from D to Z. Letters A to C are never probed.
-                    If IO.File.Exists(IO.Path.Combine(UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")) Then
-                        Dim ISOModifiziert As New IO.FileInfo(IO.Path.Combine(UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim"))
+                    If IO.File.Exists(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")) Then
+                        Dim ISOModifiziert As New IO.FileInfo(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim"))
 
                         Dim Laufwerksbuchstaben() As String = {"D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
                         Dim TestLaufwerk As String = ""
@@ -268,8 +268,8 @@ Partial Public Class Startmenue_Instanz
                     ' This is the same check for an Install.esd image. When both image types
                     ' exist, this block runs after the .wim block, so its settings are the ones
                     ' that remain.
-                    If IO.File.Exists(IO.Path.Combine(UpdateverzeichnisMitBackShlash, "DVD\sources\Install.esd")) Then
-                        Dim ISOModifiziert As New IO.FileInfo(IO.Path.Combine(UpdateverzeichnisMitBackShlash, "DVD\sources\Install.esd"))
+                    If IO.File.Exists(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.esd")) Then
+                        Dim ISOModifiziert As New IO.FileInfo(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.esd"))
 
                         Dim Laufwerksbuchstaben() As String = {"D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
                         Dim TestLaufwerk As String = ""
@@ -306,7 +306,7 @@ Partial Public Class Startmenue_Instanz
                         frmWillkommen2.LinkLabel4.Enabled = False
                         frmWillkommen2.Button17.Enabled = False
                         frmWillkommen2.txtWAIK.Text = ""
-                        IsLokalesDISM = True
+                        GWC.IsLokalesDISM = True
                     Else
                         frmWillkommen2.optWAIKnutzen.Checked = True
                         frmWillkommen2.txtWAIK.Enabled = True
@@ -462,9 +462,9 @@ Partial Public Class Startmenue_Instanz
                         ' the .lnk file is deleted on the next lines. Keep the load before the
                         ' delete, or TargetPath comes back empty.
                         WSH = CreateObject("WScript.Shell")
-                        WSHShortcut = WSH.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & LinkDesktop)
-                        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & LinkDesktop) Then
-                            File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & LinkDesktop)
+                        WSHShortcut = WSH.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & GWC.LinkDesktop)
+                        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & GWC.LinkDesktop) Then
+                            File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & GWC.LinkDesktop)
                         End If
 
                         If Not IsRemoteInstallation Then
@@ -535,7 +535,7 @@ Partial Public Class Startmenue_Instanz
                     'einstellungen_allgemein in Schreibmodus versetzen
                     Aktion = "einstellungen_schreiben"
                     'Rückgängig machen Umstellung
-                    SkalierungAufDesingerwerteZurücksetzen = False
+                    GWC.SkalierungAufDesingerwerteZurücksetzen = False
 
                     frmWillkommen2.TabControl1.SelectTab(11)
 
@@ -648,7 +648,7 @@ Partial Public Class Startmenue_Instanz
 
                     ' If setup.exe exists under Office in the update directory, "already present"
                     ' is preselected. Otherwise the copy option is preselected.
-                    If IO.File.Exists(IO.Path.Combine(UpdateverzeichnisMitBackShlash, "Office\setup.exe")) Then
+                    If IO.File.Exists(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "Office\setup.exe")) Then
                         frmWillkommen2.optOfficeDVDbereitsvorhanden.Checked = True
                     Else
                         frmWillkommen2.optOfficeDVDkopieren.Checked = True
@@ -677,9 +677,9 @@ Partial Public Class Startmenue_Instanz
                         ' loaded from the existing desktop link before that file is deleted, so
                         ' TargetPath still names the old target afterwards. The late-bound calls
                         ' again depend on Option Strict being Off.
-                        WSHShortcut = WSH.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & LinkDesktop)
-                        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & LinkDesktop) Then
-                            File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & LinkDesktop)
+                        WSHShortcut = WSH.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & GWC.LinkDesktop)
+                        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & GWC.LinkDesktop) Then
+                            File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString & "\" & GWC.LinkDesktop)
                         End If
 
                         If Not IsRemoteInstallation Then
@@ -756,7 +756,7 @@ Partial Public Class Startmenue_Instanz
                 Case "Updateinformationen"
 
                     'Programm hält an
-                    IsRunnningTask = True
+                    GWC.IsRunnningTask = True
                     frmWillkommen2.btnZurück.Enabled = False
                     frmWillkommen2.btnWeiter.Enabled = False
 
@@ -793,7 +793,7 @@ Partial Public Class Startmenue_Instanz
                     'KB Nummern
                     'Instanz öffnen, um festzustellen KB Datenbank aktuell ist
                     'ist für Update bezogen auf WSUS nicht erforderlich
-                    WSUS_Produkt_Erfassung = True
+                    Austausch_Modulübergreifend.WSUS_Produkt_Erfassung = True
                     ' Exit Select returns with the tab unchanged and TreeView1 still disabled,
                     ' because only Case Else turns the tree back on.
                     If Modus = "WUA" Then
@@ -894,7 +894,7 @@ Partial Public Class Startmenue_Instanz
                     'KB Nummern
                     'Instanz öffnen, um festzustellen KB Datenbank aktuell ist
                     'ist für Update bezogen auf WSUS nicht erforderlich
-                    WSUS_Produkt_Erfassung = True
+                    Austausch_Modulübergreifend.WSUS_Produkt_Erfassung = True
                     If Modus = "WUA" Then
                         'NUR für WSUS relevant 
                         Exit Select
@@ -998,7 +998,7 @@ Partial Public Class Startmenue_Instanz
                         'NUR für WSUS relevant 
                         Exit Select
                     End If
-                    WSUS_Produkt_Erfassung = True
+                    Austausch_Modulübergreifend.WSUS_Produkt_Erfassung = True
 
                     frmWillkommen2.cmbProdukte.Items.Clear()
                     frmWillkommen2.cmbInstallationsphase.Items.Clear()
@@ -1095,7 +1095,7 @@ Partial Public Class Startmenue_Instanz
                         'NUR für WSUS relevant 
                         Exit Select
                     End If
-                    WSUS_Produkt_Erfassung = True
+                    Austausch_Modulübergreifend.WSUS_Produkt_Erfassung = True
 
                     frmWillkommen2.cmbProdukte.Items.Clear()
                     frmWillkommen2.cmbInstallationsphase.Items.Clear()
@@ -1421,8 +1421,8 @@ Partial Public Class Startmenue_Instanz
 
                     End If
 
-                    If IsVistaUndHöher Then frmWillkommen2.lblVersion.Text = BSVersionWMI
-                    If Not IsVistaUndHöher Then frmWillkommen2.lblVersion.Text = My.Computer.Info.OSVersion.ToString
+                    If GWC.IsVistaUndHöher Then frmWillkommen2.lblVersion.Text = BSVersionWMI
+                    If Not GWC.IsVistaUndHöher Then frmWillkommen2.lblVersion.Text = My.Computer.Info.OSVersion.ToString
                     Try
                         ' CSDVersion is the service pack text from Win32_OperatingSystem. "Service
                         ' Pack 1" becomes " (Service Pack 1)". An empty value gives " ()", which
@@ -1439,8 +1439,8 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.lblKompiliert.Text = KompiliertFirst.LastWriteTime.ToShortDateString & " " & KompiliertFirst.LastWriteTime.ToShortTimeString
                     frmWillkommen2.lblSystemtyp.Text = SystemTyp
                     ' A non-empty ReleaseID takes precedence over the service pack text.
-                    If Not ReleaseID = "" Then
-                        frmWillkommen2.lblWindows.Text = My.Computer.Info.OSFullName & " " & ReleaseID
+                    If Not GWC.ReleaseID = "" Then
+                        frmWillkommen2.lblWindows.Text = My.Computer.Info.OSFullName & " " & GWC.ReleaseID
                     Else
                         frmWillkommen2.lblWindows.Text = My.Computer.Info.OSFullName & CSDVersion
 
@@ -1701,7 +1701,7 @@ Partial Public Class Startmenue_Instanz
                         ' Framework. Folders open in Explorer and files in their associated
                         ' program. A failure shows the message and still reaches
                         ' SperreStartmenüAufheben.
-                        System.Diagnostics.Process.Start(UpdateverzeichnisMitBackShlash)
+                        System.Diagnostics.Process.Start(GWC.UpdateverzeichnisMitBackShlash)
                     Catch ex As Exception
                         MsgBox(ex.Message.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
                     End Try
@@ -1732,7 +1732,7 @@ Partial Public Class Startmenue_Instanz
 
                 Case "updatedatei_öffnen"
                     Try
-                        System.Diagnostics.Process.Start(UpdatesCSV)
+                        System.Diagnostics.Process.Start(GWC.UpdatesCSV)
                     Catch ex As Exception
                         MsgBox(ex.Message.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
                     End Try
@@ -1748,7 +1748,7 @@ Partial Public Class Startmenue_Instanz
 
                 Case "excludedatei_öffnen"
                     Try
-                        System.Diagnostics.Process.Start(ExcludeKBTXT)
+                        System.Diagnostics.Process.Start(GWC.ExcludeKBTXT)
                     Catch ex As Exception
                         MsgBox(ex.Message.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
                     End Try
@@ -1818,12 +1818,12 @@ Partial Public Class Startmenue_Instanz
                         ' comparison treats Nothing as "". Any other value leaves
                         ' IsOfflineScanMode as it was and StrCasual at Nothing.
                         If Tool.RegLesen("Software\Solvaren\GWC.NET\", "OfflineScan") = "1" Then
-                            IsOfflineScanMode = True
+                            GWC.IsOfflineScanMode = True
                             StrCasual = SpracheGUI.GetText(SpracheDiesesSystem, 1389)
                         End If
 
                         If Tool.RegLesen("Software\Solvaren\GWC.NET\", "OfflineScan") = "0" Or Tool.RegLesen("Software\Solvaren\GWC.NET\", "OfflineScan") = Nothing Then
-                            IsOfflineScanMode = False
+                            GWC.IsOfflineScanMode = False
                             StrCasual = ""
                         End If
                     Catch ex As Exception
@@ -1848,7 +1848,7 @@ Partial Public Class Startmenue_Instanz
                 Case "verzeichnis_aufbereiten"
 
                     'Programm hält an
-                    IsRunnningTask = True
+                    GWC.IsRunnningTask = True
 
                     frmWillkommen2.btnZurück.Enabled = False
                     frmWillkommen2.btnWeiter.Enabled = False
@@ -1989,7 +1989,7 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.Text = "Get WSUS Content .NET"
 
                     'Favoriten Tag löschen, den es als Vorlage benötigt
-                    FavoritenTag = ""
+                    GWC.FavoritenTag = ""
 
                     'Favoriten ins Menüpunkt eintragen
                     StartMenue.AufgabenFavoritenEinlesen()

@@ -1584,6 +1584,73 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.btnWeiter.Enabled = False
                     Wrapper.FehlendeKomponentenHerunterladen()
 
+                ' Setup step 0 (tab 51) leads to step 1 (tab 32); Back does the reverse.
+                Case "setup_schritt_0"
+                    GWC.Aktion = "setup_schritt_1"
+                    frmWillkommen2.TabControl1.SelectTab(32)
+
+                Case "produkt", "produktfamilie"
+                    GWC.IsRunnningTask = True
+                    frmWillkommen2.btnZurück.Enabled = False
+                    frmWillkommen2.btnWeiter.Enabled = False
+                    Wrapper.WSUS_Produktfamilie_Produkt_ermitteln(Austausch_Modulübergreifend.WSUS_Produktfamilie_Produkt_Parameter)
+
+                Case "wsus_produktfamilien_extrahieren"
+                    GWC.AktionVorher = GWC.Aktion
+                    Wrapper.WSUS_Produkt_Produktfamilie_kopieren(frmWillkommen2.cmb_Produktfamilie_Produkt.Text)
+
+                Case "wsus_updates_ablehnen_einstiegsbild"
+                    frmWillkommen2.btnZurück.Enabled = False
+                    frmWillkommen2.btnWeiter.Enabled = False
+                    Wrapper.WSUS_Updates_ablehnen_Schritt_1()
+
+                Case "wsus_updates_ablehnen"
+                    frmWillkommen2.btnZurück.Enabled = False
+                    frmWillkommen2.btnWeiter.Enabled = False
+                    Wrapper.WSUS_Updates_ablehnen_Schritt_2()
+
+                Case "wsus_updates_ablehnen_durchführen"
+                    frmWillkommen2.btnZurück.Enabled = False
+                    frmWillkommen2.btnWeiter.Enabled = False
+                    Wrapper.WSUS_Updates_ablehnen_Schritt_3()
+
+                Case "wsus_datenbank_infos"
+                    AusgelagerteFunktionen.Einstellungen_Schreiben_Allgemein("wsus_datenbank_infos")
+
+                ' The ISO is built from the source folder and kit chosen on tab 49.
+                Case "dvd_erstellen_windows"
+                    GWC.PfadQuelleWindowsDVD = frmWillkommen2.txtPfadDVD.Text
+                    Austausch_Modulübergreifend.WAIKVersion = frmWillkommen2.cmbWAIKDVD.Text
+                    Tool.RegSchreiben("Software\Solvaren\GWC.NET", "WAIK", frmWillkommen2.txtPfadWAIKDVD.Text)
+                    Wrapper.ISO_Erstellen()
+
+                Case "sequenz_laden"
+                    Wrapper.Installationssequenz_laden(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, frmWillkommen2.txtSequenzDatei.Text))
+
+                Case "nichts"
+                    Wrapper.WSUS_Update_Finden(frmWillkommen2.txtDateiWSUSVerzeichnis.Text)
+
+                ' The chosen favourites are stored as text numbers (FavoritenTextIndex) and as
+                ' positions in the task list (FavoritenTagIndex), which AufgabenBaumstrukturVerwalten reads.
+                Case "favoriten_schreiben"
+                    Dim TextIndex As New List(Of String)
+                    Dim TagIndex As New List(Of String)
+                    For Each Eintrag As Object In frmWillkommen2.lbAufgabenAusgewählt.Items
+                        Dim Aufgabe As String = Trim(Eintrag.ToString)
+                        For Position As Integer = 0 To frmWillkommen2.lbAufgabenVerfügbar.Items.Count - 1
+                            If Trim(frmWillkommen2.lbAufgabenVerfügbar.Items(Position).ToString) = Aufgabe Then TagIndex.Add(Position.ToString) : Exit For
+                        Next
+                        If Aufgabe.StartsWith("+ ") Then Aufgabe = Aufgabe.Substring(2)
+                        For Textnummer As Integer = 1 To 2000
+                            If SpracheGUI.GetText(SpracheDiesesSystem, Textnummer) = Aufgabe Then TextIndex.Add(Textnummer.ToString) : Exit For
+                        Next
+                    Next
+                    Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTextIndex", String.Join(";", TextIndex))
+                    Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTagIndex", String.Join(";", TagIndex))
+                    frmWillkommen2.TreeView1.Nodes(GWC.FavoritenEbeneKnoten).Nodes.Clear()
+                    frmWillkommen2.lbAufgabenAusgewählt.Items.Clear()
+                    AufgabenBaumstrukturVerwalten()
+
             End Select
 
     End Sub

@@ -191,5 +191,36 @@ Public Class Verwaltung
             Next
         End If
     End Sub
+    ''' <summary>
+    ''' Enters the file shown in frmVerwaltung into Updates.csv as one catalogue line
+    ''' (file;parameter;product;language;phase;description), so it counts as recorded from then on.
+    ''' </summary>
+    Public Sub Speichern()
+        With frmVerwaltung
+            Using sw As StreamWriter = File.AppendText(GWC.UpdatesCSV)
+                sw.WriteLine(Path.GetFileName(.txtUpdate.Text) & ";" & .txtParameter.Text & ";" & .txtOS.Text & ";" & .lblsprache.Text & ";" & .txtArt.Text & ";" & Replace(.rtbBeschreibung.Text, vbLf, " "))
+            End Using
+        End With
+    End Sub
+    ''' <summary>
+    ''' Takes the saved (selected) files out of both lists of frmVerwaltung, which stay aligned by
+    ''' index, and empties the input fields for the next file.
+    ''' </summary>
+    Public Sub Aufräumen()
+        With frmVerwaltung
+            For i = .lbUpdatesVerarbeiten.Items.Count - 1 To 0 Step -1
+                If .lbUpdatesVerarbeiten.GetSelected(i) Then
+                    .lbUpdatesVerarbeiten.Items.RemoveAt(i)
+                    If i < .lbVersteckt.Items.Count Then .lbVersteckt.Items.RemoveAt(i)
+                End If
+            Next
+            .txtUpdate.Text = ""
+            .txtParameter.Text = ""
+            .txtOS.Text = ""
+            .txtArt.Text = ""
+            .lblGröße.Text = ""
+            .lblAnzNeuerDateien.Text = .lbUpdatesVerarbeiten.Items.Count
+        End With
+    End Sub
 End Class
 End Namespace

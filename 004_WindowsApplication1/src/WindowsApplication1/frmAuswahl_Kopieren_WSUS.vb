@@ -226,7 +226,7 @@ Public Class frmAuswahl_Kopieren_WSUS
         End If
 
         ' Any earlier DownloadTXT is removed before this run's entries are recorded.
-        If File.Exists(DownloadTXT) = True Then File.Delete(DownloadTXT)
+        If File.Exists(GWC.DownloadTXT) = True Then File.Delete(GWC.DownloadTXT)
 
         ' Updateinformation vom Download in Textdatei speichern
 

@@ -53,7 +53,7 @@ Partial Public Class frmEinstellung
         End If
         If cmbInfos.Text = SpracheGUI.GetText(SpracheDiesesSystem, 422) Then
             Try
-                Process.Start(UpdatesCSV)
+                Process.Start(GWC.UpdatesCSV)
             Catch ex As Exception
                 MsgBox(ex.Message.ToString(), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             End Try
@@ -69,7 +69,7 @@ Partial Public Class frmEinstellung
         End If
         If cmbInfos.Text = SpracheGUI.GetText(SpracheDiesesSystem, 424) Then
             Try
-                Process.Start(ExcludeTXT)
+                Process.Start(GWC.ExcludeTXT)
             Catch ex As Exception
                 MsgBox(ex.Message.ToString(), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             End Try
@@ -165,6 +165,8 @@ Partial Public Class frmEinstellung
         End Try
     End Sub
 
+End Class
+
     ''' <summary>
     ''' Declarations for the shell notification icon API.
     ''' </summary>
@@ -222,7 +224,32 @@ Partial Public Class frmEinstellung
             <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, sizeconst:=64)> Public szInfoTitle As String
             Public dwInfoFlags As Integer
         End Structure
+
+        ''' <summary>
+        ''' Shows Text under Titel as a balloon of the tray icon for Timeout milliseconds. An empty
+        ''' text takes down the balloon shown before. Without an icon there is nothing to show.
+        ''' </summary>
+        Public Shared Sub NotifyBalloon(ByVal Icon As NotifyIcon, ByVal Titel As String, ByVal Text As String, ByVal Typ As BalloonMessageType, ByVal Timeout As Integer)
+            If Icon Is Nothing Then Exit Sub
+            If Text = "" Then
+                Icon.Visible = False
+                Icon.Visible = True
+                Exit Sub
+            End If
+            Icon.Visible = True
+            Icon.ShowBalloonTip(Timeout, Titel, Text, CType(Typ, ToolTipIcon))
+        End Sub
+
+        ''' <summary>
+        ''' Takes the tray icon (and its balloon) off the notification area.
+        ''' </summary>
+        Public Shared Sub DeleteIcon(ByVal Icon As NotifyIcon, ByVal Titel As String, ByVal Text As String, ByVal Typ As BalloonMessageType, ByVal Timeout As Integer)
+            If Icon Is Nothing Then Exit Sub
+            Icon.Visible = False
+        End Sub
     End Class
+
+Partial Public Class frmEinstellung
 
 
     ''' <summary>

@@ -149,7 +149,7 @@ Public Class frmKopieren
 
                 ' Field 0 is compared by file name only and field 5 is the description; the first
                 ' matching row wins.
-                Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(UpdatesCSV)
+                Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.UpdatesCSV)
                     MyReader.TextFieldType = FileIO.FieldType.Delimited
                     MyReader.SetDelimiters(";")
                     Dim currentRow As String()

@@ -361,7 +361,7 @@ Public Class frmVerwaltung
 
             ' Selected names are appended one per line. A name already in ExcludeTXT is written
             ' again.
-            Dim ausnahmeneu As New StreamWriter(ExcludeTXT, True)
+            Dim ausnahmeneu As New StreamWriter(GWC.ExcludeTXT, True)
             For y = 0 To lbUpdatesVerarbeiten.Items.Count - 1
                 If lbUpdatesVerarbeiten.GetSelected(y) Then
                     ausnahmeneu.WriteLine(lbUpdatesVerarbeiten.Items(y))
@@ -477,7 +477,7 @@ Public Class frmVerwaltung
 
                 If Me.chkKeinLöschen.Checked = True Then
                     ' The file name is appended once for each saved file, with no duplicate check.
-                    Dim ausnahmeneu As New StreamWriter(ExcludeKillTXT, True)
+                    Dim ausnahmeneu As New StreamWriter(GWC.ExcludeKillTXT, True)
 
                     ausnahmeneu.WriteLine(txtUpdate.Text.ToString)
 
@@ -767,11 +767,11 @@ Public Class frmVerwaltung
     ''' UpdatesCSV is opened in Notepad from %windir%.
     ''' </summary>
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        Process.Start(Environment.GetEnvironmentVariable("windir") + "\notepad.exe", UpdatesCSV)
+        Process.Start(Environment.GetEnvironmentVariable("windir") + "\notepad.exe", GWC.UpdatesCSV)
     End Sub
 
     Private Sub LinkLabel3_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
-        Process.Start(Environment.GetEnvironmentVariable("windir") + "\notepad.exe", ExcludeTXT)
+        Process.Start(Environment.GetEnvironmentVariable("windir") + "\notepad.exe", GWC.ExcludeTXT)
     End Sub
 
     Private Sub LinkLabel4_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked

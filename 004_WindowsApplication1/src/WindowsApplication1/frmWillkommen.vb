@@ -83,8 +83,8 @@ Public Class frmWillkommen
                         End Try
                         ' Existing backups with the same name are overwritten.
                         My.Computer.FileSystem.CopyFile(InfosTXT, System.IO.Path.Combine(Backupverzeichnis, "Infos_" & Rechnername & ".txt"), True)
-                        My.Computer.FileSystem.CopyFile(UpdatesCSV, System.IO.Path.Combine(Backupverzeichnis, "Updates_" & Rechnername & ".csv"), True)
-                        My.Computer.FileSystem.CopyFile(ExcludeTXT, System.IO.Path.Combine(Backupverzeichnis, "Exclude_" & Rechnername & ".txt"), True)
+                        My.Computer.FileSystem.CopyFile(GWC.UpdatesCSV, System.IO.Path.Combine(Backupverzeichnis, "Updates_" & Rechnername & ".csv"), True)
+                        My.Computer.FileSystem.CopyFile(GWC.ExcludeTXT, System.IO.Path.Combine(Backupverzeichnis, "Exclude_" & Rechnername & ".txt"), True)
                     Catch ex As Exception
                     End Try
                 End If
@@ -611,8 +611,8 @@ Public Class frmWillkommen
                                                         Rechnername = My.Computer.Name.ToUpper
                                                     End Try
                                                     My.Computer.FileSystem.CopyFile(InfosTXT, System.IO.Path.Combine(Backupverzeichnis, "Infos_" & Rechnername & ".txt"), True)
-                                                    My.Computer.FileSystem.CopyFile(UpdatesCSV, System.IO.Path.Combine(Backupverzeichnis, "Updates_" & Rechnername & ".csv"), True)
-                                                    My.Computer.FileSystem.CopyFile(ExcludeTXT, System.IO.Path.Combine(Backupverzeichnis, "Exclude_" & Rechnername & ".txt"), True)
+                                                    My.Computer.FileSystem.CopyFile(GWC.UpdatesCSV, System.IO.Path.Combine(Backupverzeichnis, "Updates_" & Rechnername & ".csv"), True)
+                                                    My.Computer.FileSystem.CopyFile(GWC.ExcludeTXT, System.IO.Path.Combine(Backupverzeichnis, "Exclude_" & Rechnername & ".txt"), True)
 
                                                 End If
                                             Catch ex As Exception

@@ -291,6 +291,67 @@ Partial Public Class frmWillkommen2
         If lbAuswahl.SelectedIndex > -1 Then lbAuswahl.Items.RemoveAt(lbAuswahl.SelectedIndex.ToString)
 
     End Sub
+
+    ''' <summary>
+    ''' Size of a found update in MB, from field 8 of its row in Infos.txt (field 5 holds the file);
+    ''' 0 when no row names it.
+    ''' </summary>
+    Private Function GrößeDownload(ByVal Eintrag As String) As Double
+        Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
+            MyReader.TextFieldType = FileIO.FieldType.Delimited
+            MyReader.SetDelimiters(";")
+            While Not MyReader.EndOfData
+                Try
+                    Dim currentRow As String() = MyReader.ReadFields()
+                    If Path.GetFileName(currentRow(5)) = Eintrag Then Return CDbl(currentRow(8))
+                Catch ex As Exception
+                End Try
+            End While
+        End Using
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Replaces the download list by every found update; lblVol holds the total size in MB.
+    ''' </summary>
+    Private Sub EinträgeÜbernehmen_Alle_Download()
+        lbKopieren.Items.Clear()
+        lblVol.Text = 0
+        For i = 0 To lbGefunden.Items.Count - 1
+            lbKopieren.Items.Add(lbGefunden.Items(i))
+            lblVol.Text += GrößeDownload(lbGefunden.Items(i).ToString)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Adds the selected found updates that the download list does not hold yet.
+    ''' </summary>
+    Private Sub EinträgeÜbernehmen_Einzeln_Download()
+        For i = 0 To lbGefunden.Items.Count - 1
+            If lbGefunden.GetSelected(i) And Not lbKopieren.Items.Contains(lbGefunden.Items(i)) Then
+                lbKopieren.Items.Add(lbGefunden.Items(i))
+                lblVol.Text += GrößeDownload(lbGefunden.Items(i).ToString)
+            End If
+        Next
+    End Sub
+
+    Private Sub EinträgeZurücknehmen_Alle_Download()
+        lblVol.Text = 0
+        lbKopieren.Items.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Takes the selected updates out of the download list and their size off lblVol.
+    ''' </summary>
+    Private Sub EinträgeZurücknehmen_Einzeln_Download()
+        For i = lbKopieren.Items.Count - 1 To 0 Step -1
+            If lbKopieren.GetSelected(i) Then
+                lblVol.Text -= GrößeDownload(lbKopieren.Items(i).ToString)
+                lbKopieren.Items.RemoveAt(i)
+            End If
+        Next
+        If lblVol.Text <= 0 Then lblVol.Text = 0
+    End Sub
     Private Sub cmbOptionen_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbOptionen.SelectedIndexChanged
 
         ' Day and time are enabled only when the chosen option's text equals localized entry 457.
@@ -374,7 +435,7 @@ Partial Public Class frmWillkommen2
     End Sub
     Private Sub Button16_Click(sender As System.Object, e As System.EventArgs)
 
-        EinträgeAusschließen_Download()
+        EinträgeAusschließen_kopieren_WSUS()
 
     End Sub
     ''' <summary>

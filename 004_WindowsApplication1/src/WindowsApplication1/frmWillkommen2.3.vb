@@ -231,7 +231,7 @@ Partial Public Class frmWillkommen2
     ''' </summary>
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         Try
-            Dim bfile As New Microsoft.Win32.OpenFileDialog
+            Dim bfile As New OpenFileDialog
             bfile.Title = SpracheGUI.GetText(SpracheDiesesSystem, 459)
             If txtImage.Text = "" Then bfile.InitialDirectory = Tool.RegLesen("Software\Solvaren\GWC.NET", "Ziel")
             If txtImage.Text <> "" Then bfile.InitialDirectory = (System.IO.Path.GetDirectoryName(txtImage.Text.ToString))
@@ -287,7 +287,7 @@ Partial Public Class frmWillkommen2
     ''' </summary>
     Private Sub Button20_Click(sender As Object, e As EventArgs) Handles Button20.Click
         Try
-            Dim bfile As New Microsoft.Win32.OpenFileDialog
+            Dim bfile As New OpenFileDialog
             bfile.Title = SpracheGUI.GetText(SpracheDiesesSystem, 1418)
             ' A failure to set the start folder is reported, but the dialog still opens in its
             ' default folder.

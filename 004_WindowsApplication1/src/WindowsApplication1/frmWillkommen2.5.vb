@@ -385,6 +385,15 @@ Partial Public Class frmWillkommen2
         lbAuswahlBereinigung.Items.Clear()
     End Sub
 
+    Private Sub EinträgeÜbernehmen_Alle_Bereinigung()
+
+        'Alle unterstützten Einträge übernehmen
+        lbAuswahlBereinigung.Items.Clear()
+        For x = 0 To lbUnterstütztBereinigung.Items.Count - 1
+            lbAuswahlBereinigung.Items.Add(lbUnterstütztBereinigung.Items.Item(x).ToString)
+        Next
+    End Sub
+
     Private Sub Button42_Click(sender As System.Object, e As System.EventArgs) Handles Button42.Click
 
         EinträgeÜbernehmen_Einzeln_Bereinigung()
@@ -399,6 +408,42 @@ Partial Public Class frmWillkommen2
     Private Sub Button44_Click(sender As System.Object, e As System.EventArgs) Handles Button44.Click
 
         EinträgeZurücknehmen_Einzeln_Bereinigung()
+    End Sub
+
+#End Region
+
+#Region "Favoriten"
+
+    ''' <summary>
+    ''' lbAufgabenVerfügbar lists the tree: groups (and Setup) start with "+ ", tasks with three
+    ''' spaces. Only tasks become favourites, without the indent and each once.
+    ''' </summary>
+    Private Sub FavoritAufnehmen(ByVal Eintrag As String)
+        If Eintrag.StartsWith("+ ") Then Exit Sub
+        If Not lbAufgabenAusgewählt.Items.Contains(Eintrag.Trim) Then lbAufgabenAusgewählt.Items.Add(Eintrag.Trim)
+    End Sub
+
+    Private Sub EinträgeÜbernehmen_Alle_Favoriten()
+        lbAufgabenAusgewählt.Items.Clear()
+        For x = 0 To lbAufgabenVerfügbar.Items.Count - 1
+            FavoritAufnehmen(lbAufgabenVerfügbar.Items.Item(x).ToString)
+        Next
+    End Sub
+
+    Private Sub EinträgeÜbernehmen_Einzeln_Favoriten()
+        For x = 0 To lbAufgabenVerfügbar.Items.Count - 1
+            If lbAufgabenVerfügbar.GetSelected(x) Then FavoritAufnehmen(lbAufgabenVerfügbar.Items.Item(x).ToString)
+        Next
+    End Sub
+
+    Private Sub EinträgeZurücknehmen_Alle_Favoriten()
+        lbAufgabenAusgewählt.Items.Clear()
+    End Sub
+
+    Private Sub EinträgeZurücknehmen_Einzeln_Favoriten()
+        For x = lbAufgabenAusgewählt.Items.Count - 1 To 0 Step -1
+            If lbAufgabenAusgewählt.GetSelected(x) Then lbAufgabenAusgewählt.Items.RemoveAt(x)
+        Next
     End Sub
 
 #End Region

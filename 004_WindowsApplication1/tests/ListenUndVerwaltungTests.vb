@@ -1,0 +1,108 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Windows.Forms
+Imports WindowsApplication1
+Imports Xunit
+
+Public Class ListenUndVerwaltungTests
+
+    ' A row of Infos.txt: field 4 the description, 5 the file, 8 the size in MB.
+    Private Shared Function Infozeile(Datei As String, Größe As String) As String
+        Return String.Join(";", {"", "", "", "", "Beschreibung", Datei, "", "", Größe})
+    End Function
+
+    <Fact>
+    Public Sub DownloadListe_TastenÜbernehmenUndNehmenZurückMitGröße()
+        Dim Ordner = Laufordner()
+        GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
+        File.WriteAllLines(GWC.InfosTXT, {Infozeile("/U/kb1.msu", "3"), Infozeile("/U/kb2.msu", "5")})
+        Dim Form As New frmWillkommen2
+        Dim Gefunden = Element(Of ListBox)(Form, "lbGefunden"), Kopieren = Element(Of ListBox)(Form, "lbKopieren")
+        Dim Volumen = Element(Of Label)(Form, "lblVol")
+        Gefunden.Items.AddRange({"kb1.msu", "kb2.msu"})
+        GWC.Aktion = "download_wua"
+
+        Aufrufen(Form, "TabControl1_KeyDown", Form, New KeyEventArgs(Keys.F5))
+        Assert.Equal({"kb1.msu", "kb2.msu"}, Einträge(Kopieren))
+        Assert.Equal("8", Volumen.Text)
+
+        Kopieren.SetSelected(0, True)
+        Aufrufen(Form, "frmInstallationAuswahl_KeyDown", Form, New KeyEventArgs(Keys.F8))
+        Assert.Equal({"kb2.msu"}, Einträge(Kopieren))
+        Assert.Equal("5", Volumen.Text)
+
+        Gefunden.SetSelected(1, True)
+        Aufrufen(Form, "frmInstallationAuswahl_KeyDown", Form, New KeyEventArgs(Keys.F6))
+        Assert.Equal({"kb2.msu"}, Einträge(Kopieren))
+        Gefunden.SetSelected(0, True)
+        Aufrufen(Form, "frmInstallationAuswahl_KeyDown", Form, New KeyEventArgs(Keys.F6))
+        Assert.Contains("kb1.msu", Einträge(Kopieren))
+        Assert.Equal("8", Volumen.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Favoriten_NurAufgabenOhneEinzugUndJedeEinmal()
+        Laufordner()
+        Dim Form As New frmWillkommen2
+        Dim Verfügbar = Element(Of ListBox)(Form, "lbAufgabenVerfügbar"), Ausgewählt = Element(Of ListBox)(Form, "lbAufgabenAusgewählt")
+        Verfügbar.Items.AddRange({"+ Updates", "   Herunterladen", "   Kopieren", "+ Setup"})
+        GWC.Aktion = "favoriten_schreiben"
+
+        Aufrufen(Form, "TabControl1_KeyDown", Form, New KeyEventArgs(Keys.F5))
+        Assert.Equal({"Herunterladen", "Kopieren"}, Einträge(Ausgewählt))
+
+        Ausgewählt.SetSelected(0, True)
+        Aufrufen(Form, "TabControl1_KeyDown", Form, New KeyEventArgs(Keys.F8))
+        Assert.Equal({"Kopieren"}, Einträge(Ausgewählt))
+
+        Verfügbar.SetSelected(2, True)
+        Aufrufen(Form, "TabControl1_KeyDown", Form, New KeyEventArgs(Keys.F6))
+        Assert.Equal({"Kopieren"}, Einträge(Ausgewählt))
+    End Sub
+
+    <Fact>
+    Public Sub Verwaltung_SpeichernTrägtDieDateiInUpdatesCsvEinUndNimmtSieAusDerListe()
+        Dim Ordner = Laufordner()
+        GWC.UpdatesCSV = Path.Combine(Ordner, "Updates.csv")
+        GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
+        File.WriteAllLines(GWC.InfosTXT, {Infozeile("/U/a.msu", "1")})
+        ' The dialog reads this same list under %temp%, written the way it names it.
+        File.WriteAllLines(Environment.GetEnvironmentVariable("temp") + "\Infos.txt", {Infozeile("/U/a.msu", "1")})
+        Dim Form = Standardform("frmVerwaltung")
+        Dim Liste = Element(Of ListBox)(Form, "lbUpdatesVerarbeiten"), Versteckt = Element(Of ListBox)(Form, "lbVersteckt")
+        Liste.Items.AddRange({"a.msu", "b.msu"})
+        Versteckt.Items.AddRange({"a.msu", "b.msu"})
+        Liste.SetSelected(0, True)
+        Element(Of TextBox)(Form, "txtParameter").Text = "/quiet"
+        Element(Of TextBox)(Form, "txtOS").Text = "w7"
+        Element(Of TextBox)(Form, "txtArt").Text = "update"
+        Element(Of Label)(Form, "lblsprache").Text = "DEU"
+
+        Aufrufen(Form, "Button2_Click", Form, EventArgs.Empty)
+
+        Assert.Equal({"a.msu;/quiet;w7;DEU;update;Beschreibung"}, File.ReadAllLines(GWC.UpdatesCSV))
+        Assert.Equal({"b.msu"}, Einträge(Liste))
+        Assert.Equal({"b.msu"}, Einträge(Versteckt))
+    End Sub
+
+    <Fact>
+    Public Sub Einstellungen_SprachlistenAusKulturenUndRegistryUndGewählteOberflächensprache()
+        Laufordner()
+        Dim Werkzeug As New Tools
+        Werkzeug.RegSchreiben("Software\Solvaren\GWC.NET", "Sprachen", "DEU")
+        Dim Funktionen As New AusgelagerteFunktionen
+        Funktionen.frmEinstellung_KulturenLaden()
+        Funktionen.frmEinstellung_GewählteSprachenLaden()
+        Dim Form = Standardform("frmEinstellung")
+        Assert.Equal(CultureInfo.GetCultures(CultureTypes.AllCultures).Length, Element(Of ListBox)(Form, "lbSprachen").Items.Count)
+        Assert.Contains(New CultureInfo("de-DE").DisplayName, Einträge(Element(Of ListBox)(Form, "lbSprachenAusgewählt")))
+        Assert.DoesNotContain(New CultureInfo("en-US").DisplayName, Einträge(Element(Of ListBox)(Form, "lbSprachenAusgewählt")))
+
+        ' frmEinstellung takes the chosen language back from Sonstiges right after storing it.
+        ModulSetzen("SpracheDiesesSystem", "ENU")
+        Call New Sprache_GUI().SpracheGUIAuswahlRegistrySchreiben()
+        Assert.Equal("ENU", CType(Modul("Austausch_Modulübergreifend"), BGW_Austausch).Sonstiges)
+        Assert.StartsWith("ENU;", Werkzeug.RegLesen("Software\Solvaren\GWC.NET", "GUI"))
+    End Sub
+
+End Class

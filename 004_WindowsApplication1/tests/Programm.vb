@@ -1,0 +1,61 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' The tests share the program's global state (Module1, the default forms, the registry of the run).
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Reaches the program's Friend state the way its own code does (Module1's globals, the default
+''' form instances of My.Forms, controls and handlers by name) and points the run's folders.
+''' </summary>
+Public Module Programm
+    Public ReadOnly App As Assembly = GetType(WindowsApplication1.GWC_Instanz).Assembly
+    Private Const Alle As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+
+    ''' <summary>
+    ''' A fresh folder of the run that "temp" names; the registry of the run lies beside it.
+    ''' </summary>
+    Public Function Laufordner() As String
+        Dim Basis = Path.Combine(Path.GetTempPath(), "AppTests")
+        Dim Ordner = Path.Combine(Basis, Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Ordner)
+        Environment.SetEnvironmentVariable("temp", Ordner)
+        If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then
+            Directory.CreateDirectory(Path.Combine(Basis, "registry"))
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Basis, "registry"))
+        End If
+        Return Ordner
+    End Function
+
+    Public Function Modul(Name As String) As Object
+        Return App.GetType("WindowsApplication1.Module1").GetField(Name, Alle).GetValue(Nothing)
+    End Function
+
+    Public Sub ModulSetzen(Name As String, Wert As Object)
+        App.GetType("WindowsApplication1.Module1").GetField(Name, Alle).SetValue(Nothing, Wert)
+    End Sub
+
+    Public Function GWC() As WindowsApplication1.GWC_Instanz
+        Return CType(Modul("GWC"), WindowsApplication1.GWC_Instanz)
+    End Function
+
+    ''' <summary>The default instance (My.Forms.Name) that the program's code means by the bare form name.</summary>
+    Public Function Standardform(Name As String) As Form
+        Dim Forms = App.GetType("My.MyProject").GetProperty("Forms", Alle).GetValue(Nothing)
+        Return CType(Forms.GetType().GetProperty(Name, Alle).GetValue(Forms), Form)
+    End Function
+
+    Public Function Element(Of T)(Form As Object, Name As String) As T
+        Return CType(Form.GetType().GetProperty(Name, Alle).GetValue(Form), T)
+    End Function
+
+    Public Sub Aufrufen(Ziel As Object, Methode As String, ParamArray Argumente() As Object)
+        Ziel.GetType().GetMethod(Methode, Alle).Invoke(Ziel, Argumente)
+    End Sub
+
+    Public Function Einträge(Liste As ListBox) As String()
+        Return Liste.Items.Cast(Of Object).Select(Function(x) x.ToString).ToArray
+    End Function
+End Module
