@@ -66,7 +66,7 @@ Public Class frmWillkommen
                     End Using
                 End If
             Catch ex As Exception
-
+                If SpracheDiesesSystem = Nothing Then SpracheDiesesSystem = "ENU"
             End Try
         Catch ex As Exception
             SpracheDiesesSystem = "ENU"

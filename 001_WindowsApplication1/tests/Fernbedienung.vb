@@ -31,12 +31,12 @@ Module Fernbedienung
         For Each d In {"inst/GWC/GWC.exe", "upd/Updates/a.cab", "desktop/GWC.lnk", "temp/Infos.txt"}
             File.WriteAllText(Path.Combine(Ordner, d), "")
         Next
-        Using k = Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET")
+        Using k = Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET\")
             k.SetValue("GUI", Sprache)
             k.SetValue("Installationspfad", Ordner & "/inst/GWC/")
             k.SetValue("Ziel", Ordner & "/upd/Updates/")
         End Using
-        Using k = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders")
+        Using k = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders\")
             k.SetValue("Common Programs", Ordner & "/start")
             k.SetValue("Common Desktop", Ordner & "/desktop")
         End Using

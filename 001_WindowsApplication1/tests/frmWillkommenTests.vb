@@ -13,7 +13,6 @@ Public Class frmWillkommenTests
     Shared Sub New()
         ' Mono reads MONO_REGISTRY_PATH when HKEY_LOCAL_MACHINE is first touched.
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Lauf, "reg"))
-        Environment.SetEnvironmentVariable("temp", Path.Combine(Lauf, "temp"))
     End Sub
 
     <Fact>
@@ -31,7 +30,7 @@ Public Class frmWillkommenTests
 
     <Fact>
     Public Sub Start_OhneInstallationMeldetDasUndLässtNurEnde()
-        Registry.LocalMachine.DeleteSubKeyTree("Software\Solvaren\GWC.NET", False)
+        Registry.LocalMachine.DeleteSubKeyTree("Software\Solvaren\GWC.NET\", False)
         ' A fresh start: no language chosen yet, and none found without the key or LangUpdate.txt.
         GetType(frmWillkommen).Assembly.GetType("WindowsApplication1.Module1").GetField("SpracheDiesesSystem").SetValue(Nothing, Nothing)
         Using Ok As New Antwort(DialogResult.OK), f As New frmWillkommen
@@ -45,7 +44,8 @@ Public Class frmWillkommenTests
     <Theory, InlineData(True), InlineData(False)>
     Public Sub Weiter_EntferntDieInstallationUndBereitetDieBereinigungVor(UpdatesLöschen As Boolean)
         Dim Ordner As String = Path.Combine(Lauf, UpdatesLöschen.ToString)
-        Dim Temp As String = Environment.GetEnvironmentVariable("temp")
+        Dim Temp As String = Ordner & "/temp"
+        Environment.SetEnvironmentVariable("temp", Temp)
         Installieren(Ordner, "DEU;1031")
         Using Nein As New Antwort(DialogResult.No), f As New frmWillkommen
             f.Show()
@@ -62,12 +62,12 @@ Public Class frmWillkommenTests
         End Using
         Assert.False(Directory.Exists(Ordner & "/inst/GWC"))
         Assert.Equal(Not UpdatesLöschen, Directory.Exists(Ordner & "/upd/Updates"))
-        Assert.Null(Registry.LocalMachine.OpenSubKey("Software\Solvaren\GWC.NET"))
+        Assert.Null(Registry.LocalMachine.OpenSubKey("Software\Solvaren\GWC.NET\"))
         Assert.False(File.Exists(Temp & "/Infos.txt"))
         Assert.False(Directory.Exists(Ordner & "/start/Get WSUS Content .NET"))
         Assert.False(File.Exists(Ordner & "/desktop/GWC.lnk"))
         Assert.Equal("del %windir%\GWC_Deinstaller.exe", File.ReadAllText(Temp & "/GWC_Cleanup.bat").Trim)
-        Assert.Equal(Temp & "\GWC_Cleanup.bat", Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\RunOnce").GetValue("GWC"))
+        Assert.Equal(Temp & "\GWC_Cleanup.bat", Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\RunOnce\").GetValue("GWC"))
     End Sub
 
     <Fact>

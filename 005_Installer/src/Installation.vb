@@ -157,6 +157,6 @@ Public Class Installation
         If IsPassiveInstallation = False Then
             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 117), MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
         End If
-        ProgramInitializationBase.AppContext.ExitThread()
+        Application.Exit()
     End Sub
 End Class

@@ -130,7 +130,7 @@ Namespace System.Management
 
         Default Public ReadOnly Property Item(propertyName As String) As PropertyData
             Get
-                Dim Wert As Object = Objekt(propertyName)
+                Dim Wert As Object = Objekt(propertyName) ' throws "Not found" for an unknown property, like WMI
                 Return New PropertyData(Objekt, propertyName)
             End Get
         End Property
@@ -184,7 +184,7 @@ Namespace System.Management
 
         Public Function InvokeMethod(methodName As String, inParameters As ManagementBaseObject, options As InvokeMethodOptions) As ManagementBaseObject
             Dim Werte = inParameters.Werte
-            Dim Liste As Object() = {Nothing, Nothing, Nothing, Nothing}
+            Dim Liste As Object()
             If String.Equals(Klasse & "." & methodName, "Win32_Share.Create", StringComparison.OrdinalIgnoreCase) Then
                 Liste = {Wert(Werte, "Path"), Wert(Werte, "Name"), Wert(Werte, "Type"), Wert(Werte, "Description")}
             Else
