@@ -4,23 +4,28 @@ Imports Microsoft.Win32
 
 ''' <summary>
 ''' Works the uninstaller as a user would: an installation in the registry and folders of the run, message
-''' boxes answered, buttons clicked. Sub Main runs frmWillkommen in a process of its own for the jobs that end
-''' the program with End ("ende", "neustart"); the test starts it with the job and the folder of the run.
+''' boxes answered, buttons clicked. Sub Main starts Deinstaller.exe in a process of its own for the jobs that
+''' end the program with End ("ende", "neustart"); the test starts it with the job and the folder of the run.
 ''' </summary>
 Module Fernbedienung
 
     Sub Main(Argumente As String())
         Installieren(Argumente(1), "DEU;1031")
-        Dim Form As New WindowsApplication1.frmWillkommen
-        AddHandler Form.Shown, Sub()
-                                   If Argumente(0) = "neustart" Then
-                                       Dim Ja As New Antwort(DialogResult.Yes)
-                                       Klicken(Form, "Button1")
-                                   Else
-                                       Klicken(Form, "Button2")
-                                   End If
-                               End Sub
-        Application.Run(Form)
+        Dim Takt As New Timer With {.Interval = 200}
+        AddHandler Takt.Tick, Sub()
+                                  Dim Form = Application.OpenForms.OfType(Of WindowsApplication1.frmWillkommen).FirstOrDefault
+                                  If Form Is Nothing OrElse Not Form.Visible Then Return
+                                  Takt.Stop()
+                                  If Argumente(0) = "neustart" Then
+                                      Dim Ja As New Antwort(DialogResult.Yes)
+                                      Klicken(Form, "Button1")
+                                  Else
+                                      Klicken(Form, "Button2")
+                                  End If
+                              End Sub
+        Takt.Start()
+        ' The uninstaller's own start (the entry point of Deinstaller.exe).
+        GetType(WindowsApplication1.frmWillkommen).Assembly.EntryPoint.Invoke(Nothing, Nothing)
     End Sub
 
     ''' <summary>An installation as the setup leaves it (Installationspfad and Ziel end with a separator).</summary>

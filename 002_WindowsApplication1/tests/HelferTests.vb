@@ -12,6 +12,12 @@ Public Class HelferTests
     End Sub
 
     <Fact>
+    Public Sub Start_ÖffnetUpdateAnzeigen()
+        ' Update.exe starts with the window Update_anzeigen (the form's own Main).
+        Assert.Equal(GetType(Update_anzeigen), GetType(Update_anzeigen).Assembly.EntryPoint.DeclaringType)
+    End Sub
+
+    <Fact>
     Public Sub SpracheGUI_FülltDieTabelleUndKürztSieAufZwölf()
         ' Module1 is Friend: its globals are reached as the program's own code sets and reads them.
         Dim Modul As Type = GetType(Sprache_GUI).Assembly.GetType("WindowsApplication1.Module1")

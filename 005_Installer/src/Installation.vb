@@ -157,6 +157,8 @@ Public Class Installation
         If IsPassiveInstallation = False Then
             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 117), MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
         End If
+        ' The overview (main window) may never have been shown: without it the message loop ends.
+        ProgramInitializationBase.AppContext.MainForm = Nothing
         Application.Exit()
     End Sub
 End Class

@@ -85,6 +85,14 @@ Partial Public Class frmWillkommen2
     End Sub
 
     Private Sub Button37_Click(sender As System.Object, e As System.EventArgs) Handles Button37.Click
+        ZielverzeichnisAuswählen(txtZiel)
+    End Sub
+
+    ''' <summary>
+    ''' Picks the storage location into txtZiel (this form's and frmEinstellung's) and stores it as
+    ''' registry Ziel.
+    ''' </summary>
+    Friend Shared Sub ZielverzeichnisAuswählen(txtZiel As TextBox)
 
         'Zielverzeichnis
         Dim FolderBrowserDialog1 As New FolderBrowserDialog
@@ -190,12 +198,15 @@ Partial Public Class frmWillkommen2
     End Sub
 
     Private Sub LinkLabel10_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-        Process.Start(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/ShowWindowsUpdate")
+        WindowsUpdateAnzeigen()
     End Sub
 
-    Private Sub LinkLabel11_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-        Dim BGW_Funktionen As New BGW_Funktionen
-        BGW_Funktionen.UpdatedienstNeustart()
+    ''' <summary>
+    ''' Text 199 "download updates for Office, Visual Studio and more": LinkLabel10 here and
+    ''' LinkLabel7 of frmEinstellung.
+    ''' </summary>
+    Friend Shared Sub WindowsUpdateAnzeigen()
+        Process.Start(Environment.GetEnvironmentVariable("windir").ToString & "\system32\wuauclt.exe", "/ShowWindowsUpdate")
     End Sub
 
     Private Sub optPortable_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optPortable.CheckedChanged
