@@ -50,7 +50,7 @@ Public Class ToolsTests
         Tool.VariablenEinlesen()
         Assert.Equal("", GWC.UpdateverzeichnisMitBackShlash)
         Assert.True(GWC.WillkommensbildschirmAnzeigen)
-        Assert.Equal(Globalization.CultureInfo.CurrentUICulture.ThreeLetterWindowsLanguageName, Modul("SpracheDiesesSystem"))
+        Assert.Equal(If(Globalization.CultureInfo.CurrentUICulture.ThreeLetterWindowsLanguageName = "DEU", "DEU", "ENU"), Modul("SpracheDiesesSystem"))
 
         Dim Werte = {"Ziel", "C:\Updates", "GUI", "ENU;1033", "Verfahren", "WSUS", "Netzwerkinstallation", "1",
                      "OfflineScan", "2", "WelcomeScreen", "0", "KeineCD", "0", "Installationspfad", "C:\GWC\"}

@@ -573,9 +573,9 @@ Public Class Tools
                 End If
 
                 Austausch_Modulübergreifend.ExklusiveDatei = "eine_datei"
-                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET", "ExklNeustart", "")
-                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET", "Phase", CByte(Phase) + SuchZähler)
-                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET", "PhaseInst", CByte(Phase) + SuchZähler)
+                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET\", "ExklNeustart", "")
+                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET\", "Phase", CByte(Phase) + SuchZähler)
+                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET\", "PhaseInst", CByte(Phase) + SuchZähler)
 
             End If
 

@@ -131,7 +131,11 @@ Public Class InstallerTests
                                          Return
                                      End If
                                  Next
-                                 If Ticks > 150 Then Uhr.Stop() : Application.Exit()
+                                 If Ticks > 150 Then
+                                     Uhr.Stop()
+                                     Installer.ProgramInitializationBase.AppContext.MainForm = Nothing
+                                     Application.Exit()
+                                 End If
                              End Sub
         Uhr.Start()
         Try
@@ -168,6 +172,7 @@ Public Class InstallerTests
         Assert.Equal("2", RegWert(Ordner, Schlüssel, "Phase"))
         Assert.Equal("C:\GWC\GWC_Neustart.cmd", RegWert(Ordner, RunSchlüssel, "GWC"))
     End Sub
+
     <Fact>
     Public Sub Installation_führt_jede_Datei_in_Phasenfolge_aus_mit_Neustarts()
         Dim Ordner As String = Lauf()
@@ -194,7 +199,7 @@ Public Class InstallerTests
         File.WriteAllText(Path.Combine(Ordner, "inst", "Remote.txt"), "PC1;admin;geheim")
         File.WriteAllLines(Path.Combine(Ordner, "temp", "Phase_1.txt"), {"KB100.msu;/quiet /norestart;DEU;win1164"})
         File.WriteAllLines(Path.Combine(Ordner, "temp", "Phase_3.txt"), {"KB300.msu;/quiet;DEU;win1164"})
-        RegSetzen(Ordner, "Phase", "3")
+        RegSetzen(Ordner, "Phase", "3", "ExklInst", "dotnetfx;ndp451")
 
         Assert.True(Starten(Ordner))
         Assert.Equal("4", RegWert(Ordner, Schlüssel, "Phase"))

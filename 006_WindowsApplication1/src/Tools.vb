@@ -40,7 +40,8 @@ Public Class Tools
     End Function
 
     Public Function RegLesen(ByVal Schlüssel As String, ByVal Zeichenfolge As String) As String
-        Dim SubKey = Schlüssel
+        ' Without a closing backslash: Mono's registry takes "Key\" for another key than "Key" and misses values just written.
+        Dim SubKey = Schlüssel.TrimEnd("\"c)
         ' OpenSubKey returns Nothing for a missing key, so the next line then throws
         ' NullReferenceException. A missing value returns Nothing.
         Dim Key = My.Computer.Registry.LocalMachine.OpenSubKey(SubKey)

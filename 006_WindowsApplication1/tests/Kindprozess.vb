@@ -8,11 +8,12 @@ Module Kindprozess
         Dim Formulare = WindowsApplication1.My.MyProject.Forms
         Dim Uhr As New Timer With {.Interval = 100}
         AddHandler Uhr.Tick, Sub() MeldungenSchließen(Nothing)
+        AddHandler Uhr.Tick, Sub() Console.WriteLine("DBG " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
         Select Case args(0)
             Case "start"
                 AddHandler Uhr.Tick, Sub()
                                          Dim Haupt = ProgramInitializationBase.AppContext?.MainForm
-                                         If Haupt IsNot Nothing AndAlso Haupt.Visible Then
+                                         If Haupt IsNot Nothing AndAlso Haupt.Visible AndAlso Not TypeOf Haupt Is frmBegrüßung Then
                                              Console.WriteLine(Haupt.Name & ";" & (Haupt Is Formulare.frmWillkommen) & ";" & Haupt.Text)
                                              End
                                          End If
@@ -22,6 +23,7 @@ Module Kindprozess
             Case "abschluss"
                 Neustart = (args(3) = "neustart")
                 SpracheOSFürUpdatesEinlesen = "DEU"
+                SpracheDiesesSystem = "DEU"
                 Dim Schritt8 = Formulare.frmSchritt8
                 Schritt8.lblZiel.Text = args(1) & "\"
                 Schritt8.lblProgrammOrdner.Text = args(2)

@@ -294,8 +294,7 @@ Partial Class BGW_Funktionen
             frmWillkommen2.LinkLabel4.Enabled = False
 
         Else
-            ' These strings must match the literals tested in DownloadWAIKundWADK exactly. Any
-            ' other text opens no download page.
+            ' The same strings as cmbWAIKDVD on tab 49, whose literals DownloadWAIKundWADK tests.
             frmWillkommen2.cmbSystem.Items.Add("Windows 11 / Server 2022")
             frmWillkommen2.cmbSystem.Items.Add("Windows 10 / Server 2016")
             frmWillkommen2.cmbSystem.Items.Add("Windows 8.1 / Server 2012 R2")
@@ -357,19 +356,19 @@ Partial Class BGW_Funktionen
     End Sub
 
     ''' <summary>
-    ''' Opens the download pages for the kit matching cmbSystem. With GWC.SpracheDiesesOS "DEU" the
-    ''' German pages open, otherwise the English ones. Windows 7 opens two pages. Any other
-    ''' selection opens nothing.
+    ''' Opens the download pages for the kit matching cmbWAIKDVD (tab 49, LinkLabel1). With
+    ''' GWC.SpracheDiesesOS "DEU" the German pages open, otherwise the English ones. Windows 7
+    ''' opens two pages. Any other selection opens nothing.
     ''' </summary>
     Public Sub DownloadWAIKundWADK()
 
-        If (frmWillkommen2.cmbSystem.Text = "Windows 11 / Server 2022") Then
+        If (frmWillkommen2.cmbWAIKDVD.Text = "Windows 11 / Server 2022") Then
             Process.Start("https://developer.microsoft.com/en-us/windows/hardware/windows-assessment-deployment-kit")
         End If
-        If (frmWillkommen2.cmbSystem.Text = "Windows 10 / Server 2016") Then
+        If (frmWillkommen2.cmbWAIKDVD.Text = "Windows 10 / Server 2016") Then
             Process.Start("https://developer.microsoft.com/en-us/windows/hardware/windows-assessment-deployment-kit")
         End If
-        If (frmWillkommen2.cmbSystem.Text = "Windows 8.1 / Server 2012 R2") Then
+        If (frmWillkommen2.cmbWAIKDVD.Text = "Windows 8.1 / Server 2012 R2") Then
             If GWC.SpracheDiesesOS = "DEU" Then
                 Process.Start("http://www.microsoft.com/de-de/download/details.aspx?id=39982")
             End If
@@ -377,7 +376,7 @@ Partial Class BGW_Funktionen
                 Process.Start("http://www.microsoft.com/en-us/download/details.aspx?id=39982")
             End If
         End If
-        If (frmWillkommen2.cmbSystem.Text = "Windows 8 / Server 2012") Then
+        If (frmWillkommen2.cmbWAIKDVD.Text = "Windows 8 / Server 2012") Then
             If GWC.SpracheDiesesOS = "DEU" Then
                 Process.Start("http://www.microsoft.com/de-de/download/details.aspx?id=30652")
             End If
@@ -385,7 +384,7 @@ Partial Class BGW_Funktionen
                 Process.Start("http://www.microsoft.com/en-us/download/details.aspx?id=30652")
             End If
         End If
-        If (frmWillkommen2.cmbSystem.Text = "Windows 7 / Server 2008 R2") Then
+        If (frmWillkommen2.cmbWAIKDVD.Text = "Windows 7 / Server 2008 R2") Then
             If GWC.SpracheDiesesOS = "DEU" Then
                 Process.Start("http://www.microsoft.com/de-de/download/details.aspx?id=5753")
                 Process.Start("http://www.microsoft.com/downloads/de-de/details.aspx?FamilyID=0AEE2B4B-494B-4ADC-B174-33BC62F02C5D")
@@ -395,7 +394,7 @@ Partial Class BGW_Funktionen
                 Process.Start("http://www.microsoft.com/en-us/download/details.aspx?id=5188")
             End If
         End If
-        If (frmWillkommen2.cmbSystem.Text = "Windows Vista / Server 2008") Then
+        If (frmWillkommen2.cmbWAIKDVD.Text = "Windows Vista / Server 2008") Then
             If GWC.SpracheDiesesOS = "DEU" Then
                 Process.Start("http://www.microsoft.com/de-de/download/details.aspx?id=9085")
             End If

@@ -268,13 +268,15 @@ Public Class Tools
         GWC.InfosTXTwsussc2n = Path.Combine(TempVerzeichnis, "Infos_wsusscn2.txt")
         GWC.InfosTXTBackup = Path.Combine(TempVerzeichnis, "Infos_Backup.txt")
 
-        ' "ENU;1033": language of the interface; without a value the language of the user's
-        ' culture (LANG under Mono).
+        ' "ENU;1033": language of the interface; without a value the user's culture decides (LANG
+        ' under Mono): German gives DEU, any other ENU, the two languages of Lang.Translation.
         Dim GUI() As String = Split(RegWert(Schlüssel, "GUI"), ";")
         If GUI(0) <> "" Then
             SpracheDiesesSystem = GUI(0)
+        ElseIf CultureInfo.CurrentUICulture.ThreeLetterWindowsLanguageName = "DEU" Then
+            SpracheDiesesSystem = "DEU"
         Else
-            SpracheDiesesSystem = CultureInfo.CurrentUICulture.ThreeLetterWindowsLanguageName
+            SpracheDiesesSystem = "ENU"
         End If
         GWC.SpracheDiesesSystem = SpracheDiesesSystem
         GWC.SpracheDiesesOS = CultureInfo.InstalledUICulture.ThreeLetterWindowsLanguageName

@@ -26,7 +26,7 @@ Partial Public Class frmWillkommen2
         txtFremde.Enabled = True
 
     End Sub
-    Private Sub PictureBox1_Click(sender As System.Object, e As System.EventArgs) Handles PictureBox1.Click
+    Private Sub PictureBox1_Click(sender As System.Object, e As System.EventArgs) Handles PictureBox1.Click, lblTitel.Click
 
         ' In debug mode only, shows the current action and then the previous one.
         If GWC.Debug = True Then
@@ -34,6 +34,23 @@ Partial Public Class frmWillkommen2
             MsgBox(GWC.AktionVorher)
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' The picture beside the navigation buttons opens the program's page, as on frmWillkommen
+    ''' (DEU or ENU only).
+    ''' </summary>
+    Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
+        Try
+            If SpracheDiesesSystem = "DEU" Then
+                Process.Start("https://www.facebook.com/GWC.NET")
+            End If
+            If SpracheDiesesSystem = "ENU" Then
+                Process.Start("https://www.facebook.com/GWC.NET.Int")
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+        End Try
     End Sub
     'Produktverzeichnis---------------------------------------------------------------------------------------------------------------------------------
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
@@ -115,7 +132,7 @@ Partial Public Class frmWillkommen2
         txtUpdates.Enabled = False
 
     End Sub
-    Private Sub LinkLabel2_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
 
         Try
             ' Opens the text of the USB combo as a path. Any failure is shown as message 437.
@@ -124,6 +141,37 @@ Partial Public Class frmWillkommen2
             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 437), MsgBoxStyle.SystemModal Or MsgBoxStyle.Information, "Information")
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Stick page, group "Additional data": lblVolumeLabel names the box beside it, txtProductKey
+    ''' (text "Product key:"), whose value the stick gets as sources\PID.txt.
+    ''' </summary>
+    Private Sub GroupBox15_Enter(sender As Object, e As EventArgs) Handles GroupBox15.Enter
+        lblVolumeLabel.Text = SpracheGuiArray(802)
+    End Sub
+
+    ''' <summary>
+    ''' Stick page: preparing the device partitions it and needs the drive letter of the data
+    ''' partition. USBStickErstellen checks that box by USBStickPartitionieren before it reads the
+    ''' options, so both flags follow the choice at once.
+    ''' </summary>
+    Private Sub optPartitionierung_CheckedChanged(sender As Object, e As EventArgs) Handles optPartitionierung.CheckedChanged, optNurKopieren.CheckedChanged
+        Austausch_Modulübergreifend.USBStickPartitionieren = optPartitionierung.Checked
+        Austausch_Modulübergreifend.USBStickNurDatenKopieren = optNurKopieren.Checked
+        lblLaufwerkDatenpartition.Enabled = optPartitionierung.Checked
+        txtLaufwerkDatenpartition.Enabled = optPartitionierung.Checked
+    End Sub
+
+    ''' <summary>
+    ''' The size of the chosen device in MB, computed from the drive as in frmEinstellung; a drive
+    ''' that is not ready leaves the box as it is.
+    ''' </summary>
+    Private Sub cmbUSB_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbUSB.SelectedIndexChanged
+        Try
+            txtGrößeMB.Text = CInt(New DriveInfo(cmbUSB.Text).TotalSize / 1024 / 1024)
+        Catch ex As Exception
+        End Try
     End Sub
     Private Sub Button13_Click(sender As System.Object, e As System.EventArgs)
 
@@ -352,6 +400,72 @@ Partial Public Class frmWillkommen2
         Next
         If lblVol.Text <= 0 Then lblVol.Text = 0
     End Sub
+
+    Private Sub lbGefunden_KeyDown(sender As Object, e As KeyEventArgs) Handles lbGefunden.KeyDown, lbKopieren.KeyDown
+        Listentaste(e, AddressOf EinträgeÜbernehmen_Alle_Download, AddressOf EinträgeÜbernehmen_Einzeln_Download, AddressOf EinträgeZurücknehmen_Alle_Download, AddressOf EinträgeZurücknehmen_Einzeln_Download)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the Infos.txt row of the selected found update, as frmAuswahl_DL_WUA does: link,
+    ''' description, publication date and size.
+    ''' </summary>
+    Private Sub lbGefunden_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lbGefunden.SelectedIndexChanged
+        If lbGefunden.SelectedIndex < 0 Then Exit Sub
+        Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
+            MyReader.TextFieldType = FileIO.FieldType.Delimited
+            MyReader.SetDelimiters(";")
+            While Not MyReader.EndOfData
+                Dim currentRow As String() = MyReader.ReadFields()
+                If lbGefunden.Items(lbGefunden.SelectedIndex).ToString = Path.GetFileName(currentRow(5)) Then
+                    lnkInformation.Text = currentRow(2)
+                    rtbBeschreibungDownload.Text = currentRow(4)
+                    lblVeröffentlicht.Text = currentRow(7)
+                    lblGröße.Text = currentRow(8)
+                    Exit Sub
+                End If
+            End While
+        End Using
+    End Sub
+
+    ' Download page (tab 1): the four list buttons in the order of frmAuswahl_DL_WUA's
+    ' Button1-4 (all, selected, remove all, remove selected).
+    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
+        EinträgeÜbernehmen_Alle_Download()
+    End Sub
+
+    Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
+        EinträgeÜbernehmen_Einzeln_Download()
+    End Sub
+
+    Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
+        EinträgeZurücknehmen_Alle_Download()
+    End Sub
+
+    Private Sub Button6_Click(sender As System.Object, e As System.EventArgs) Handles Button6.Click
+        EinträgeZurücknehmen_Einzeln_Download()
+    End Sub
+
+    ''' <summary>
+    ''' The information link of the selected update (Infos.txt field 2); an empty or bad link does
+    ''' nothing, as in frmAuswahl_DL_WUA.
+    ''' </summary>
+    Private Sub lnkInformation_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkInformation.LinkClicked
+        Try
+            Process.Start(lnkInformation.Text)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' lblZiel shows the update folder the downloads go to; the link opens it.
+    ''' </summary>
+    Private Sub lblZiel_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblZiel.LinkClicked
+        Try
+            Process.Start(lblZiel.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+        End Try
+    End Sub
     Private Sub cmbOptionen_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbOptionen.SelectedIndexChanged
 
         ' Day and time are enabled only when the chosen option's text equals localized entry 457.
@@ -424,6 +538,23 @@ Partial Public Class frmWillkommen2
     End Sub
 
     ''' <summary>
+    ''' Network computer: the label names the administrator account of the computer entered, as
+    ''' the local branch above names Computer\Administrator.
+    ''' </summary>
+    Private Sub txtWUAComputer_Leave(sender As Object, e As EventArgs) Handles txtWUAComputer.Leave
+        If txtWUAComputer.Text <> "" Then lblAdminkonto.Text = SpracheGuiArray(622) & " " & txtWUAComputer.Text & "\Administrator"
+    End Sub
+
+    ''' <summary>
+    ''' Deferring is written only with "Use Microsoft Update" (DeferUpgrade in
+    ''' WindowsUpdateEinstellungen), so checking it selects that option; taking back the settings
+    ''' clears it again (optEinstellungenEntfernen_CheckedChanged_1).
+    ''' </summary>
+    Private Sub chkUpdatesVerschieben_CheckedChanged(sender As Object, e As EventArgs) Handles chkUpdatesVerschieben.CheckedChanged
+        If chkUpdatesVerschieben.Checked Then optWUNutzen.Checked = True
+    End Sub
+
+    ''' <summary>
     ''' Removing the settings clears both extra options, so neither is applied together with the
     ''' removal.
     ''' </summary>
@@ -473,6 +604,16 @@ Partial Public Class frmWillkommen2
         txtVolumeBezeichnung.Enabled = False
         optVerzeichnis.Checked = False
 
+    End Sub
+
+    ' The task start and Back check these two options in code, which raises no Click; the inputs
+    ' then follow the option as on a click.
+    Private Sub optProduktDVDkopieren_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optProduktDVDkopieren.CheckedChanged
+        If optProduktDVDkopieren.Checked Then optDVD_Click(sender, e)
+    End Sub
+
+    Private Sub optProduktDVDbereitsKopiert_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optProduktDVDbereitsKopiert.CheckedChanged
+        If optProduktDVDbereitsKopiert.Checked Then optProduktDVDbereitsKopiert_Click(sender, e)
     End Sub
     ''' <summary>
     ''' Each image action stores its key in GWC.Aktion and disables the inputs of the other actions.

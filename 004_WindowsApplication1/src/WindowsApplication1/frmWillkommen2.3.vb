@@ -225,6 +225,46 @@ Partial Public Class frmWillkommen2
     End Sub
 
     ''' <summary>
+    ''' Windows DVD page (tab 49): the WADK folder, stored as registry WAIK like Button17's.
+    ''' Cancelling keeps the path shown.
+    ''' </summary>
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Try
+            Dim bfolder As New FolderBrowserDialog
+            bfolder.Description = SpracheGUI.GetText(SpracheDiesesSystem, 454)
+            bfolder.ShowDialog()
+            If bfolder.SelectedPath.ToString <> "" Then
+                txtPfadWAIKDVD.Text = bfolder.SelectedPath.ToString
+                Tool.RegSchreiben("Software\Solvaren\GWC.NET", "WAIK", bfolder.SelectedPath.ToString)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Windows DVD page: the source folder of the DVD (Next reads txtPfadDVD).
+    ''' </summary>
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Dim bfolder As New FolderBrowserDialog
+        bfolder.Description = SpracheGUI.GetText(SpracheDiesesSystem, 1382)
+        bfolder.ShowDialog()
+        If bfolder.SelectedPath.ToString <> "" Then txtPfadDVD.Text = bfolder.SelectedPath.ToString
+    End Sub
+
+    ''' <summary>
+    ''' Windows DVD page, "Where can we get the WADK?": the download pages for cmbWAIKDVD.
+    ''' </summary>
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        Try
+            Dim BGW_Funktionen As New BGW_Funktionen
+            BGW_Funktionen.DownloadWAIKundWADK()
+        Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Without an image, the dialog opens in the folder stored under "Ziel"; otherwise it opens in
     ''' the folder of the current image. FileName is empty after cancel, so cancelling clears the
     ''' box.
@@ -505,6 +545,44 @@ Partial Public Class frmWillkommen2
             End Try
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Copy page (tab 13), "Refresh": lists the ready removable drives as targets of
+    ''' cmbAuswahlUSBStick; the stored USB-Stick drive stays chosen while it is present.
+    ''' </summary>
+    Private Sub lnkAuffrischenUSBStick_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkAuffrischenUSBStick.LinkClicked
+        Dim Gespeichert As String = Tool.RegLesen("Software\Solvaren\GWC.NET", "USB-Stick")
+        cmbAuswahlUSBStick.Items.Clear()
+        cmbAuswahlUSBStick.Text = ""
+        For Each Laufwerk As System.IO.DriveInfo In System.IO.DriveInfo.GetDrives
+            If Laufwerk.DriveType = IO.DriveType.Removable AndAlso Laufwerk.IsReady Then cmbAuswahlUSBStick.Items.Add(Laufwerk.Name)
+        Next
+        If cmbAuswahlUSBStick.Items.Contains(Gespeichert) Then
+            cmbAuswahlUSBStick.Text = Gespeichert
+        ElseIf cmbAuswahlUSBStick.Items.Count > 0 Then
+            cmbAuswahlUSBStick.Text = cmbAuswahlUSBStick.Items(0).ToString
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Function keys in a pair of lists, as in frmAuswahl_DL_WUA.lbGefunden_KeyDown: F5 takes all
+    ''' entries, F6 the selected ones, F7 removes all and F8 the selected ones. Nothing stands for a
+    ''' step that the pair has no helper for.
+    ''' </summary>
+    Private Sub Listentaste(ByVal e As KeyEventArgs, ByVal F5 As Action, ByVal F6 As Action, ByVal F7 As Action, ByVal F8 As Action)
+        Dim Schritt As Action = Nothing
+        Select Case e.KeyCode
+            Case Keys.F5 : Schritt = F5
+            Case Keys.F6 : Schritt = F6
+            Case Keys.F7 : Schritt = F7
+            Case Keys.F8 : Schritt = F8
+        End Select
+        If Schritt IsNot Nothing Then Schritt()
+    End Sub
+
+    Private Sub lbGefundenNeu_KeyDown(sender As Object, e As KeyEventArgs) Handles lbGefundenNeu.KeyDown, lbKopierenNeu.KeyDown
+        Listentaste(e, AddressOf EinträgeÜbernehmen_Alle_Kopieren, AddressOf EinträgeÜbernehmen_Einzeln_Kopieren, AddressOf EinträgeZurücknehmen_Alle_Kopieren, AddressOf EinträgeZurücknehmen_Einzeln_Kopieren)
     End Sub
 
     ''' <summary>

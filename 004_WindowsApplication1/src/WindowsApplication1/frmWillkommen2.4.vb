@@ -77,6 +77,10 @@ Partial Public Class frmWillkommen2
         EinträgeZurücknehmen_Einzeln_Sequenz()
     End Sub
 
+    Private Sub lbVorhandenSequenz_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lbVorhandenSequenz.KeyDown, lbAuswahlSequenz.KeyDown
+        Listentaste(e, Nothing, AddressOf EinträgeÜbernehmen_Einzeln_Sequenz, AddressOf EinträgeZurücknehmen_Alle_Sequenz, AddressOf EinträgeZurücknehmen_Einzeln_Sequenz)
+    End Sub
+
 #End Region
 
 #Region "IE-Reihenfolge"

@@ -197,8 +197,19 @@ Partial Public Class frmWillkommen2
         BGW_Funktionen.DatenbestandÜbernehmen()
     End Sub
 
-    Private Sub LinkLabel10_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel10_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel10.LinkClicked
         WindowsUpdateAnzeigen()
+    End Sub
+
+    ''' <summary>
+    ''' WUA settings page, "Update identified products": Einstellungen_Lesen_Allgemein reads the
+    ''' products from Infos.txt only while Produkte is empty, so emptying it shows those of the
+    ''' latest scan.
+    ''' </summary>
+    Private Sub lnkProdukteAktualisieren_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkProdukteAktualisieren.LinkClicked
+        Produkte.Clear()
+        Dim AWFunk As New AusgelagerteFunktionen
+        AWFunk.Einstellungen_Lesen_Allgemein("einstellungen_wua")
     End Sub
 
     ''' <summary>
@@ -348,6 +359,86 @@ Partial Public Class frmWillkommen2
         chkNeustartSpäter.Checked = True
     End Sub
 
+    ''' <summary>
+    ''' Setup: a folder for a path box; cancelling keeps the path shown.
+    ''' </summary>
+    Private Sub VerzeichnisAuswählen(ByVal Feld As TextBox, ByVal Textnummer As Integer)
+        Dim fbd As New FolderBrowserDialog
+        fbd.Description = SpracheGUI.GetText(SpracheDiesesSystem, Textnummer)
+        fbd.ShowDialog()
+        If fbd.SelectedPath.ToString <> "" Then Feld.Text = fbd.SelectedPath.ToString
+    End Sub
+
+    Private Sub Button40_Click(sender As System.Object, e As System.EventArgs) Handles Button40.Click
+        VerzeichnisAuswählen(txtUpdate, 1160)
+    End Sub
+
+    Private Sub Button41_Click(sender As System.Object, e As System.EventArgs) Handles Button41.Click
+        VerzeichnisAuswählen(txtProgrammverzeichnis, 1159)
+    End Sub
+
+    ''' <summary>
+    ''' Setup step 2, "Browse": the folder holding the components for older systems, which
+    ''' setup_schritt_2 checks file by file.
+    ''' </summary>
+    Private Sub Button50_Click(sender As System.Object, e As System.EventArgs) Handles Button50.Click
+        VerzeichnisAuswählen(txtPfadKomponenten, 1067)
+    End Sub
+
+    ' Languages page (tab 30): Button39 "Add" from lbSprachen, Button38 "Remove" from
+    ' lbSprachenAusgewählt, the same rules as frmEinstellung's language buttons.
+    Private Sub Button39_Click(sender As System.Object, e As System.EventArgs) Handles Button39.Click
+        frmEinstellung.SprachenHinzufügen(lbSprachen, lbSprachenAusgewählt)
+    End Sub
+
+    Private Sub Button38_Click(sender As System.Object, e As System.EventArgs) Handles Button38.Click
+        frmEinstellung.SprachenEntfernen(lbSprachenAusgewählt)
+    End Sub
+
+    ''' <summary>
+    ''' Setup step 0 (tab 51): the chosen language applies at once, matched by display name as in
+    ''' frmEinstellung.cmbSpracheGUI_SelectedIndexChanged; setup_schritt_1 stores it as registry GUI.
+    ''' </summary>
+    Private Sub cmbSpracheSetup2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbSpracheSetup2.SelectedIndexChanged
+        For Each Sprache As CultureInfo In CultureInfo.GetCultures(CultureTypes.AllCultures)
+            If Sprache.DisplayName = cmbSpracheSetup2.Text Then GWC.SpracheDiesesSystem = Sprache.ThreeLetterWindowsLanguageName
+        Next
+        SpracheDiesesSystem = GWC.SpracheDiesesSystem
+        Dim Classe_SpracheGUI As New Sprache_GUI
+        Classe_SpracheGUI.SpracheGUIinArrayEinlesen()
+        btnZurück.Text = SpracheGuiArray(650)
+        btnWeiter.Text = SpracheGuiArray(651)
+        btnEnde.Text = SpracheGuiArray(652)
+    End Sub
+
+    ''' <summary>
+    ''' Setup step 2 (tab 33): existing components (path and Button50) only for the old systems;
+    ''' setup_schritt_2 checks the path only while chkKomponentenVorhanden is checked.
+    ''' </summary>
+    Private Sub chkZusätzlicheKomponenten_CheckedChanged(sender As Object, e As EventArgs) Handles chkZusätzlicheKomponenten.CheckedChanged
+        chkKomponentenVorhanden.Enabled = chkZusätzlicheKomponenten.Checked
+        If Not chkZusätzlicheKomponenten.Checked Then chkKomponentenVorhanden.Checked = False
+    End Sub
+
+    Private Sub chkKomponentenVorhanden_CheckedChanged(sender As Object, e As EventArgs) Handles chkKomponentenVorhanden.CheckedChanged
+        txtPfadKomponenten.Enabled = chkKomponentenVorhanden.Checked
+        Button50.Enabled = chkKomponentenVorhanden.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Setup step 2, "Proxy server": the two setting options only with a proxy; address, port,
+    ''' user and password only for the different settings, the only case setup_schritt_2 reads them.
+    ''' </summary>
+    Private Sub chkProxy_CheckedChanged(sender As Object, e As EventArgs) Handles chkProxy.CheckedChanged, optProxyStandardeinstellungen.CheckedChanged, optProxyBenutzerdefinierteEinstellungen.CheckedChanged
+        optProxyStandardeinstellungen.Enabled = chkProxy.Checked
+        optProxyBenutzerdefinierteEinstellungen.Enabled = chkProxy.Checked
+        Dim EigeneEinstellungen As Boolean = chkProxy.Checked And optProxyBenutzerdefinierteEinstellungen.Checked
+        txtProxy.Enabled = EigeneEinstellungen
+        txtProxyPort.Enabled = EigeneEinstellungen
+        txtProxyBenutzername.Enabled = EigeneEinstellungen
+        txtProxyPasswort.Enabled = EigeneEinstellungen
+    End Sub
+
 #Region "Update-Bereinigung"
 
     ''' <summary>
@@ -421,6 +512,10 @@ Partial Public Class frmWillkommen2
         EinträgeZurücknehmen_Einzeln_Bereinigung()
     End Sub
 
+    Private Sub lbUnterstütztBereinigung_KeyDown(sender As Object, e As KeyEventArgs) Handles lbUnterstütztBereinigung.KeyDown, lbAuswahlBereinigung.KeyDown
+        Listentaste(e, AddressOf EinträgeÜbernehmen_Alle_Bereinigung, AddressOf EinträgeÜbernehmen_Einzeln_Bereinigung, AddressOf EinträgeZurücknehmen_Alle_Bereinigung, AddressOf EinträgeZurücknehmen_Einzeln_Bereinigung)
+    End Sub
+
 #End Region
 
 #Region "Favoriten"
@@ -455,6 +550,24 @@ Partial Public Class frmWillkommen2
         For x = lbAufgabenAusgewählt.Items.Count - 1 To 0 Step -1
             If lbAufgabenAusgewählt.GetSelected(x) Then lbAufgabenAusgewählt.Items.RemoveAt(x)
         Next
+    End Sub
+
+    ' Favourites page (tab 48): all, selected, remove all, remove selected (F5-F8). Button8_Click
+    ' is the name of the Back handler, hence Button8_Click_1.
+    Private Sub Button8_Click_1(sender As System.Object, e As System.EventArgs) Handles Button8.Click
+        EinträgeÜbernehmen_Alle_Favoriten()
+    End Sub
+
+    Private Sub Button53_Click(sender As System.Object, e As System.EventArgs) Handles Button53.Click
+        EinträgeÜbernehmen_Einzeln_Favoriten()
+    End Sub
+
+    Private Sub Button54_Click(sender As System.Object, e As System.EventArgs) Handles Button54.Click
+        EinträgeZurücknehmen_Alle_Favoriten()
+    End Sub
+
+    Private Sub Button55_Click(sender As System.Object, e As System.EventArgs) Handles Button55.Click
+        EinträgeZurücknehmen_Einzeln_Favoriten()
     End Sub
 
 #End Region
@@ -518,6 +631,35 @@ Partial Public Class frmWillkommen2
     Private Sub txtSuchGefunden_RegionChanged(sender As System.Object, e As System.EventArgs) Handles txtSuchGefunden.RegionChanged
 
         txtSuchGefunden.Text = ""
+    End Sub
+
+    ''' <summary>
+    ''' The search boxes of the copy lists (tab 13) and of the WSUS lists (tab 26) work as
+    ''' txtSuchGefunden: a click empties the box, Enter selects every entry of its list that holds
+    ''' the text (case ignored, the selection only grows), leaving it shows "Enter search word"
+    ''' again.
+    ''' </summary>
+    Private Function Suchliste(ByVal Suchfeld As Object) As ListBox
+        If Suchfeld Is txtSuchGefundenNeu Then Return lbGefundenNeu
+        If Suchfeld Is txtSuchKopierenNeu Then Return lbKopierenNeu
+        If Suchfeld Is txtSuchGefundenWSUS Then Return lbGefundenWSUS
+        Return lbKopierenWSUS
+    End Function
+
+    Private Sub txtSuchListe_Click(sender As Object, e As EventArgs) Handles txtSuchGefundenNeu.Click, txtSuchKopierenNeu.Click, txtSuchGefundenWSUS.Click, txtSuchKopierenWSUS.Click
+        CType(sender, TextBox).Text = ""
+    End Sub
+
+    Private Sub txtSuchListe_KeyDown(sender As Object, e As KeyEventArgs) Handles txtSuchGefundenNeu.KeyDown, txtSuchKopierenNeu.KeyDown, txtSuchGefundenWSUS.KeyDown, txtSuchKopierenWSUS.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        Dim Liste As ListBox = Suchliste(sender)
+        For x = 0 To Liste.Items.Count - 1
+            If InStr(Liste.Items.Item(x).ToString, CType(sender, TextBox).Text, CompareMethod.Text) > 0 Then Liste.SetSelected(x, True)
+        Next
+    End Sub
+
+    Private Sub txtSuchListe_LostFocus(sender As Object, e As EventArgs) Handles txtSuchGefundenNeu.LostFocus, txtSuchKopierenNeu.LostFocus, txtSuchGefundenWSUS.LostFocus, txtSuchKopierenWSUS.LostFocus
+        CType(sender, TextBox).Text = SpracheGuiArray(245)
     End Sub
 
     Private Sub lbUpdatesGefundenTitel_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
@@ -597,17 +739,41 @@ Partial Public Class frmWillkommen2
         End If
     End Sub
 
-    Private Sub Button48_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button48_Click(sender As System.Object, e As System.EventArgs) Handles Button48.Click
         EinträgeÜbernehmen_Einzeln_Ausschluss()
     End Sub
 
-    Private Sub Button47_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button47_Click(sender As System.Object, e As System.EventArgs) Handles Button47.Click
         'Einträge löschen
         EinträgeZurücknehmen_Alle_Ausschlus()
     End Sub
 
-    Private Sub Button46_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button46_Click(sender As System.Object, e As System.EventArgs) Handles Button46.Click
         EinträgeZurücknehmen_Einzeln_Ausschluss()
+    End Sub
+
+    Private Sub lbUpdatesGefundenTitel_KeyDown(sender As Object, e As KeyEventArgs) Handles lbUpdatesGefundenTitel.KeyDown, lbAusschluss.KeyDown
+        Listentaste(e, Nothing, AddressOf EinträgeÜbernehmen_Einzeln_Ausschluss, AddressOf EinträgeZurücknehmen_Alle_Ausschlus, AddressOf EinträgeZurücknehmen_Einzeln_Ausschluss)
+    End Sub
+
+    ''' <summary>
+    ''' lbAusschluss holds KB numbers (field 1 of GWC.InfosTXT). The first row of the selected KB
+    ''' gives the description, as lbUpdatesGefundenTitel does by title; an excluded KB that the
+    ''' last scan did not find leaves the description as it is.
+    ''' </summary>
+    Private Sub lbAusschluss_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lbAusschluss.SelectedIndexChanged
+        If lbAusschluss.SelectedIndex < 0 Then Exit Sub
+        Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
+            MyReader.TextFieldType = FileIO.FieldType.Delimited
+            MyReader.SetDelimiters(";")
+            While Not MyReader.EndOfData
+                Dim fields() As String = MyReader.ReadFields()
+                If lbAusschluss.SelectedItem.ToString = fields(1) Then
+                    rtbBeschreibungAusschluss.Text = fields(4)
+                    Exit While
+                End If
+            End While
+        End Using
     End Sub
 
 #End Region

@@ -147,6 +147,33 @@ Partial Public Class frmWillkommen2
 #End Region
 
 #Region "optButton_CheckChanged"
+	' Temporary WSUS connection (tab 27): the option picks the step that Next runs.
+	Private Sub optTempWSUSHerstellen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optTempWSUSHerstellen.Click
+		GWC.Aktion = "temp_wsus_hinzufügen"
+	End Sub
+
+	Private Sub optTempWSUSEntfernen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optTempWSUSEntfernen.Click
+		GWC.Aktion = "temp_wsus_entfernen"
+	End Sub
+
+	''' <summary>
+	''' Report page (tab 19), as frmBerichtÜbersicht: the name box (and here the password for
+	''' remote WMI) only for a network computer; "this computer" empties them.
+	''' </summary>
+	Private Sub optDieserPC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optDieserPC.CheckedChanged
+		If Not optDieserPC.Checked Then Exit Sub
+		txtName.Text = ""
+		txtName.Enabled = False
+		txtPasswortBericht.Text = ""
+		txtPasswortBericht.Enabled = False
+	End Sub
+
+	Private Sub optNetzPC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optNetzPC.CheckedChanged
+		If Not optNetzPC.Checked Then Exit Sub
+		txtName.Enabled = True
+		txtPasswortBericht.Enabled = True
+	End Sub
+
 	Private Sub optLokal_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLokal.CheckedChanged
 		' Each source option sets GWC.Aktion and empties both lists and the volume, so results
 		' from another source are not mixed in.
@@ -243,6 +270,10 @@ Partial Public Class frmWillkommen2
 
 	Private Sub Button30_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button30.Click
 		EinträgeZurücknehmen_Einzeln_Datei_Sequenz()
+	End Sub
+
+	Private Sub lbSelektion_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lbSelektion.KeyDown, lbReihenfolge.KeyDown
+		Listentaste(e, Nothing, AddressOf EinträgeÜbernehmen_Einzeln_Datei_Sequenz, AddressOf EinträgeZurücknehmen_Alle_Datei_Sequenz, AddressOf EinträgeZurücknehmen_Einzeln_Datei_Sequenz)
 	End Sub
 
 	Private Sub txtSuchSelektion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSuchSelektion.Click
@@ -378,6 +409,17 @@ Partial Public Class frmWillkommen2
 		' Unchecks both Windows Update options, so the three options act as one exclusive group.
 		optWUNichtNutzen.Checked = False
 		optWUNutzen.Checked = False
+	End Sub
+
+	''' <summary>
+	''' Scan mode (WUA settings, tab 28): the title names the chosen mode as it does for registry
+	''' value OfflineScan ("1" text 1389, "2" text 1414, online none); Next stores the value.
+	''' </summary>
+	Private Sub Scanmodus_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optOnline.CheckedChanged, optOffline.CheckedChanged, optHybrid.CheckedChanged
+		If Not CType(sender, RadioButton).Checked Then Exit Sub
+		lblTitel.Text = "Get WSUS Content .NET " & My.Application.Info.Version.ToString
+		If optOffline.Checked Then lblTitel.Text &= " " & SpracheGUI.GetText(SpracheDiesesSystem, 1389)
+		If optHybrid.Checked Then lblTitel.Text &= " " & SpracheGUI.GetText(SpracheDiesesSystem, 1414)
 	End Sub
 
 	Private Sub frmWillkommen2_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
@@ -539,6 +581,10 @@ Partial Public Class frmWillkommen2
 		EinträgeZurücknehmen_Einzeln_kopieren_WSUS()
 	End Sub
 
+	Private Sub lbGefundenWSUS_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lbGefundenWSUS.KeyDown, lbKopierenWSUS.KeyDown
+		Listentaste(e, AddressOf EinträgeÜbernehmen_Alle_kopieren_WSUS, AddressOf EinträgeÜbernehmen_Einzeln_kopieren_WSUS, AddressOf EinträgeZurücknehmen_Alle_kopieren_WSUS, AddressOf EinträgeZurücknehmen_Einzeln_kopieren_WSUS)
+	End Sub
+
 	Private Sub lbUpdatesZumAusblenden_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbUpdatesZumEinUndAusblenden.SelectedIndexChanged
 		If CDbl(lbUpdatesZumEinUndAusblenden.SelectedIndex.ToString) > -1 Then
 			Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
@@ -557,6 +603,96 @@ Partial Public Class frmWillkommen2
 				End While
 			End Using
 		End If
+	End Sub
+
+	''' <summary>
+	''' Update for a file (tab 40): a file of the WSUS content store; Next ("nichts") looks it up.
+	''' </summary>
+	Private Sub Button49_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button49.Click
+		Try
+			Dim bfile As New OpenFileDialog
+			bfile.Title = SpracheGuiArray(758)
+			Try
+				Dim regWSUS As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Update Services\Server\Setup\")
+				bfile.InitialDirectory = regWSUS.GetValue("ContentDir") & "\WsusContent"
+			Catch ex As Exception
+			End Try
+			bfile.Filter = "(*.*)|*.*"
+			If bfile.ShowDialog() = DialogResult.OK Then txtDateiWSUSVerzeichnis.Text = bfile.FileName
+		Catch ex As Exception
+			MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+		End Try
+	End Sub
+
+	''' <summary>
+	''' The entries of a decline list, all or only the marked ones; an empty entry is no pattern
+	''' (it would be found in every title).
+	''' </summary>
+	Private Function AblehnungsEinträge(ByVal Liste As ListBox, ByVal NurMarkierte As Boolean) As String()
+		Dim Einträge As New List(Of String)
+		For i As Integer = 0 To Liste.Items.Count - 1
+			If (Not NurMarkierte OrElse Liste.GetSelected(i)) AndAlso Liste.Items(i).ToString <> "" Then Einträge.Add(Liste.Items(i).ToString)
+		Next
+		Return Einträge.ToArray
+	End Function
+
+	' Decline page (tab 53): which saved patterns (Module1.Ablehnung), product families
+	' (ProdukteFürAblehnung) and excepted products (ProdukteFürAblehnungAusnahme) step 2 uses.
+	Private Sub Button58_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button58.Click
+		Ablehnung = AblehnungsEinträge(lbGespeicherteSuchkriterien, False)
+		Status_Ablehnung = True
+	End Sub
+
+	Private Sub Button57_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button57.Click
+		Ablehnung = AblehnungsEinträge(lbGespeicherteSuchkriterien, True)
+		Status_Ablehnung = True
+	End Sub
+
+	Private Sub Button56_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button56.Click
+		ProdukteFürAblehnung = AblehnungsEinträge(lbProdukteAblehnung, False)
+		Status_Ablehnung_Produkt = True
+	End Sub
+
+	Private Sub Button59_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button59.Click
+		ProdukteFürAblehnung = AblehnungsEinträge(lbProdukteAblehnung, True)
+		Status_Ablehnung_Produkt = True
+	End Sub
+
+	Private Sub Button60_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button60.Click
+		ProdukteFürAblehnungAusnahme = AblehnungsEinträge(lbProduktAusnahme, True)
+	End Sub
+
+	''' <summary>
+	''' Results page (tab 52), "Remove": the marked update is not declined (step 3 declines
+	''' GefundeneElementeAblehnung).
+	''' </summary>
+	Private Sub Button63_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button63.Click
+		For i As Integer = lbAblehnungGefunden.Items.Count - 1 To 0 Step -1
+			If lbAblehnungGefunden.GetSelected(i) Then
+				GefundeneElementeAblehnung.Remove(lbAblehnungGefunden.Items(i).ToString)
+				lbAblehnungGefunden.Items.RemoveAt(i)
+			End If
+		Next
+	End Sub
+
+	''' <summary>
+	''' WSUS update list (tab 25), "Export": the list of the updates per computer group as
+	''' Updateinformationen.csv with a header line, opened at once.
+	''' </summary>
+	Private Sub Button61_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button61.Click
+		Dim Abfrage As New WSUSDatenbankAbfrage
+		Abfrage.UpdateInformationenAnzeigen()
+	End Sub
+
+	''' <summary>
+	''' "Raw data": the file the list was read from (%TEMP%\Updateinformationen.csv).
+	''' </summary>
+	Private Sub Button62_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button62.Click
+		Try
+			Process.Start(Path.Combine(Environment.GetEnvironmentVariable("temp").ToString, "Updateinformationen.csv"))
+		Catch ex As Exception
+			MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+		End Try
 	End Sub
 
 #End Region

@@ -1,0 +1,120 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WindowsApplication1
+Imports Xunit
+
+''' <summary>
+''' The main window's page buttons: the list moves of the download and exclusion pages, the
+''' decline criteria of the WSUS pages and the refresh of the identified products.
+''' </summary>
+Public Class HauptfensterKnöpfeTests
+
+    ' A row of Infos.txt: 1 the KB, 3 the title, 5 the file, 8 the size in MB, 12/13 the categories.
+    Private Shared Function Infozeile(KB As String, Titel As String, Datei As String, Größe As String, Optional Kategorie As String = "Updates", Optional Vorher As String = "") As String
+        Return String.Join(";", {"", KB, "", Titel, "", Datei, "", "", Größe, "", "", "", Vorher, Kategorie})
+    End Function
+
+    ''' <summary>Clicks a button as the user does, on its page (a hidden page's button takes no click).</summary>
+    Private Shared Sub Klick(Form As Form, Knopf As String)
+        Dim Taste = Element(Of Button)(Form, Knopf)
+        Dim Seite As Control = Taste
+        Do Until TypeOf Seite Is TabPage
+            Seite = Seite.Parent
+        Loop
+        Element(Of TabControl)(Form, "TabControl1").SelectedTab = CType(Seite, TabPage)
+        Application.DoEvents()
+        Taste.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Listenknöpfe_DownloadMitSummeUndAusschlussNachKB()
+        Dim Ordner = Laufordner()
+        GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
+        File.WriteAllLines(GWC.InfosTXT, {Infozeile("4", "Update B", "/U/kb4.msu", "3"), Infozeile("2", "Update A", "/U/kb2.msu", "5")})
+        Dim Form As New frmWillkommen2
+        Form.Show()
+        Dim Gefunden = Element(Of ListBox)(Form, "lbGefunden"), Kopieren = Element(Of ListBox)(Form, "lbKopieren")
+        Gefunden.Items.AddRange({"kb4.msu", "kb2.msu"})
+
+        Klick(Form, "Button3")
+        Assert.Equal({"kb4.msu", "kb2.msu"}, Einträge(Kopieren))
+        Assert.Equal("8", Element(Of Label)(Form, "lblVol").Text)
+        Kopieren.SetSelected(1, True)
+        Klick(Form, "Button6")
+        Assert.Equal({"kb4.msu"}, Einträge(Kopieren))
+        Assert.Equal("3", Element(Of Label)(Form, "lblVol").Text)
+        Klick(Form, "Button5")
+        Assert.Empty(Einträge(Kopieren))
+        Gefunden.SetSelected(1, True)
+        Klick(Form, "Button4")
+        Assert.Equal({"kb2.msu"}, Einträge(Kopieren))
+
+        ' The exclusion list takes the KB of the marked title, sorted and each once.
+        Dim Titel = Element(Of ListBox)(Form, "lbUpdatesGefundenTitel"), Ausschluss = Element(Of ListBox)(Form, "lbAusschluss")
+        Titel.Items.AddRange({"Update B", "Update A"})
+        Titel.SetSelected(0, True)
+        Klick(Form, "Button48")
+        Titel.SetSelected(1, True)
+        Klick(Form, "Button48")
+        Klick(Form, "Button48")
+        Assert.Equal({"2", "4"}, Einträge(Ausschluss))
+        Ausschluss.SetSelected(0, True)
+        Klick(Form, "Button46")
+        Assert.Equal({"4"}, Einträge(Ausschluss))
+        Klick(Form, "Button47")
+        Assert.Empty(Einträge(Ausschluss))
+        Form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Ablehnung_KnöpfeWählenKriterienUndNehmenErgebnisseZurück()
+        Laufordner()
+        Dim Form As New frmWillkommen2
+        Form.Show()
+        Dim Muster = Element(Of ListBox)(Form, "lbGespeicherteSuchkriterien")
+        Muster.Items.AddRange({"Preview", "", "Beta"})
+        Element(Of ListBox)(Form, "lbProdukteAblehnung").Items.AddRange({"Windows", "Office"})
+        Element(Of ListBox)(Form, "lbProduktAusnahme").Items.AddRange({"Windows 10", "Windows 7"})
+
+        ' An empty saved pattern would be found in every title, so "All" leaves it out.
+        Klick(Form, "Button58")
+        Assert.Equal({"Preview", "Beta"}, CType(Modul("Ablehnung"), String()))
+        Muster.SetSelected(2, True)
+        Klick(Form, "Button57")
+        Assert.Equal({"Beta"}, CType(Modul("Ablehnung"), String()))
+        Klick(Form, "Button56")
+        Assert.Equal({"Windows", "Office"}, CType(Modul("ProdukteFürAblehnung"), String()))
+        Klick(Form, "Button60")
+        Assert.Empty(CType(Modul("ProdukteFürAblehnungAusnahme"), String()))
+        Element(Of ListBox)(Form, "lbProduktAusnahme").SetSelected(1, True)
+        Klick(Form, "Button60")
+        Assert.Equal({"Windows 7"}, CType(Modul("ProdukteFürAblehnungAusnahme"), String()))
+
+        ' A removed result is no longer declined by step 3.
+        Dim Gefunden = CType(Modul("GefundeneElementeAblehnung"), List(Of String))
+        Gefunden.Clear()
+        Gefunden.AddRange({"Preview A", "Preview B"})
+        Dim Ergebnisse = Element(Of ListBox)(Form, "lbAblehnungGefunden")
+        Ergebnisse.Items.AddRange({"Preview A", "Preview B"})
+        Ergebnisse.SetSelected(0, True)
+        Klick(Form, "Button63")
+        Assert.Equal({"Preview B"}, Einträge(Ergebnisse))
+        Assert.Equal({"Preview B"}, Gefunden.ToArray)
+        Form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ProdukteAktualisieren_LiestDieProdukteDesLetztenScans()
+        Dim Ordner = Laufordner()
+        GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
+        File.WriteAllLines(GWC.InfosTXT, {Infozeile("1", "a", "a.msu", "1", "Windows 10"), Infozeile("2", "b", "b.msu", "1", "Security Updates"),
+                                          Infozeile("3", "c", "c.msu", "1", "Feature Packs", "Office 2016"), Infozeile("4", "d", "d.msu", "1", "Windows 10")})
+        ModulSetzen("Verfahren", "WUA")
+        CType(Modul("Produkte"), List(Of String)).Add("Alt")
+        Dim Fenster = Standardform("frmWillkommen2")
+        Aufrufen(Fenster, "lnkProdukteAktualisieren_LinkClicked", Fenster, New LinkLabelLinkClickedEventArgs(Nothing))
+        Assert.Equal({"Office 2016", "Windows 10"}, Einträge(Element(Of ListBox)(Fenster, "lbProdukte")))
+        Fenster.Dispose()
+    End Sub
+
+End Class
