@@ -63,6 +63,7 @@ Public Class ListenUndVerwaltungTests
     <Fact>
     Public Sub Verwaltung_SpeichernTrägtDieDateiInUpdatesCsvEinUndNimmtSieAusDerListe()
         Dim Ordner = Laufordner()
+        ModulSetzen("SpracheDiesesSystem", "DEU")
         GWC.UpdatesCSV = Path.Combine(Ordner, "Updates.csv")
         GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
         File.WriteAllLines(GWC.InfosTXT, {Infozeile("/U/a.msu", "1")})

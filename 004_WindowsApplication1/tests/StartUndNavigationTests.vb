@@ -18,7 +18,7 @@ Public Class StartUndNavigationTests
     <Fact>
     Public Sub Start_ErsterLaufZeigtSetupSpätererLaufDieWillkommensseite()
         Laufordner()
-        Dim Tool = Modul("Tool")
+        Dim Tool = DirectCast(Modul("Tool"), Tools)
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "1")
         Dim Fenster = Hauptfenster()
         Assert.Equal("setup_schritt_0", GWC.Aktion)
@@ -37,22 +37,28 @@ Public Class StartUndNavigationTests
     End Sub
 
     <Fact>
-    Public Sub Aufgabe_WSUSEinstellungenSchreibtWeiterDenAblehnungstext()
+    Public Sub Aufgabe_FavoritenSchreibtWeiterDieAuswahlInDenBaum()
         Laufordner()
-        Dim Tool = Modul("Tool")
+        Dim Tool = DirectCast(Modul("Tool"), Tools)
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "DeclineString", "Preview")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTextIndex", "")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTagIndex", "")
         Dim Fenster = Hauptfenster()
         Dim Baum = Element(Of TreeView)(Fenster, "TreeView1")
-        Dim Knoten = Baum.Nodes(5).Nodes(2)
-        Aufrufen(Fenster, "TreeView1_NodeMouseClick", Baum, New TreeNodeMouseClickEventArgs(Knoten, MouseButtons.Left, 1, 0, 0))
-        Assert.Equal(31, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
-        Dim Ablehnung = Element(Of TextBox)(Fenster, "txtAblehnungRegistry")
-        Assert.Equal("Preview", Ablehnung.Text)
+        Aufrufen(Fenster, "TreeView1_NodeMouseClick", Baum, New TreeNodeMouseClickEventArgs(Baum.Nodes(5).Nodes(6), MouseButtons.Left, 1, 0, 0))
+        Assert.Equal(48, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
+        Assert.Equal("favoriten_schreiben", GWC.Aktion)
 
-        Ablehnung.Text = "Preview;Beta;"
+        Dim Verfügbar = Element(Of ListBox)(Fenster, "lbAufgabenVerfügbar")
+        Dim Position = Verfügbar.Items.IndexOf("   " & Baum.Nodes(1).Nodes(0).Nodes(1).Text)
+        Verfügbar.SelectedIndex = Position
+        Element(Of Button)(Fenster, "Button53").PerformClick()
         Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-        Assert.Equal("Preview;Beta", Tool.RegLesen("Software\Solvaren\GWC.NET\", "DeclineString"))
+
+        Assert.Equal(CStr(Position), Tool.RegLesen("Software\Solvaren\GWC.NET\", "FavoritenTagIndex"))
+        Dim Favorit = Baum.Nodes(8).Nodes(0)
+        Assert.Equal("Updates_herunterladen", Favorit.Tag)
+        Assert.Equal(Baum.Nodes(1).Nodes(0).Nodes(1).Text, Favorit.Text)
         Fenster.Dispose()
     End Sub
 End Class

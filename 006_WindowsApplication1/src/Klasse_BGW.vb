@@ -304,6 +304,7 @@ Public Class Klasse_BGW
                 Klasse_WUA.RegSchreiben("Software\Solvaren\GWC.NET", "AlteZielsysteme", "1")
             End If
 
+            ' This runs in the worker's thread, whose default forms are new ones: the choices of the shown steps are read from Austausch_Modulübergreifend.
             If Austausch_Modulübergreifend.Verwendungsart = "portable" Then
 
                 If Austausch_Modulübergreifend.Verwendungsart = "portable" Then

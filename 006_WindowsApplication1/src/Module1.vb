@@ -82,6 +82,7 @@ Module Module1
             ' up by that language.
             Sprache_GUI.SpracheGUIinArrayEinlesen()
 
+            ' The default instance, which the later steps read and show again.
             Dim Initialisierung As New MyPrograminitialization(New frmBegrüßung, frmWillkommen)
 
         End If

@@ -18,6 +18,7 @@ Public Class Tools
 
         Dim ProcInfo As New ProcessStartInfo
         Dim Proc As Process
+        ' Without the quotes Download puts around the name: Mono finds no file under a quoted name.
         ProcInfo.FileName = mFileName.Trim(Chr(34))
         ProcInfo.Arguments = mArguments
         ProcInfo.CreateNoWindow = True

@@ -17,8 +17,8 @@ Public Class AssistentTests
         Return WindowsApplication1.My.MyProject.Forms
     End Function
 
-    Private Shared Function Wert(Name As String) As Object
-        Return Registry.LocalMachine.OpenSubKey("Software\Solvaren\GWC.NET").GetValue(Name)
+    Private Shared Function Wert(Name As String) As String
+        Return CStr(Registry.LocalMachine.OpenSubKey("Software\Solvaren\GWC.NET").GetValue(Name))
     End Function
 
     Private Shared Function Lesen(Datei As String) As String
@@ -196,7 +196,7 @@ Public Class AssistentTests
         Assert.DoesNotContain("Hotkey=0", Verknüpfung)
         Assert.True(File.Exists(Path.Combine(Lauf, "Desktop", "Get WSUS Content .NET.lnk")))
         Assert.Contains(Programme & "\GWC.exe", File.ReadAllText(Path.Combine(Programme, "GWC.CplAppletTasks.xml")))
-        Assert.Equal(Programme & "\GWC.exe", Registry.ClassesRoot.OpenSubKey("CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\Shell\Open\Command").GetValue(""))
+        Assert.Equal(Of Object)(Programme & "\GWC.exe", Registry.ClassesRoot.OpenSubKey("CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\Shell\Open\Command").GetValue(""))
         Assert.Equal(Programme & "\", Wert("Installationspfad"))
     End Sub
 
@@ -226,6 +226,7 @@ Public Class AssistentTests
             "<Update UpdateID=""a1"" Type=""Software"" Title=""Security Update for Windows 10"" Description=""Security Update for Windows 10 (KB5034441)"" KBArticleIDs=""5034441"" Categories=""Windows 10|Security Updates"" " &
             "DownloadUrls=""http://download.windowsupdate.com/d/windows10.0-kb5034441-x64_60a8b3.msu""/></Catalog>")
         VistaUndHöher = True
+        Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET").SetValue("Installationspfad", Lauf & "\")
         Austausch_Modulübergreifend_Setup.VistaUndHöher = True
         Austausch_Modulübergreifend_Setup.SpracheAbVista = "ENU"
         Austausch_Modulübergreifend.Quelle = "Windows Update Agent"
@@ -237,7 +238,7 @@ Public Class AssistentTests
                         F.frmSchritt7.Button2.PerformClick()
                         Warten(Function() F.frmSchritt8.Visible)
                     End Sub)
-            Ergebnis = File.ReadAllText(Liste).Trim(ChrW(&HFEFF), vbCr, vbLf)
+            Ergebnis = File.ReadAllText(Liste).Trim(ChrW(&HFEFF), ChrW(13), ChrW(10))
             Assert.Contains("Updates_Backup_", File.ReadAllText(Ausschluss))
         Finally
             File.WriteAllText(Liste, AlteListe)

@@ -8,7 +8,6 @@ Module Kindprozess
         Dim Formulare = WindowsApplication1.My.MyProject.Forms
         Dim Uhr As New Timer With {.Interval = 100}
         AddHandler Uhr.Tick, Sub() MeldungenSchließen(Nothing)
-        AddHandler Uhr.Tick, Sub() Console.WriteLine("DBG " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
         Select Case args(0)
             Case "start"
                 AddHandler Uhr.Tick, Sub()
@@ -24,6 +23,7 @@ Module Kindprozess
                 Neustart = (args(3) = "neustart")
                 SpracheOSFürUpdatesEinlesen = "DEU"
                 SpracheDiesesSystem = "DEU"
+                Call New Tools().RegSchreiben("Software\Solvaren\GWC.NET", "AlteZielsysteme", "0")
                 Dim Schritt8 = Formulare.frmSchritt8
                 Schritt8.lblZiel.Text = args(1) & "\"
                 Schritt8.lblProgrammOrdner.Text = args(2)

@@ -15,7 +15,7 @@ Friend Module Umgebung
         If Eingerichtet Then Return
         Eingerichtet = True
         Dim Stubs As String = Path.GetFullPath(Path.Combine(Programmordner, "..", "..", "..", "..", "..", "stubs"))
-        For Each Ordner In {"registry", "temp", "wmi", "wua"}
+        For Each Ordner In {"registry", "temp", "wmi", "wua", "Desktop"}
             Directory.CreateDirectory(Path.Combine(Lauf, Ordner))
         Next
         My.Computer.FileSystem.CopyDirectory(Path.Combine(Stubs, "windir"), Path.Combine(Lauf, "windir"), True)
@@ -51,23 +51,41 @@ Friend Module Umgebung
         End Using
     End Function
 
-    ''' <summary>Runs a step of the wizard in a thread of its own (own default form instances); its windows are closed afterwards.</summary>
+    Private ReadOnly Aufträge As New Concurrent.BlockingCollection(Of Action)
+    Private Oberfläche As Thread
+
+    ''' <summary>
+    ''' Runs a step of the wizard in the one window thread of the tests (as under Application.Run, background
+    ''' jobs report back to it); afterwards all its windows are dropped, so the next step starts with new ones.
+    ''' </summary>
     Friend Sub Schritt(Ablauf As Action)
+        If Oberfläche Is Nothing Then
+            Oberfläche = New Thread(Sub()
+                                        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                                        For Each Auftrag In Aufträge.GetConsumingEnumerable()
+                                            Auftrag()
+                                        Next
+                                    End Sub) With {.IsBackground = True}
+            Oberfläche.SetApartmentState(ApartmentState.STA)
+            Oberfläche.Start()
+        End If
         Dim Fehler As Exception = Nothing
-        Dim T As New Thread(Sub()
-                                Try
-                                    Ablauf()
-                                Catch ex As Exception
-                                    Fehler = ex
-                                Finally
-                                    For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                                        If Not f.InvokeRequired Then f.Dispose()
-                                    Next
-                                End Try
-                            End Sub)
-        T.SetApartmentState(ApartmentState.STA)
-        T.Start()
-        T.Join()
+        Using Fertig As New ManualResetEventSlim
+            Aufträge.Add(Sub()
+                             Try
+                                 Ablauf()
+                             Catch ex As Exception
+                                 Fehler = ex
+                             Finally
+                                 Dim Formulare = WindowsApplication1.My.MyProject.Forms
+                                 For Each Eigenschaft In Formulare.GetType().GetProperties()
+                                     Eigenschaft.SetValue(Formulare, Nothing)
+                                 Next
+                                 Fertig.Set()
+                             End Try
+                         End Sub)
+            Fertig.Wait()
+        End Using
         If Fehler IsNot Nothing Then Throw New Exception(Fehler.Message, Fehler)
     End Sub
 
@@ -78,7 +96,7 @@ Friend Module Umgebung
             AddHandler Uhr.Tick, Sub() MeldungenSchließen(Meldungen)
             Uhr.Start()
             Do Until Bedingung()
-                If Date.Now > Ende Then Throw New TimeoutException("Schritt nicht erreicht")
+                If Date.Now > Ende Then Throw New TimeoutException("Schritt nicht erreicht; Meldungen: " & If(Meldungen Is Nothing, "", String.Join(" | ", Meldungen)) & "; Fenster: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
                 Application.DoEvents()
                 Thread.Sleep(20)
             Loop

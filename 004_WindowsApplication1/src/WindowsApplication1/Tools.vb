@@ -65,12 +65,17 @@ Public Class Tools
 
     ''' <summary>
     ''' Runs the program without a window and waits until it ends. A quoted program path
-    ''' ("C:\Pfad mit Leerzeichen\download.exe") is accepted as the callers pass it.
+    ''' ("C:\Pfad mit Leerzeichen\download.exe") is accepted as the callers pass it; the batch
+    ''' files the jobs write (%TEMP%\WIM.bat, ...) run through cmd.exe /c, as the shell runs them.
     ''' </summary>
     Function ProgrammAusführen(ByVal FileName As String, ByVal Arguments As String) As Boolean
         Dim ProcInfo As New ProcessStartInfo
         ProcInfo.FileName = FileName.Trim(Chr(34))
         ProcInfo.Arguments = Arguments
+        If ProcInfo.FileName.ToLower.EndsWith(".bat") Or ProcInfo.FileName.ToLower.EndsWith(".cmd") Then
+            ProcInfo.Arguments = "/c " & Chr(34) & ProcInfo.FileName & Chr(34) & " " & Arguments
+            ProcInfo.FileName = Path.Combine(Environment.GetEnvironmentVariable("windir"), "system32\cmd.exe")
+        End If
         ProcInfo.CreateNoWindow = True
         ProcInfo.UseShellExecute = False
         ProcInfo.WindowStyle = ProcessWindowStyle.Hidden

@@ -46,14 +46,14 @@ Partial Class frmKennung_WSUS
         '
         Me.Label3.Location = New System.Drawing.Point(12, 108)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(160, 20)
+        Me.Label3.Size = New System.Drawing.Size(200, 20)
         Me.Label3.TabIndex = 2
         '
         'txtUpdateID
         '
-        Me.txtUpdateID.Location = New System.Drawing.Point(176, 105)
+        Me.txtUpdateID.Location = New System.Drawing.Point(216, 105)
         Me.txtUpdateID.Name = "txtUpdateID"
-        Me.txtUpdateID.Size = New System.Drawing.Size(252, 20)
+        Me.txtUpdateID.Size = New System.Drawing.Size(212, 20)
         Me.txtUpdateID.TabIndex = 3
         '
         'Button2

@@ -831,6 +831,54 @@ Partial Class frmWillkommen2
         Me.TabControl1.Appearance = System.Windows.Forms.TabAppearance.FlatButtons
         Me.TabControl1.ItemSize = New System.Drawing.Size(0, 1)
         Me.TabControl1.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.Button1.Text = "..."
+        Me.Button2.Text = "..."
+        Me.Button3.Text = ">>"
+        Me.Button4.Text = ">"
+        Me.Button5.Text = "<<"
+        Me.Button6.Text = "<"
+        Me.Button7.Text = "..."
+        Me.Button8.Text = ">>"
+        Me.Button9.Text = "..."
+        Me.Button10.Text = "..."
+        Me.Button11.Text = "..."
+        Me.Button12.Text = "..."
+        Me.Button13.Text = ">"
+        Me.Button14.Text = "<<"
+        Me.Button15.Text = "<"
+        Me.Button16.Text = "..."
+        Me.Button17.Text = "..."
+        Me.Button18.Text = "..."
+        Me.Button19.Text = "..."
+        Me.Button20.Text = "..."
+        Me.Button21.Text = "<"
+        Me.Button22.Text = "<<"
+        Me.Button23.Text = ">"
+        Me.Button24.Text = ">>"
+        Me.Button25.Text = ">"
+        Me.Button26.Text = "<<"
+        Me.Button27.Text = "<"
+        Me.Button28.Text = ">"
+        Me.Button29.Text = "<<"
+        Me.Button30.Text = "<"
+        Me.Button31.Text = "..."
+        Me.Button32.Text = "<"
+        Me.Button33.Text = "<<"
+        Me.Button34.Text = ">"
+        Me.Button35.Text = ">>"
+        Me.Button42.Text = ">"
+        Me.Button43.Text = "<<"
+        Me.Button44.Text = "<"
+        Me.Button46.Text = "<"
+        Me.Button47.Text = "<<"
+        Me.Button48.Text = ">"
+        Me.Button49.Text = "..."
+        Me.Button53.Text = ">"
+        Me.Button54.Text = "<<"
+        Me.Button55.Text = "<"
+        Me.pgrHauptMarquee.Visible = False
+        Me.pgrHauptContinous.Visible = False
+        Me.txtErläuterung.Multiline = True
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel1.Height = 56
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Left
@@ -861,12 +909,12 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage12, Me.GroupBox33, Me.GroupBox34, Me.GroupBox35, Me.Label157, Me.Label156, Me.GroupBox58)
         Me.Anordnen(Me.TabPage13, Me.Label55, Me.Label52, Me.lbEntfernen)
         Me.Anordnen(Me.TabPage14, Me.Label57, Me.Label59, Me.GroupBox4, Me.Button21, Me.Button22, Me.Button23,
-            Me.Button24, Me.lbKopierenNeu, Me.lbGefundenNeu, Me.GroupBox5, Me.Label61, Me.Label62,
-            Me.rtbBeschreibung, Me.lblErstelltNeu, Me.lblGrößeNeu, Me.lblQuelle, Me.cmbAuswahlUSBStick)
+            Me.Button24, Me.lbKopierenNeu, Me.lbGefundenNeu, Me.GroupBox5)
         Me.Anordnen(Me.TabPage15, Me.Label58, Me.Label56, Me.Button25, Me.Button26, Me.Button27, Me.Label66,
-            Me.lbAuswahlSequenz, Me.lbVorhandenSequenz, Me.Label67, Me.txtSuchReihenfolge, Me.txtSuchSelektion, Me.Button28,
-            Me.Button29, Me.Button30, Me.lbReihenfolge, Me.lbSelektion)
-        Me.Anordnen(Me.TabPage16, Me.Label72, Me.Label71, Me.GroupBox3, Me.GroupBox17, Me.Label73, Me.Label74)
+            Me.lbAuswahlSequenz, Me.lbVorhandenSequenz, Me.Label67)
+        Me.Anordnen(Me.TabPage16, Me.Label72, Me.Label71, Me.GroupBox3, Me.GroupBox17, Me.txtSuchReihenfolge, Me.txtSuchSelektion,
+            Me.Button28, Me.Button29, Me.Button30, Me.Label73, Me.lbReihenfolge, Me.lbSelektion,
+            Me.Label74)
         Me.Anordnen(Me.TabPage17, Me.GroupBox18, Me.GroupBox19, Me.Label82, Me.Label84, Me.GroupBox20, Me.cmbOfficeVersion)
         Me.Anordnen(Me.TabPage18, Me.GroupBox21, Me.Label86, Me.Label85)
         Me.Anordnen(Me.TabPage19, Me.GroupBox23, Me.Label94, Me.Label95, Me.Label98, Me.Label99, Me.Label100,
@@ -876,15 +924,14 @@ Partial Class frmWillkommen2
             Me.LinkLabel9)
         Me.Anordnen(Me.TabPage21, Me.Label114, Me.lvBericht, Me.GroupBox22)
         Me.Anordnen(Me.TabPage22, Me.GroupBox27, Me.Label117, Me.Label118)
-        Me.Anordnen(Me.TabPage23, Me.Label89, Me.txtKB, Me.Label87, Me.Label101, Me.GroupBox26, Me.lblVolumen,
-            Me.Label135, Me.lblGr, Me.lblPFad, Me.lblUrspr, Me.lblErs, Me.Button33)
+        Me.Anordnen(Me.TabPage23, Me.Label89, Me.txtKB, Me.Label87, Me.Label101, Me.GroupBox26)
         Me.Anordnen(Me.TabPage24, Me.txtUpdateID, Me.Label120, Me.Label103, Me.Label119)
         Me.Anordnen(Me.TabPage25, Me.Label128, Me.Label129, Me.GroupBox28, Me.lblArchitektur, Me.Label122, Me.lblIP,
             Me.lblSP, Me.lblOSVersion, Me.lblOS, Me.Label123, Me.Label124, Me.Label125,
             Me.Label126, Me.Label127, Me.cmdComputer)
         Me.Anordnen(Me.TabPage26, Me.lvBerichtWSUS, Me.Label130, Me.Label131, Me.Button61, Me.Button62)
-        Me.Anordnen(Me.TabPage27, Me.Button32, Me.GroupBox29, Me.GroupBox30, Me.Button34, Me.Button35, Me.Label144,
-            Me.Label145, Me.lbKopierenWSUS, Me.lbGefundenWSUS, Me.lbUnterstütztBereinigung, Me.lbVerstecktKopierenWSUS, Me.GroupBox49)
+        Me.Anordnen(Me.TabPage27, Me.Button32, Me.GroupBox29, Me.GroupBox30, Me.Button33, Me.Button34, Me.Button35,
+            Me.Label144, Me.Label145, Me.lbKopierenWSUS, Me.lbGefundenWSUS, Me.lbVerstecktKopierenWSUS, Me.GroupBox49)
         Me.Anordnen(Me.TabPage28, Me.GroupBox31, Me.Label147, Me.Label146, Me.GroupBox32, Me.optTempWSUSEntfernen, Me.optTempWSUSHerstellen)
         Me.Anordnen(Me.TabPage29, Me.Label158, Me.Label159, Me.GroupBox36, Me.GroupBox47, Me.Button45)
         Me.Anordnen(Me.TabPage30, Me.Label161, Me.Label160, Me.GroupBox37)
@@ -894,8 +941,8 @@ Partial Class frmWillkommen2
             Me.txtUpdate, Me.Button41, Me.txtProgrammverzeichnis, Me.GroupBox45, Me.Label181)
         Me.Anordnen(Me.TabPage34, Me.GroupBox43, Me.Label185, Me.Label186, Me.GroupBox44)
         Me.Anordnen(Me.TabPage35, Me.Label188, Me.Button42, Me.Button43, Me.Button44, Me.Label189, Me.lbAuswahlBereinigung,
-            Me.Label190, Me.Label191, Me.Label192, Me.Label193, Me.Label194, Me.Label195,
-            Me.Label196, Me.Label199)
+            Me.lbUnterstütztBereinigung, Me.Label190, Me.Label191, Me.Label192, Me.Label193, Me.Label194,
+            Me.Label195, Me.Label196, Me.Label199)
         Me.Anordnen(Me.TabPage38, Me.Label201, Me.Label200, Me.GroupBox46, Me.rtbBeschreibungAusschluss, Me.Button46, Me.Button47,
             Me.Button48, Me.lbAusschluss, Me.lbUpdatesGefundenTitel, Me.Label139, Me.Button51, Me.Button52,
             Me.Label4)
@@ -916,93 +963,98 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage53, Me.Label257, Me.Label256, Me.Label258, Me.GroupBox60, Me.Label261, Me.Label262,
             Me.Label263, Me.GroupBox59, Me.Label267, Me.Label268, Me.Label269)
         Me.Anordnen(Me.TabPage54, Me.GroupBox41, Me.Label272, Me.Label271, Me.lbAblehnungGefunden, Me.Button63)
-        Me.Anordnen(Me.TabPage55, Me.Label274, Me.Label273, Me.GroupBox61, Me.lbGespeicherteSuchkriterien, Me.Button58, Me.Button57,
-            Me.lbProdukteAblehnung, Me.Button59, Me.Button56, Me.lbProduktAusnahme, Me.Button60, Me.Label277,
-            Me.Label276, Me.Label275)
+        Me.Anordnen(Me.TabPage55, Me.Label274, Me.Label273, Me.GroupBox61)
         Me.Anordnen(Me.TabPage56, Me.Label280, Me.Label279)
-        Me.Anordnen(Me.GroupBox1, Me.Label5, Me.lblGröße, Me.lblVeröffentlicht, Me.rtbBeschreibungDownload, Me.lnkInformation, Me.lblUrsprünglich,
-            Me.lblErstellt, Me.Label11, Me.lblZiel, Me.lblComputer, Me.Label10, Me.lblVol,
-            Me.Label9, Me.Label81)
-        Me.Anordnen(Me.GroupBox2, Me.Label206, Me.Label205, Me.Label204, Me.txtDateiSHA1, Me.Label207, Me.lblIdentischSHA1,
-            Me.lbLokaleDateiHA1, Me.lblDownloadSHA1, Me.Button16)
-        Me.Anordnen(Me.GroupBox3, Me.txtBeschreibungSequenzdatei, Me.cmbInstallationsphaseSequenzdatei, Me.cmbSpracheSequenzdatei, Me.Label78, Me.Label77, Me.Label76,
-            Me.txtSequenzDatei, Me.Label75)
-        Me.Anordnen(Me.GroupBox5, Me.txtSuchKopierenNeu, Me.txtSuchGefundenNeu, Me.Label65, Me.Label68, Me.Label69, Me.Label70,
-            Me.Label63, Me.Label64, Me.lnkAuffrischenUSBStick, Me.Label60)
-        Me.Anordnen(Me.GroupBox7, Me.optWAIKnutzen, Me.optLokalesDISM, Me.LinkLabel4, Me.Label39, Me.Button17, Me.txtWAIK)
-        Me.Anordnen(Me.GroupBox8, Me.optSuchbegriff, Me.NumIndex, Me.LinkLabel5, Me.Label16, Me.Button12, Me.txtSuchbegriffVerzeichnis,
-            Me.Label25, Me.txtSuchbegriff, Me.txtUpdates, Me.Label18, Me.txtImage, Me.Label17,
-            Me.cmbAktion, Me.Button9, Me.txtTreiber, Me.Label19, Me.Label42, Me.Button19)
-        Me.Anordnen(Me.GroupBox9, Me.Button11, Me.txtProduktDVD, Me.Label22, Me.Label38, Me.txtVolumeBezeichnung)
+        Me.Anordnen(Me.GroupBox1, Me.Label81, Me.lblZiel, Me.Label10, Me.lblComputer, Me.Label9, Me.lblVol,
+            Me.Label5, Me.lblGröße, Me.Label11, Me.lblVeröffentlicht, Me.lblUrsprünglich, Me.lnkInformation,
+            Me.lblErstellt, Me.rtbBeschreibungDownload)
+        Me.Anordnen(Me.GroupBox2, Me.Label204, Me.txtDateiSHA1, Me.Button16, Me.Label205, Me.lblDownloadSHA1, Me.Label206,
+            Me.lbLokaleDateiHA1, Me.Label207, Me.lblIdentischSHA1)
+        Me.Anordnen(Me.GroupBox3, Me.txtSequenzDatei, Me.cmbSpracheSequenzdatei, Me.cmbInstallationsphaseSequenzdatei, Me.txtBeschreibungSequenzdatei, Me.Label78, Me.Label77,
+            Me.Label76, Me.Label75)
+        Me.Anordnen(Me.GroupBox4, Me.Label65, Me.rtbBeschreibung, Me.Label68, Me.lblErstelltNeu, Me.Label69, Me.lblGrößeNeu,
+            Me.Label70, Me.lblQuelle)
+        Me.Anordnen(Me.GroupBox5, Me.Label63, Me.Label61, Me.Label64, Me.Label62, Me.Label60, Me.cmbAuswahlUSBStick,
+            Me.lnkAuffrischenUSBStick, Me.txtSuchKopierenNeu, Me.txtSuchGefundenNeu)
+        Me.Anordnen(Me.GroupBox7, Me.Label39, Me.txtWAIK, Me.Button17, Me.LinkLabel4, Me.optWAIKnutzen, Me.optLokalesDISM)
+        Me.Anordnen(Me.GroupBox8, Me.Label16, Me.NumIndex, Me.LinkLabel5, Me.Label25, Me.txtSuchbegriff, Me.Label42,
+            Me.cmbAktion, Me.Label17, Me.txtImage, Me.Button9, Me.Label18, Me.txtUpdates,
+            Me.Button12, Me.Label19, Me.txtTreiber, Me.Button19, Me.txtSuchbegriffVerzeichnis, Me.optSuchbegriff)
+        Me.Anordnen(Me.GroupBox9, Me.Label22, Me.Label38, Me.Button11, Me.txtProduktDVD, Me.txtVolumeBezeichnung)
         Me.Anordnen(Me.GroupBox10, Me.Label20, Me.optVerzeichnis, Me.optProduktDVDkopieren, Me.optProduktDVDbereitsKopiert)
-        Me.Anordnen(Me.GroupBox11, Me.optWUNetzwerkPC, Me.optWULokalerPC, Me.txtWUAComputer, Me.txtAdminPasswort, Me.lblAdminkonto)
-        Me.Anordnen(Me.GroupBox12, Me.chkUpdatesVerschieben, Me.optEinstellungenEntfernen, Me.cmbZeit, Me.cmbTag, Me.Label36, Me.Label35,
-            Me.cmbOptionen, Me.Label34, Me.optWUNichtNutzen, Me.optWUNutzen, Me.optAutoUpdateAufWin10Verhindern)
+        Me.Anordnen(Me.GroupBox11, Me.txtWUAComputer, Me.txtAdminPasswort, Me.lblAdminkonto, Me.optWUNetzwerkPC, Me.optWULokalerPC)
+        Me.Anordnen(Me.GroupBox12, Me.chkUpdatesVerschieben, Me.cmbZeit, Me.cmbTag, Me.Label36, Me.Label35, Me.cmbOptionen,
+            Me.Label34, Me.optEinstellungenEntfernen, Me.optWUNichtNutzen, Me.optWUNutzen, Me.optAutoUpdateAufWin10Verhindern)
         Me.Anordnen(Me.GroupBox13, Me.optDritte, Me.optNetzwerkcomputer, Me.optLokal)
-        Me.Anordnen(Me.GroupBox14, Me.Label26, Me.chkNTFS, Me.txtGrößeMB, Me.Label27, Me.optNurKopieren, Me.optPartitionierung,
-            Me.lblLaufwerkDatenpartition, Me.txtLaufwerkDatenpartition)
+        Me.Anordnen(Me.GroupBox14, Me.chkNTFS, Me.txtGrößeMB, Me.Label26, Me.Label27, Me.lblLaufwerkDatenpartition, Me.txtLaufwerkDatenpartition,
+            Me.optNurKopieren, Me.optPartitionierung)
         Me.Anordnen(Me.GroupBox15, Me.txtProductKey, Me.lblVolumeLabel)
-        Me.Anordnen(Me.GroupBox16, Me.cmbInstallationsphase, Me.Label47, Me.cmbProdukte, Me.txtBeschreibung, Me.Label46, Me.cmbSprache,
-            Me.Label50, Me.Label51, Me.txtParameter, Me.txtDatei, Me.Label53, Me.Label54,
-            Me.chkLöschenVerhindern, Me.Button20)
+        Me.Anordnen(Me.GroupBox16, Me.txtDatei, Me.cmbProdukte, Me.cmbInstallationsphase, Me.cmbSprache, Me.txtBeschreibung, Me.txtParameter,
+            Me.Button20, Me.Label47, Me.Label46, Me.Label50, Me.Label51, Me.Label53,
+            Me.Label54, Me.chkLöschenVerhindern)
         Me.Anordnen(Me.GroupBox18, Me.optOfficeDVDbereitsvorhanden, Me.optOfficeDVDkopieren, Me.optOfficeDVDVerzeichnis)
-        Me.Anordnen(Me.GroupBox19, Me.Label79, Me.txtLabelOffice, Me.Label80, Me.Button31, Me.txtVerzeichnisOffice, Me.Label83)
+        Me.Anordnen(Me.GroupBox19, Me.txtLabelOffice, Me.Button31, Me.txtVerzeichnisOffice, Me.Label79, Me.Label80, Me.Label83)
         Me.Anordnen(Me.GroupBox20, Me.opt64bit, Me.opt32bit)
         Me.Anordnen(Me.GroupBox21, Me.chkOffline, Me.optLokalerPC)
-        Me.Anordnen(Me.GroupBox23, Me.lblKlasse, Me.Label91, Me.lblProdukt, Me.Label92, Me.lblSchweregrad, Me.Label93,
-            Me.lnkDownload, Me.lnkWeitereInfos, Me.rtbBeschreibungUpdateinformationen, Me.Label96, Me.lblInstalliert, Me.Label97,
-            Me.lblSprache, Me.lblVeröffentlichtUpdateinformationen, Me.Label102, Me.lblTitelUpdateinformationen, Me.Label104, Me.lblID,
-            Me.lblDatei)
-        Me.Anordnen(Me.GroupBox24, Me.LinkLabel3, Me.Label88, Me.txtEingabeKB, Me.Label90, Me.txtComputer, Me.LinkLabel6,
-            Me.cmbKB, Me.Label107, Me.cmbIDUpdateinformationen, Me.txtPasswortInformationen, Me.Label266)
-        Me.Anordnen(Me.GroupBox25, Me.Label113, Me.txtName, Me.optNetzPC, Me.optDieserPC, Me.Label270, Me.txtPasswortBericht)
-        Me.Anordnen(Me.GroupBox27, Me.Label116, Me.txtRemoteComputer, Me.optRemotePC, Me.Label260, Me.txtPasswortFehlend)
-        Me.Anordnen(Me.GroupBox29, Me.lblWSUSServer, Me.Label132, Me.Label134, Me.Label136, Me.Label137, Me.Label138,
-            Me.Label140, Me.Label141, Me.Label142, Me.Label143, Me.txtSuchKopierenWSUS, Me.txtSuchGefundenWSUS)
-        Me.Anordnen(Me.GroupBox31, Me.Label148, Me.Label149, Me.txtComputerTempWSUS, Me.Label150, Me.Label151, Me.txtComputergruppe,
-            Me.Label152, Me.Label153, Me.Label154, Me.txtStatusServer, Me.txtWSUSServer, Me.Label242,
-            Me.txtAlternativerServer, Me.Label243)
-        Me.Anordnen(Me.GroupBox33, Me.Button36, Me.cmbSpracheGUI)
+        Me.Anordnen(Me.GroupBox23, Me.Label102, Me.lblTitelUpdateinformationen, Me.Label104, Me.lblVeröffentlichtUpdateinformationen, Me.Label91, Me.lblKlasse,
+            Me.Label92, Me.lblProdukt, Me.Label93, Me.lblSchweregrad, Me.Label97, Me.lblInstalliert,
+            Me.lblSprache, Me.lblID, Me.lblDatei, Me.lnkDownload, Me.lnkWeitereInfos, Me.Label96,
+            Me.rtbBeschreibungUpdateinformationen)
+        Me.Anordnen(Me.GroupBox24, Me.Label88, Me.txtEingabeKB, Me.LinkLabel3, Me.Label90, Me.txtComputer, Me.Label107,
+            Me.cmbKB, Me.cmbIDUpdateinformationen, Me.LinkLabel6, Me.Label266, Me.txtPasswortInformationen)
+        Me.Anordnen(Me.GroupBox25, Me.optDieserPC, Me.optNetzPC, Me.Label113, Me.txtName, Me.Label270, Me.txtPasswortBericht)
+        Me.Anordnen(Me.GroupBox27, Me.optRemotePC, Me.Label116, Me.txtRemoteComputer, Me.Label260, Me.txtPasswortFehlend)
+        Me.Anordnen(Me.GroupBox29, Me.lblVolumen, Me.Label135, Me.lblWSUSServer, Me.Label132, Me.Label134, Me.Label136,
+            Me.Label137, Me.Label138, Me.txtSuchKopierenWSUS, Me.txtSuchGefundenWSUS)
+        Me.Anordnen(Me.GroupBox30, Me.Label140, Me.lblErs, Me.Label141, Me.lblGr, Me.Label142, Me.lblPFad,
+            Me.Label143, Me.lblUrspr)
+        Me.Anordnen(Me.GroupBox31, Me.Label149, Me.txtComputerTempWSUS, Me.Label148, Me.Label154, Me.txtWSUSServer, Me.Label150,
+            Me.Label153, Me.txtStatusServer, Me.Label151, Me.Label243, Me.txtAlternativerServer, Me.Label242,
+            Me.Label152, Me.txtComputergruppe)
+        Me.Anordnen(Me.GroupBox33, Me.cmbSpracheGUI, Me.Button36)
         Me.Anordnen(Me.GroupBox34, Me.optNetzwerk, Me.optStick, Me.optFestplatte)
-        Me.Anordnen(Me.GroupBox35, Me.lnkDatenbestand, Me.txtZiel, Me.Label155, Me.Button37)
-        Me.Anordnen(Me.GroupBox36, Me.cmbUpdatequelle, Me.Label233, Me.Label259)
-        Me.Anordnen(Me.GroupBox37, Me.lblSpracheNeu, Me.Label163, Me.lblKompiliert, Me.Label164, Me.lblSystemtyp, Me.Label165,
-            Me.lblAppVersion, Me.Label166, Me.lblVersion, Me.Label167, Me.lblIPNeu, Me.lblComputerNeu,
-            Me.lblBenutzer, Me.Label170, Me.Label171, Me.Label172, Me.lblDotNet, Me.lblWindows,
-            Me.Label173, Me.Label174)
-        Me.Anordnen(Me.GroupBox38, Me.Button38, Me.Label162, Me.lbSprachenAusgewählt)
-        Me.Anordnen(Me.GroupBox39, Me.Button39, Me.Label168, Me.lbSprachen)
-        Me.Anordnen(Me.GroupBox40, Me.lblDatenbank, Me.Label177, Me.lblSQlServer, Me.Label178)
+        Me.Anordnen(Me.GroupBox35, Me.Label155, Me.txtZiel, Me.Button37, Me.lnkDatenbestand)
+        Me.Anordnen(Me.GroupBox36, Me.Label233, Me.cmbUpdatequelle, Me.Label259)
+        Me.Anordnen(Me.GroupBox37, Me.Label171, Me.lblComputerNeu, Me.Label170, Me.lblIPNeu, Me.Label172, Me.lblBenutzer,
+            Me.Label173, Me.lblWindows, Me.Label167, Me.lblVersion, Me.Label163, Me.lblSpracheNeu,
+            Me.Label165, Me.lblSystemtyp, Me.Label174, Me.lblDotNet, Me.Label166, Me.lblAppVersion,
+            Me.Label164, Me.lblKompiliert)
+        Me.Anordnen(Me.GroupBox38, Me.lbSprachenAusgewählt, Me.Button38, Me.Label162)
+        Me.Anordnen(Me.GroupBox39, Me.lbSprachen, Me.Button39, Me.Label168)
+        Me.Anordnen(Me.GroupBox40, Me.Label178, Me.lblSQlServer, Me.Label177, Me.lblDatenbank)
         Me.Anordnen(Me.GroupBox42, Me.optStationär, Me.optPortable)
-        Me.Anordnen(Me.GroupBox43, Me.chkZusätzlicheKomponenten, Me.chkKomponentenVorhanden, Me.Button50, Me.txtPfadKomponenten)
-        Me.Anordnen(Me.GroupBox44, Me.Label184, Me.Label187, Me.txtProxyPort, Me.txtProxy, Me.chkProxy, Me.optProxyBenutzerdefinierteEinstellungen,
-            Me.optProxyStandardeinstellungen, Me.txtProxyPasswort, Me.txtProxyBenutzername, Me.Label232, Me.Label231)
+        Me.Anordnen(Me.GroupBox43, Me.chkZusätzlicheKomponenten, Me.chkKomponentenVorhanden, Me.txtPfadKomponenten, Me.Button50)
+        Me.Anordnen(Me.GroupBox44, Me.chkProxy, Me.optProxyStandardeinstellungen, Me.optProxyBenutzerdefinierteEinstellungen, Me.Label187, Me.txtProxy, Me.Label184,
+            Me.txtProxyPort, Me.Label231, Me.txtProxyBenutzername, Me.Label232, Me.txtProxyPasswort)
         Me.Anordnen(Me.GroupBox45, Me.chkNeustartSpäter, Me.chkSystemsteuerung, Me.chkDesktop, Me.chkHotkey)
         Me.Anordnen(Me.GroupBox46, Me.lblKBAusschluss, Me.lblGefundeneUpdatesfürAusschluss)
-        Me.Anordnen(Me.GroupBox47, Me.lbProdukte, Me.LinkLabel10, Me.lnkProdukteAktualisieren, Me.optHybrid, Me.optOffline, Me.optOnline)
-        Me.Anordnen(Me.GroupBox50, Me.Button49, Me.lblDatenbankeintrag, Me.lblPhysischeDatei, Me.txtDateiWSUSVerzeichnis, Me.Label213, Me.Label214,
-            Me.Label215)
-        Me.Anordnen(Me.GroupBox51, Me.Label222, Me.Label223, Me.txtBenutzer, Me.txtKennwortNeustart, Me.Label224, Me.Label225,
-            Me.Label226, Me.Label227, Me.txtGastkonto, Me.txtNetzlaufwerkZielsystem, Me.txtKennwortGastkonto, Me.txtZielcomputer,
+        Me.Anordnen(Me.GroupBox47, Me.lbProdukte, Me.lnkProdukteAktualisieren, Me.LinkLabel10, Me.optHybrid, Me.optOffline, Me.optOnline)
+        Me.Anordnen(Me.GroupBox50, Me.Label214, Me.txtDateiWSUSVerzeichnis, Me.Button49, Me.Label215, Me.lblPhysischeDatei, Me.Label213,
+            Me.lblDatenbankeintrag)
+        Me.Anordnen(Me.GroupBox51, Me.Label227, Me.txtZielcomputer, Me.Label222, Me.txtBenutzer, Me.Label223, Me.txtKennwortNeustart,
+            Me.Label225, Me.txtNetzlaufwerkZielsystem, Me.Label224, Me.txtGastkonto, Me.Label226, Me.txtKennwortGastkonto,
             Me.Label265, Me.txtPasswortNetzwerkinstallation)
-        Me.Anordnen(Me.GroupBox52, Me.lblProzessorWMI, Me.lblArchitekturWMI, Me.lblSPWMI, Me.lblVersionWMI, Me.lblOSWMI, Me.Label234,
-            Me.Label235, Me.Label236, Me.Label237, Me.Label238, Me.txtComputerWMI, Me.Label239,
-            Me.Label240, Me.txtPasswort)
-        Me.Anordnen(Me.GroupBox53, Me.txtTreiberNetzwerkcomputer, Me.Label230, Me.Label241, Me.Label264, Me.txtPasswortTreiber)
-        Me.Anordnen(Me.GroupBox54, Me.LinkLabel2, Me.Label29, Me.cmbUSB)
-        Me.Anordnen(Me.GroupBox55, Me.cmbWAIKDVD, Me.Label248, Me.Button1, Me.txtPfadWAIKDVD, Me.Label249, Me.LinkLabel1)
-        Me.Anordnen(Me.GroupBox56, Me.Button2, Me.txtPfadDVD, Me.Label252)
-        Me.Anordnen(Me.GroupBox57, Me.Label255, Me.cmb_Produktfamilie_Produkt, Me.chkWSUSErfassung)
+        Me.Anordnen(Me.GroupBox52, Me.Label239, Me.txtComputerWMI, Me.Label240, Me.txtPasswort, Me.Label238, Me.lblOSWMI,
+            Me.Label237, Me.lblVersionWMI, Me.Label236, Me.lblSPWMI, Me.Label235, Me.lblArchitekturWMI,
+            Me.Label234, Me.lblProzessorWMI)
+        Me.Anordnen(Me.GroupBox53, Me.Label230, Me.txtTreiberNetzwerkcomputer, Me.Label241, Me.Label264, Me.txtPasswortTreiber)
+        Me.Anordnen(Me.GroupBox54, Me.cmbUSB, Me.LinkLabel2, Me.Label29)
+        Me.Anordnen(Me.GroupBox55, Me.cmbWAIKDVD, Me.txtPfadWAIKDVD, Me.Button1, Me.LinkLabel1, Me.Label248, Me.Label249)
+        Me.Anordnen(Me.GroupBox56, Me.txtPfadDVD, Me.Button2, Me.Label252)
+        Me.Anordnen(Me.GroupBox57, Me.cmb_Produktfamilie_Produkt, Me.Label255, Me.chkWSUSErfassung)
         Me.Anordnen(Me.GroupBox58, Me.trckSkalierung, Me.lblSkalierung)
         Me.Anordnen(Me.GroupBox59, Me.cmbSpracheSetup2)
-        Me.Anordnen(Me.GroupBox60, Me.lblSkalierungSetup2, Me.trckSkalierungSetup2)
-        Me.Anordnen(Me.GroupBox62, Me.txtAblehnungRegistry, Me.Label278)
+        Me.Anordnen(Me.GroupBox60, Me.trckSkalierungSetup2, Me.lblSkalierungSetup2)
+        Me.Anordnen(Me.GroupBox61, Me.Label275, Me.lbGespeicherteSuchkriterien, Me.Button58, Me.Button57, Me.Label276, Me.lbProdukteAblehnung,
+            Me.Button56, Me.Button59, Me.Label277, Me.lbProduktAusnahme, Me.Button60)
+        Me.Anordnen(Me.GroupBox62, Me.Label278, Me.txtAblehnungRegistry)
         Me.lvBericht.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.KB, Me.Titel, Me.Inst, Me.Datei, Me.Vorhanden, Me.Download, Me.Veröffentlicht, Me.Computer,
             Me.Betriebssystem, Me.Betriebssystemversion})
         Me.lvBerichtWSUS.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4, Me.ColumnHeader13, Me.ColumnHeader14, Me.ColumnHeader15})
         Me.lvListeAlleDateien.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader5, Me.ColumnHeader6})
         Me.lvBericht2.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader7, Me.ColumnHeader8, Me.ColumnHeader9, Me.ColumnHeader10})
         Me.lvEreignisprotokoll.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader11, Me.ColumnHeader12})
+        Me.txtErläuterung.Size = New System.Drawing.Size(420, 160)
         Me.ClientSize = New System.Drawing.Size(1180, 760)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.TabControl1, Me.Panel2, Me.Panel3, Me.Panel1})
         Me.KeyPreview = True
