@@ -357,7 +357,8 @@ Public Class Klasse_BGW
                     writer_portable.WriteLine("WSUS")
                     writer_portable.Close()
                     Klasse_WUA.RegSchreiben("Software\Solvaren\tmpSetup", "AlteZielsysteme", Klasse_WUA.RegLesen("Software\Solvaren\GWC.NET", "AlteZielsysteme"))
-                    Process.Start(My.Application.Info.DirectoryPath & "\GWC.exe")
+                    ' Path.Combine: under Mono a program started as "folder\GWC.exe" does not find the libraries beside it.
+                    Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "GWC.exe"))
                     frmSchritt4.Close()
                     End
                 End If
@@ -681,7 +682,7 @@ Public Class Klasse_BGW
 
         If Neustart = False Then
             Klasse_WUA.RegSchreiben("Software\Solvaren\tmpSetup", "AlteZielsysteme", Klasse_WUA.RegLesen("Software\Solvaren\GWC.NET", "AlteZielsysteme"))
-            Process.Start(Austausch_Modulübergreifend.Programmordner.ToString & "\GWC.exe")
+            Process.Start(IO.Path.Combine(Austausch_Modulübergreifend.Programmordner.ToString, "GWC.exe"))
             End
         End If
 

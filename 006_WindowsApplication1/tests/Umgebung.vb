@@ -7,13 +7,14 @@ Imports System.Threading
 ''' wizard is the test's output folder (My.Application.Info.DirectoryPath of Setup.exe).
 ''' </summary>
 Friend Module Umgebung
-    Friend ReadOnly Lauf As String = Path.Combine(Path.GetTempPath(), "SetupTests_" & Process.GetCurrentProcess().Id)
+    Friend ReadOnly Lauf As String = Path.Combine(Path.GetTempPath(), "SetupTests")
     Friend ReadOnly Programmordner As String = Path.GetDirectoryName(GetType(Module1).Assembly.Location)
     Private Eingerichtet As Boolean
 
     Friend Sub Einrichten()
         If Eingerichtet Then Return
         Eingerichtet = True
+        If Directory.Exists(Lauf) Then Directory.Delete(Lauf, True)
         Dim Stubs As String = Path.GetFullPath(Path.Combine(Programmordner, "..", "..", "..", "..", "..", "stubs"))
         For Each Ordner In {"registry", "temp", "wmi", "wua", "Desktop"}
             Directory.CreateDirectory(Path.Combine(Lauf, Ordner))

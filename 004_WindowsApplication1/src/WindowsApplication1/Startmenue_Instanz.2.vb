@@ -334,9 +334,18 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.GroupBox14.Text = SpracheGuiArray(504)
                     frmWillkommen2.GroupBox15.Text = SpracheGuiArray(505)
                     frmWillkommen2.GroupBox54.Text = SpracheGuiArray(803)
+                    frmWillkommen2.Label29.Text = SpracheGuiArray(796)
+                    frmWillkommen2.LinkLabel2.Text = SpracheGuiArray(797)
+                    frmWillkommen2.Label26.Text = SpracheGuiArray(798)
+                    frmWillkommen2.Label27.Text = SpracheGuiArray(799)
+                    frmWillkommen2.chkNTFS.Text = SpracheGuiArray(800)
+                    frmWillkommen2.lblVolumeLabel.Text = SpracheGuiArray(802)
+                    frmWillkommen2.optPartitionierung.Text = SpracheGuiArray(804)
+                    frmWillkommen2.optNurKopieren.Text = SpracheGuiArray(805)
+                    frmWillkommen2.lblLaufwerkDatenpartition.Text = SpracheGUI.GetText(SpracheDiesesSystem, 1453)
 
-                    ' This branch only sets three captions and then hands over. It sets no Aktion
-                    ' and selects no tab.
+                    ' After the captions, USBStick_erstellen fills the drive list, sets Aktion and
+                    ' selects the stick page.
                     Tool.USBStick_erstellen()
 
                 Case "WUAEinstellungen"

@@ -47,8 +47,8 @@ Partial Public Class Startmenue_Instanz
                     GWC.IsRunnningTask = True
                     frmWillkommen2.btnZurück.Enabled = False
                     frmWillkommen2.btnWeiter.Enabled = False
-                    ' These checks release the start-menu lock instead of resetting
-                    ' IsRunnningTask, which stays True.
+                    ' These checks end the task by releasing the start-menu lock, which also
+                    ' resets IsRunnningTask.
                     If frmWillkommen2.txtNetzwerk.Text = "" Then
                         MsgBox(SpracheGuiArray(451), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
                         frmWillkommen2.btnZurück.Enabled = True

@@ -177,9 +177,11 @@ Public Class Tools
     End Sub
 
     ''' <summary>
-    ''' Releases the task tree (AufgabeInitialisieren locks it) and the Back/Next buttons.
+    ''' Releases the task tree (AufgabeInitialisieren locks it), the Back/Next buttons and the
+    ''' running-task flag that AufgabeStarten sets (Back refuses while it is set).
     ''' </summary>
     Sub SperreStartmenüAufheben()
+        GWC.IsRunnningTask = False
         frmWillkommen2.TreeView1.Enabled = True
         frmWillkommen2.btnZurück.Enabled = True
         frmWillkommen2.btnWeiter.Enabled = True

@@ -879,6 +879,14 @@ Partial Class frmWillkommen2
         Me.pgrHauptMarquee.Visible = False
         Me.pgrHauptContinous.Visible = False
         Me.txtErläuterung.Multiline = True
+        For Each Liste As System.Windows.Forms.ListBox In New System.Windows.Forms.ListBox() {Me.lbGefunden, Me.lbKopieren, Me.lbGefundenNeu, Me.lbKopierenNeu, Me.lbGefundenWSUS, Me.lbKopierenWSUS, Me.lbSelektion, Me.lbReihenfolge,
+            Me.lbVorhandenSequenz, Me.lbUnterstütztBereinigung, Me.lbUpdatesGefundenTitel, Me.lbVorhandenNeu, Me.lbAufgabenVerfügbar, Me.lbSprachen}
+            Liste.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
+        Next
+        For Each Eingabe As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.chkKomponentenVorhanden, Me.txtPfadKomponenten, Me.Button50, Me.optProxyStandardeinstellungen,
+            Me.optProxyBenutzerdefinierteEinstellungen, Me.txtProxy, Me.txtProxyPort, Me.txtProxyBenutzername, Me.txtProxyPasswort, Me.lblLaufwerkDatenpartition, Me.txtLaufwerkDatenpartition}
+            Eingabe.Enabled = False
+        Next
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel1.Height = 56
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Left
