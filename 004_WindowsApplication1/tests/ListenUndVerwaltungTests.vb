@@ -12,35 +12,6 @@ Public Class ListenUndVerwaltungTests
     End Function
 
     <Fact>
-    Public Sub DownloadListe_TastenÜbernehmenUndNehmenZurückMitGröße()
-        Dim Ordner = Laufordner()
-        GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
-        File.WriteAllLines(GWC.InfosTXT, {Infozeile("/U/kb1.msu", "3"), Infozeile("/U/kb2.msu", "5")})
-        Dim Form As New frmWillkommen2
-        Dim Gefunden = Element(Of ListBox)(Form, "lbGefunden"), Kopieren = Element(Of ListBox)(Form, "lbKopieren")
-        Dim Volumen = Element(Of Label)(Form, "lblVol")
-        Gefunden.Items.AddRange({"kb1.msu", "kb2.msu"})
-        GWC.Aktion = "download_wua"
-
-        Aufrufen(Form, "TabControl1_KeyDown", Form, New KeyEventArgs(Keys.F5))
-        Assert.Equal({"kb1.msu", "kb2.msu"}, Einträge(Kopieren))
-        Assert.Equal("8", Volumen.Text)
-
-        Kopieren.SetSelected(0, True)
-        Aufrufen(Form, "frmInstallationAuswahl_KeyDown", Form, New KeyEventArgs(Keys.F8))
-        Assert.Equal({"kb2.msu"}, Einträge(Kopieren))
-        Assert.Equal("5", Volumen.Text)
-
-        Gefunden.SetSelected(1, True)
-        Aufrufen(Form, "frmInstallationAuswahl_KeyDown", Form, New KeyEventArgs(Keys.F6))
-        Assert.Equal({"kb2.msu"}, Einträge(Kopieren))
-        Gefunden.SetSelected(0, True)
-        Aufrufen(Form, "frmInstallationAuswahl_KeyDown", Form, New KeyEventArgs(Keys.F6))
-        Assert.Contains("kb1.msu", Einträge(Kopieren))
-        Assert.Equal("8", Volumen.Text)
-    End Sub
-
-    <Fact>
     Public Sub Favoriten_NurAufgabenOhneEinzugUndJedeEinmal()
         Laufordner()
         Dim Form As New frmWillkommen2

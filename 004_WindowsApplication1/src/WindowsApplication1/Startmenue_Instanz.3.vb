@@ -1024,14 +1024,14 @@ Partial Public Class Startmenue_Instanz
                     Wrapper.KomponentenHerunterladen()
 
                 Case "bereinigung"
-                    GWC.IsRunnningTask = True
-                    frmWillkommen2.btnZurück.Enabled = False
-                    frmWillkommen2.btnWeiter.Enabled = False
-
                     If frmWillkommen2.lbAuswahlBereinigung.Items.Count = 0 Then
                         MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 434), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
                         Exit Sub
                     End If
+
+                    GWC.IsRunnningTask = True
+                    frmWillkommen2.btnZurück.Enabled = False
+                    frmWillkommen2.btnWeiter.Enabled = False
 
                     Dim Sonstiges2 As New Text.StringBuilder("", 0, 0, 0)
                     For I As Integer = 0 To frmWillkommen2.lbAuswahlBereinigung.Items.Count - 1
