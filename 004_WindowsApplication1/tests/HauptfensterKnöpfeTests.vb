@@ -49,13 +49,12 @@ Public Class HauptfensterKnöpfeTests
         Klick(Form, "Button4")
         Assert.Equal({"kb2.msu"}, Einträge(Kopieren))
 
-        ' The exclusion list takes the KB of the marked title, sorted and each once.
+        ' The exclusion list takes the KB of each marked title, sorted and each once.
         Dim Titel = Element(Of ListBox)(Form, "lbUpdatesGefundenTitel"), Ausschluss = Element(Of ListBox)(Form, "lbAusschluss")
         Titel.Items.AddRange({"Update B", "Update A"})
         Titel.SetSelected(0, True)
         Klick(Form, "Button48")
         Titel.SetSelected(1, True)
-        Klick(Form, "Button48")
         Klick(Form, "Button48")
         Assert.Equal({"2", "4"}, Einträge(Ausschluss))
         Ausschluss.SetSelected(0, True)
@@ -66,41 +65,49 @@ Public Class HauptfensterKnöpfeTests
         Form.Dispose()
     End Sub
 
-    <Fact>
-    Public Sub Ablehnung_KnöpfeWählenKriterienUndNehmenErgebnisseZurück()
-        Laufordner()
-        Dim Form As New frmWillkommen2
-        Form.Show()
-        Dim Muster = Element(Of ListBox)(Form, "lbGespeicherteSuchkriterien")
-        Muster.Items.AddRange({"Preview", "", "Beta"})
-        Element(Of ListBox)(Form, "lbProdukteAblehnung").Items.AddRange({"Windows", "Office"})
-        Element(Of ListBox)(Form, "lbProduktAusnahme").Items.AddRange({"Windows 10", "Windows 7"})
+    Private Shared Sub Warten(Bedingung As Func(Of Boolean))
+        Dim Beginn = DateTime.Now
+        Do Until Bedingung() OrElse (DateTime.Now - Beginn).TotalSeconds > 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
 
-        ' An empty saved pattern would be found in every title, so "All" leaves it out.
-        Klick(Form, "Button58")
-        Assert.Equal({"Preview", "Beta"}, CType(Modul("Ablehnung"), String()))
-        Muster.SetSelected(2, True)
-        Klick(Form, "Button57")
-        Assert.Equal({"Beta"}, CType(Modul("Ablehnung"), String()))
-        Klick(Form, "Button56")
-        Assert.Equal({"Windows", "Office"}, CType(Modul("ProdukteFürAblehnung"), String()))
-        Klick(Form, "Button60")
-        Assert.Empty(CType(Modul("ProdukteFürAblehnungAusnahme"), String()))
-        Element(Of ListBox)(Form, "lbProduktAusnahme").SetSelected(1, True)
-        Klick(Form, "Button60")
-        Assert.Equal({"Windows 7"}, CType(Modul("ProdukteFürAblehnungAusnahme"), String()))
+    <Fact>
+    Public Sub Ablehnung_KnöpfeWählenWasSchritt2VorschlägtUndEntfernenNimmtZurück()
+        Dim Ordner = Laufordner()
+        ModulSetzen("SpracheDiesesSystem", "ENU")
+        Environment.SetEnvironmentVariable("WSUS_DATA", Ordner)
+        ' The steps end on this thread, whose default form instance the test holds.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim Eintrag = Function(Nr As Integer, Titel As String, Produkt As String, Familie As String) String.Format(
+            "<Update UpdateId=""00000000-0000-0000-0000-00000000000{0}"" Title=""{1}"" Description="""" UpdateClassificationTitle=""Updates"" ProductTitles=""{2}"" ProductFamilyTitles=""{3}"" IsApproved=""0"" IsDeclined=""0"" ArrivalDate=""2024-01-01""/>", Nr, Titel, Produkt, Familie)
+        File.WriteAllText(Path.Combine(Ordner, "updates.xml"), "<Updates>" & Eintrag(1, "Windows 10 Preview A", "Windows 10", "Windows") & Eintrag(2, "Windows 10 Preview Z", "Windows 10", "Windows") &
+                          Eintrag(3, "Windows 7 Preview B", "Windows 7", "Windows") & Eintrag(4, "Office Preview C", "Office 2016", "Office") & Eintrag(5, "Security Update for Windows 10", "Windows 10", "Windows") & "</Updates>")
+        Modul("Tool").RegSchreiben("Software\Solvaren\GWC.NET", "DeclineString", "Preview;")
+        Dim Fenster = Standardform("frmWillkommen2")
+        Fenster.Show()
+        GWC.Aktion = "wsus_updates_ablehnen_einstiegsbild"
+        Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
+        Warten(Function() GWC.Aktion = "wsus_updates_ablehnen")
+
+        ' The empty saved pattern ("Preview;") would be found in every title, so "All" leaves it out.
+        Klick(Fenster, "Button58")
+        Element(Of ListBox)(Fenster, "lbProdukteAblehnung").SelectedItem = "Windows"
+        Klick(Fenster, "Button59")
+        Element(Of ListBox)(Fenster, "lbProduktAusnahme").SelectedItem = "Windows 7"
+        Klick(Fenster, "Button60")
+        Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
+        Warten(Function() GWC.Aktion = "wsus_updates_ablehnen_durchführen")
+        Dim Ergebnisse = Element(Of ListBox)(Fenster, "lbAblehnungGefunden")
+        Assert.Equal({"Windows 10 Preview A", "Windows 10 Preview Z"}, Einträge(Ergebnisse))
 
         ' A removed result is no longer declined by step 3.
-        Dim Gefunden = CType(Modul("GefundeneElementeAblehnung"), List(Of String))
-        Gefunden.Clear()
-        Gefunden.AddRange({"Preview A", "Preview B"})
-        Dim Ergebnisse = Element(Of ListBox)(Form, "lbAblehnungGefunden")
-        Ergebnisse.Items.AddRange({"Preview A", "Preview B"})
-        Ergebnisse.SetSelected(0, True)
-        Klick(Form, "Button63")
-        Assert.Equal({"Preview B"}, Einträge(Ergebnisse))
-        Assert.Equal({"Preview B"}, Gefunden.ToArray)
-        Form.Dispose()
+        Ergebnisse.SelectedIndex = 1
+        Klick(Fenster, "Button63")
+        Assert.Equal({"Windows 10 Preview A"}, Einträge(Ergebnisse))
+        Assert.Equal({"Windows 10 Preview A"}, CType(Modul("GefundeneElementeAblehnung"), List(Of String)).ToArray)
+        Fenster.Dispose()
     End Sub
 
     <Fact>

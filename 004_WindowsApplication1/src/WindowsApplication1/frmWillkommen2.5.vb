@@ -696,7 +696,7 @@ Partial Public Class frmWillkommen2
         Dim Durchlaeufe_Array_rechts As Integer
 
         For Durchlaeufe_Selektionsgruppe = 0 To lbUpdatesGefundenTitel.Items.Count - 1
-            Dim IstImArray As Boolean
+            Dim IstImArray As Boolean = False
             If lbUpdatesGefundenTitel.GetSelected(Durchlaeufe_Selektionsgruppe) = True Then
 
                 Using SuchenWsusInCSV As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
@@ -716,7 +716,7 @@ Partial Public Class frmWillkommen2
                                 ' Setting Sorted re-sorts the list, so entries appear in
                                 ' alphabetical order rather than in the order they were added.
                                 lbAusschluss.Sorted = True
-                                Exit For
+                                Exit While
                             End If
                         End If
                     End While

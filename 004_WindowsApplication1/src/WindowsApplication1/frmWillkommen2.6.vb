@@ -680,8 +680,12 @@ Partial Public Class frmWillkommen2
 	''' Updateinformationen.csv with a header line, opened at once.
 	''' </summary>
 	Private Sub Button61_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button61.Click
-		Dim Abfrage As New WSUSDatenbankAbfrage
-		Abfrage.UpdateInformationenAnzeigen()
+		Try
+			Dim Abfrage As New WSUSDatenbankAbfrage
+			Abfrage.UpdateInformationenAnzeigen()
+		Catch ex As Exception
+			MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+		End Try
 	End Sub
 
 	''' <summary>

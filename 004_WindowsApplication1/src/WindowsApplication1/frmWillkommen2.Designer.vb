@@ -897,20 +897,19 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.Panel1, Me.PictureBox1, Me.lblTitel, Me.lblUntertitel)
         Me.Anordnen(Me.Panel3, Me.btnZurück, Me.btnWeiter, Me.btnEnde, Me.Label1, Me.pgrHauptMarquee, Me.pgrHauptContinous,
             Me.PictureBox2)
-        Me.Anordnen(Me.TabPage01, Me.Label3, Me.txtErläuterung, Me.Label2, Me.GroupBox6, Me.chkWillkommen)
-        Me.Anordnen(Me.TabPage02, Me.lbKopieren, Me.lbGefunden, Me.Button4, Me.Button3, Me.Button5, Me.Button6,
-            Me.GroupBox1, Me.Label8, Me.txtSuchKopieren, Me.txtSuchGefunden, Me.Label12, Me.Label13)
-        Me.Anordnen(Me.TabPage03, Me.GroupBox13, Me.Button7, Me.Label14, Me.Label7, Me.txtFremde, Me.txtNetzwerk,
-            Me.Label43, Me.Label44, Me.txtPasswortDownload)
+        Me.Anordnen(Me.TabPage01, Me.Label3, Nothing, Me.Label2, Nothing, Me.txtErläuterung, Nothing, Me.chkWillkommen)
+        Me.Anordnen(Me.TabPage02, Me.Label13, Me.txtSuchGefunden, Nothing, Me.lbGefunden, Me.Button3, Me.Button4, Me.Button5, Me.Button6, Nothing,
+            Me.Label12, Me.txtSuchKopieren, Nothing, Me.lbKopieren, Nothing, Me.GroupBox1, Me.Label8)
+        Me.Anordnen(Me.TabPage03, Me.Label43, Nothing, Me.Label44, Nothing, Me.GroupBox13, Nothing, Me.Label7, Me.txtFremde, Me.Button7, Nothing,
+            Me.Label14, Me.txtNetzwerk, Me.txtPasswortDownload)
         Me.Anordnen(Me.TabPage04, Me.pgrAlleDateien, Me.pgrAktulleDatei, Me.lnkInfos, Me.rtbText, Me.lblText, Me.lblTitel2)
         Me.Anordnen(Me.TabPage05, Me.pgrVerzeichnisAufbereiten)
         Me.Anordnen(Me.TabPage06, Me.GroupBox16, Me.Label49, Me.Label48)
-        Me.Anordnen(Me.TabPage07, Me.optTreiber, Me.optInstPakete, Me.optBootDVD, Me.optWeitereDateien, Me.optProbleme, Me.optDiscard,
-            Me.optIntegration, Me.optCommit, Me.optMount, Me.Label24, Me.Label23, Me.Label31,
+        Me.Anordnen(Me.TabPage07, Me.GroupBox6, Me.Label24, Me.Label23, Me.Label31,
             Me.Label30, Me.GroupBox8, Me.GroupBox7, Me.Label6, Me.Button18, Me.cmbSystem,
             Me.Label15, Me.Button10, Me.lblProduktDVD, Me.lblStatus)
         Me.Anordnen(Me.TabPage08, Me.Label21, Me.GroupBox9, Me.GroupBox10)
-        Me.Anordnen(Me.TabPage09, Me.GroupBox15, Me.GroupBox14, Me.GroupBox54)
+        Me.Anordnen(Me.TabPage09, Me.GroupBox54, Nothing, Me.GroupBox14, Nothing, Me.GroupBox15)
         Me.Anordnen(Me.TabPage10, Me.Label33, Me.Label32, Me.GroupBox12, Me.GroupBox11, Me.GroupBox48)
         Me.Anordnen(Me.TabPage11, Me.Label37, Me.Button13, Me.Button14, Me.Button15, Me.Label40, Me.lbAuswahl,
             Me.lbVorhandenNeu, Me.Label41, Me.lbVorhandenN, Me.lbVorhanden, Me.Label45)
@@ -947,7 +946,7 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage32, Me.GroupBox40, Me.Label197, Me.Label198, Me.GroupBox62)
         Me.Anordnen(Me.TabPage33, Me.Label180, Me.Label179, Me.GroupBox42, Me.Label182, Me.Label183, Me.Button40,
             Me.txtUpdate, Me.Button41, Me.txtProgrammverzeichnis, Me.GroupBox45, Me.Label181)
-        Me.Anordnen(Me.TabPage34, Me.GroupBox43, Me.Label185, Me.Label186, Me.GroupBox44)
+        Me.Anordnen(Me.TabPage34, Me.Label186, Nothing, Me.Label185, Nothing, Me.GroupBox43, Nothing, Me.GroupBox44)
         Me.Anordnen(Me.TabPage35, Me.Label188, Me.Button42, Me.Button43, Me.Button44, Me.Label189, Me.lbAuswahlBereinigung,
             Me.lbUnterstütztBereinigung, Me.Label190, Me.Label191, Me.Label192, Me.Label193, Me.Label194,
             Me.Label195, Me.Label196, Me.Label199)
@@ -962,12 +961,12 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage45, Me.lvEreignisprotokoll, Me.Label218, Me.Label219)
         Me.Anordnen(Me.TabPage46, Me.Label221, Me.Label220, Me.GroupBox51)
         Me.Anordnen(Me.TabPage47, Me.GroupBox52, Me.Label229, Me.Label228)
-        Me.Anordnen(Me.TabPage48, Me.lblEinstiegText, Me.lblEinstiegÜberschrift)
+        Me.Anordnen(Me.TabPage48, Me.lblEinstiegÜberschrift, Nothing, Me.lblEinstiegText)
         Me.Anordnen(Me.TabPage49, Me.GroupBox53, Me.Label133, Me.Label121)
         Me.Anordnen(Me.TabPage50, Me.Label246, Me.Label247, Me.Button8, Me.Button53, Me.Button54, Me.Button55,
             Me.Label244, Me.lbAufgabenAusgewählt, Me.lbAufgabenVerfügbar, Me.Label245)
         Me.Anordnen(Me.TabPage51, Me.Label250, Me.Label251, Me.GroupBox55, Me.GroupBox56)
-        Me.Anordnen(Me.TabPage52, Me.GroupBox57, Me.Label254, Me.Label253)
+        Me.Anordnen(Me.TabPage52, Me.Label253, Nothing, Me.Label254, Nothing, Me.GroupBox57)
         Me.Anordnen(Me.TabPage53, Me.Label257, Me.Label256, Me.Label258, Me.GroupBox60, Me.Label261, Me.Label262,
             Me.Label263, Me.GroupBox59, Me.Label267, Me.Label268, Me.Label269)
         Me.Anordnen(Me.TabPage54, Me.GroupBox41, Me.Label272, Me.Label271, Me.lbAblehnungGefunden, Me.Button63)
@@ -984,6 +983,8 @@ Partial Class frmWillkommen2
             Me.Label70, Me.lblQuelle)
         Me.Anordnen(Me.GroupBox5, Me.Label63, Me.Label61, Me.Label64, Me.Label62, Me.Label60, Me.cmbAuswahlUSBStick,
             Me.lnkAuffrischenUSBStick, Me.txtSuchKopierenNeu, Me.txtSuchGefundenNeu)
+        Me.Anordnen(Me.GroupBox6, Me.optTreiber, Me.optInstPakete, Me.optBootDVD, Me.optWeitereDateien, Me.optProbleme, Me.optDiscard,
+            Me.optIntegration, Me.optCommit, Me.optMount)
         Me.Anordnen(Me.GroupBox7, Me.Label39, Me.txtWAIK, Me.Button17, Me.LinkLabel4, Me.optWAIKnutzen, Me.optLokalesDISM)
         Me.Anordnen(Me.GroupBox8, Me.Label16, Me.NumIndex, Me.LinkLabel5, Me.Label25, Me.txtSuchbegriff, Me.Label42,
             Me.cmbAktion, Me.Label17, Me.txtImage, Me.Button9, Me.Label18, Me.txtUpdates,
@@ -994,9 +995,9 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.GroupBox12, Me.chkUpdatesVerschieben, Me.cmbZeit, Me.cmbTag, Me.Label36, Me.Label35, Me.cmbOptionen,
             Me.Label34, Me.optEinstellungenEntfernen, Me.optWUNichtNutzen, Me.optWUNutzen, Me.optAutoUpdateAufWin10Verhindern)
         Me.Anordnen(Me.GroupBox13, Me.optDritte, Me.optNetzwerkcomputer, Me.optLokal)
-        Me.Anordnen(Me.GroupBox14, Me.chkNTFS, Me.txtGrößeMB, Me.Label26, Me.Label27, Me.lblLaufwerkDatenpartition, Me.txtLaufwerkDatenpartition,
-            Me.optNurKopieren, Me.optPartitionierung)
-        Me.Anordnen(Me.GroupBox15, Me.txtProductKey, Me.lblVolumeLabel)
+        Me.Anordnen(Me.GroupBox14, Me.optPartitionierung, Nothing, Me.optNurKopieren, Nothing, Me.lblLaufwerkDatenpartition, Me.txtLaufwerkDatenpartition, Nothing,
+            Me.Label26, Nothing, Me.Label27, Me.txtGrößeMB, Nothing, Me.chkNTFS)
+        Me.Anordnen(Me.GroupBox15, Me.lblVolumeLabel, Me.txtProductKey)
         Me.Anordnen(Me.GroupBox16, Me.txtDatei, Me.cmbProdukte, Me.cmbInstallationsphase, Me.cmbSprache, Me.txtBeschreibung, Me.txtParameter,
             Me.Button20, Me.Label47, Me.Label46, Me.Label50, Me.Label51, Me.Label53,
             Me.Label54, Me.chkLöschenVerhindern)
@@ -1032,8 +1033,8 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.GroupBox40, Me.Label178, Me.lblSQlServer, Me.Label177, Me.lblDatenbank)
         Me.Anordnen(Me.GroupBox42, Me.optStationär, Me.optPortable)
         Me.Anordnen(Me.GroupBox43, Me.chkZusätzlicheKomponenten, Me.chkKomponentenVorhanden, Me.txtPfadKomponenten, Me.Button50)
-        Me.Anordnen(Me.GroupBox44, Me.chkProxy, Me.optProxyStandardeinstellungen, Me.optProxyBenutzerdefinierteEinstellungen, Me.Label187, Me.txtProxy, Me.Label184,
-            Me.txtProxyPort, Me.Label231, Me.txtProxyBenutzername, Me.Label232, Me.txtProxyPasswort)
+        Me.Anordnen(Me.GroupBox44, Me.chkProxy, Nothing, Me.optProxyStandardeinstellungen, Me.optProxyBenutzerdefinierteEinstellungen, Nothing, Me.Label187, Me.txtProxy, Me.Label184,
+            Me.txtProxyPort, Nothing, Me.Label231, Me.txtProxyBenutzername, Me.Label232, Me.txtProxyPasswort)
         Me.Anordnen(Me.GroupBox45, Me.chkNeustartSpäter, Me.chkSystemsteuerung, Me.chkDesktop, Me.chkHotkey)
         Me.Anordnen(Me.GroupBox46, Me.lblKBAusschluss, Me.lblGefundeneUpdatesfürAusschluss)
         Me.Anordnen(Me.GroupBox47, Me.lbProdukte, Me.lnkProdukteAktualisieren, Me.LinkLabel10, Me.optHybrid, Me.optOffline, Me.optOnline)
@@ -1046,10 +1047,10 @@ Partial Class frmWillkommen2
             Me.Label237, Me.lblVersionWMI, Me.Label236, Me.lblSPWMI, Me.Label235, Me.lblArchitekturWMI,
             Me.Label234, Me.lblProzessorWMI)
         Me.Anordnen(Me.GroupBox53, Me.Label230, Me.txtTreiberNetzwerkcomputer, Me.Label241, Me.Label264, Me.txtPasswortTreiber)
-        Me.Anordnen(Me.GroupBox54, Me.cmbUSB, Me.LinkLabel2, Me.Label29)
+        Me.Anordnen(Me.GroupBox54, Me.Label29, Me.cmbUSB, Me.LinkLabel2)
         Me.Anordnen(Me.GroupBox55, Me.cmbWAIKDVD, Me.txtPfadWAIKDVD, Me.Button1, Me.LinkLabel1, Me.Label248, Me.Label249)
         Me.Anordnen(Me.GroupBox56, Me.txtPfadDVD, Me.Button2, Me.Label252)
-        Me.Anordnen(Me.GroupBox57, Me.cmb_Produktfamilie_Produkt, Me.Label255, Me.chkWSUSErfassung)
+        Me.Anordnen(Me.GroupBox57, Me.Label255, Me.cmb_Produktfamilie_Produkt, Nothing, Me.chkWSUSErfassung)
         Me.Anordnen(Me.GroupBox58, Me.trckSkalierung, Me.lblSkalierung)
         Me.Anordnen(Me.GroupBox59, Me.cmbSpracheSetup2)
         Me.Anordnen(Me.GroupBox60, Me.trckSkalierungSetup2, Me.lblSkalierungSetup2)
@@ -1071,7 +1072,7 @@ Partial Class frmWillkommen2
         Me.ResumeLayout(False)
     End Sub
 
-    'Legt die Steuerelemente einer Seite oder Gruppe der Reihe nach in ein FlowLayoutPanel.
+    'Legt die Steuerelemente einer Seite oder Gruppe der Reihe nach in ein FlowLayoutPanel; Nothing beginnt eine neue Zeile.
     Private Sub Anordnen(ByVal Behälter As System.Windows.Forms.Control, ByVal ParamArray Steuerelemente() As System.Windows.Forms.Control)
         Dim Fluss As New System.Windows.Forms.FlowLayoutPanel()
         If TypeOf Behälter Is System.Windows.Forms.GroupBox Then
@@ -1085,6 +1086,11 @@ Partial Class frmWillkommen2
             Fluss.AutoScroll = True
         End If
         For Each Element As System.Windows.Forms.Control In Steuerelemente
+            If Element Is Nothing Then
+                If Fluss.Controls.Count > 0 Then Fluss.SetFlowBreak(Fluss.Controls(Fluss.Controls.Count - 1), True)
+                Continue For
+            End If
+            Fluss.Controls.Add(Element)
             If TypeOf Element Is System.Windows.Forms.Label OrElse TypeOf Element Is System.Windows.Forms.ButtonBase Then
                 Element.AutoSize = True
                 Element.MaximumSize = New System.Drawing.Size(740, 400)
@@ -1097,7 +1103,6 @@ Partial Class frmWillkommen2
                 Element.Width = 260
             End If
         Next
-        Fluss.Controls.AddRange(Steuerelemente)
         Behälter.Controls.Add(Fluss)
     End Sub
 
