@@ -261,6 +261,7 @@ Public Class Tools
         GWC.Backupverzeichnis = Ziel & "Backup"
         GWC.PfadMountVerzeichnis = Ziel & "Mount"
         GWC.PfadQuelleWindowsDVD = Ziel & "DVD"
+        GWC.WindowsDVDLokal = Ziel & "DVD\"
         GWC.OfficeDVDLokal = Ziel & "Office\"
         GWC.WSUS_Unterordner_Updateverzeichnis = "WSUS"
         Treiber = "Treiber"

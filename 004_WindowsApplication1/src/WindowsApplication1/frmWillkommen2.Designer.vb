@@ -887,6 +887,8 @@ Partial Class frmWillkommen2
             Me.optProxyBenutzerdefinierteEinstellungen, Me.txtProxy, Me.txtProxyPort, Me.txtProxyBenutzername, Me.txtProxyPasswort, Me.lblLaufwerkDatenpartition, Me.txtLaufwerkDatenpartition}
             Eingabe.Enabled = False
         Next
+        Me.lbVerstecktKopierenWSUS.Visible = False
+        Me.lbVerstecktUpdateInfos.Visible = False
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel1.Height = 56
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Left
@@ -905,23 +907,23 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage04, Me.pgrAlleDateien, Me.pgrAktulleDatei, Me.lnkInfos, Me.rtbText, Me.lblText, Me.lblTitel2)
         Me.Anordnen(Me.TabPage05, Me.pgrVerzeichnisAufbereiten)
         Me.Anordnen(Me.TabPage06, Me.GroupBox16, Me.Label49, Me.Label48)
-        Me.Anordnen(Me.TabPage07, Me.GroupBox6, Me.Label24, Me.Label23, Me.Label31,
-            Me.Label30, Me.GroupBox8, Me.GroupBox7, Me.Label6, Me.Button18, Me.cmbSystem,
+        Me.Anordnen(Me.TabPage07, Me.Label23, Nothing, Me.Label24, Nothing, Me.GroupBox6, Nothing, Me.Label31,
+            Me.Label30, Me.GroupBox8, Nothing, Me.GroupBox7, Me.Label6, Me.Button18, Nothing, Me.cmbSystem,
             Me.Label15, Me.Button10, Me.lblProduktDVD, Me.lblStatus)
-        Me.Anordnen(Me.TabPage08, Me.Label21, Me.GroupBox9, Me.GroupBox10)
+        Me.Anordnen(Me.TabPage08, Me.Label21, Nothing, Me.Label20, Nothing, Me.GroupBox10, Nothing, Me.GroupBox9)
         Me.Anordnen(Me.TabPage09, Me.GroupBox54, Nothing, Me.GroupBox14, Nothing, Me.GroupBox15)
         Me.Anordnen(Me.TabPage10, Me.Label33, Me.Label32, Me.GroupBox12, Me.GroupBox11, Me.GroupBox48)
-        Me.Anordnen(Me.TabPage11, Me.Label37, Me.Button13, Me.Button14, Me.Button15, Me.Label40, Me.lbAuswahl,
-            Me.lbVorhandenNeu, Me.Label41, Me.lbVorhandenN, Me.lbVorhanden, Me.Label45)
+        Me.Anordnen(Me.TabPage11, Me.Label37, Nothing, Me.Label45, Nothing, Me.Label41, Nothing, Me.lbVorhandenNeu, Me.Button13, Me.Button14, Me.Button15, Nothing,
+            Me.Label40, Nothing, Me.lbAuswahl, Nothing, Me.lbVorhandenN, Me.lbVorhanden)
         Me.Anordnen(Me.TabPage12, Me.GroupBox33, Me.GroupBox34, Me.GroupBox35, Me.Label157, Me.Label156, Me.GroupBox58)
         Me.Anordnen(Me.TabPage13, Me.Label55, Me.Label52, Me.lbEntfernen)
-        Me.Anordnen(Me.TabPage14, Me.Label57, Me.Label59, Me.GroupBox4, Me.Button21, Me.Button22, Me.Button23,
-            Me.Button24, Me.lbKopierenNeu, Me.lbGefundenNeu, Me.GroupBox5)
-        Me.Anordnen(Me.TabPage15, Me.Label58, Me.Label56, Me.Button25, Me.Button26, Me.Button27, Me.Label66,
-            Me.lbAuswahlSequenz, Me.lbVorhandenSequenz, Me.Label67)
-        Me.Anordnen(Me.TabPage16, Me.Label72, Me.Label71, Me.GroupBox3, Me.GroupBox17, Me.txtSuchReihenfolge, Me.txtSuchSelektion,
-            Me.Button28, Me.Button29, Me.Button30, Me.Label73, Me.lbReihenfolge, Me.lbSelektion,
-            Me.Label74)
+        Me.Anordnen(Me.TabPage14, Me.Label59, Nothing, Me.lbGefundenNeu, Me.Button24, Me.Button23, Me.Button22, Me.Button21, Nothing,
+            Me.Label57, Nothing, Me.lbKopierenNeu, Nothing, Me.GroupBox5, Nothing, Me.GroupBox4)
+        Me.Anordnen(Me.TabPage15, Me.Label56, Nothing, Me.Label58, Nothing, Me.Label67, Nothing, Me.lbVorhandenSequenz, Me.Button25, Me.Button26, Me.Button27, Nothing,
+            Me.Label66, Nothing, Me.lbAuswahlSequenz)
+        Me.Anordnen(Me.TabPage16, Me.Label71, Nothing, Me.Label72, Nothing, Me.Label74, Me.txtSuchSelektion, Nothing, Me.lbSelektion, Me.Button28, Me.Button29, Me.Button30, Nothing,
+            Me.Label73, Me.txtSuchReihenfolge, Nothing, Me.lbReihenfolge, Nothing, Me.GroupBox3, Nothing,
+            Me.GroupBox17)
         Me.Anordnen(Me.TabPage17, Me.GroupBox18, Me.GroupBox19, Me.Label82, Me.Label84, Me.GroupBox20, Me.cmbOfficeVersion)
         Me.Anordnen(Me.TabPage18, Me.GroupBox21, Me.Label86, Me.Label85)
         Me.Anordnen(Me.TabPage19, Me.GroupBox23, Me.Label94, Me.Label95, Me.Label98, Me.Label99, Me.Label100,
@@ -937,8 +939,8 @@ Partial Class frmWillkommen2
             Me.lblSP, Me.lblOSVersion, Me.lblOS, Me.Label123, Me.Label124, Me.Label125,
             Me.Label126, Me.Label127, Me.cmdComputer)
         Me.Anordnen(Me.TabPage26, Me.lvBerichtWSUS, Me.Label130, Me.Label131, Me.Button61, Me.Button62)
-        Me.Anordnen(Me.TabPage27, Me.Button32, Me.GroupBox29, Me.GroupBox30, Me.Button33, Me.Button34, Me.Button35,
-            Me.Label144, Me.Label145, Me.lbKopierenWSUS, Me.lbGefundenWSUS, Me.lbVerstecktKopierenWSUS, Me.GroupBox49)
+        Me.Anordnen(Me.TabPage27, Me.Label145, Me.txtSuchGefundenWSUS, Nothing, Me.lbGefundenWSUS, Me.Button35, Me.Button34, Me.Button33, Me.Button32, Nothing,
+            Me.txtSuchKopierenWSUS, Nothing, Me.lbKopierenWSUS, Nothing, Me.GroupBox29, Nothing, Me.Label144, Nothing, Me.GroupBox30, Me.GroupBox49, Me.lbVerstecktKopierenWSUS)
         Me.Anordnen(Me.TabPage28, Me.GroupBox31, Me.Label147, Me.Label146, Me.GroupBox32, Me.optTempWSUSEntfernen, Me.optTempWSUSHerstellen)
         Me.Anordnen(Me.TabPage29, Me.Label158, Me.Label159, Me.GroupBox36, Me.GroupBox47, Me.Button45)
         Me.Anordnen(Me.TabPage30, Me.Label161, Me.Label160, Me.GroupBox37)
@@ -947,8 +949,8 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage33, Me.Label180, Me.Label179, Me.GroupBox42, Me.Label182, Me.Label183, Me.Button40,
             Me.txtUpdate, Me.Button41, Me.txtProgrammverzeichnis, Me.GroupBox45, Me.Label181)
         Me.Anordnen(Me.TabPage34, Me.Label186, Nothing, Me.Label185, Nothing, Me.GroupBox43, Nothing, Me.GroupBox44)
-        Me.Anordnen(Me.TabPage35, Me.Label188, Me.Button42, Me.Button43, Me.Button44, Me.Label189, Me.lbAuswahlBereinigung,
-            Me.lbUnterstütztBereinigung, Me.Label190, Me.Label191, Me.Label192, Me.Label193, Me.Label194,
+        Me.Anordnen(Me.TabPage35, Me.Label191, Nothing, Me.Label188, Nothing, Me.Label190, Nothing, Me.lbUnterstütztBereinigung, Me.Button42, Me.Button43, Me.Button44, Nothing,
+            Me.Label189, Nothing, Me.lbAuswahlBereinigung, Nothing, Me.Label192, Me.Label193, Me.Label194,
             Me.Label195, Me.Label196, Me.Label199)
         Me.Anordnen(Me.TabPage38, Me.Label201, Me.Label200, Me.GroupBox46, Me.rtbBeschreibungAusschluss, Me.Button46, Me.Button47,
             Me.Button48, Me.lbAusschluss, Me.lbUpdatesGefundenTitel, Me.Label139, Me.Button51, Me.Button52,
@@ -963,8 +965,8 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage47, Me.GroupBox52, Me.Label229, Me.Label228)
         Me.Anordnen(Me.TabPage48, Me.lblEinstiegÜberschrift, Nothing, Me.lblEinstiegText)
         Me.Anordnen(Me.TabPage49, Me.GroupBox53, Me.Label133, Me.Label121)
-        Me.Anordnen(Me.TabPage50, Me.Label246, Me.Label247, Me.Button8, Me.Button53, Me.Button54, Me.Button55,
-            Me.Label244, Me.lbAufgabenAusgewählt, Me.lbAufgabenVerfügbar, Me.Label245)
+        Me.Anordnen(Me.TabPage50, Me.Label247, Nothing, Me.Label246, Nothing, Me.Label245, Nothing, Me.lbAufgabenVerfügbar, Me.Button8, Me.Button53, Me.Button54, Me.Button55, Nothing,
+            Me.Label244, Nothing, Me.lbAufgabenAusgewählt)
         Me.Anordnen(Me.TabPage51, Me.Label250, Me.Label251, Me.GroupBox55, Me.GroupBox56)
         Me.Anordnen(Me.TabPage52, Me.Label253, Nothing, Me.Label254, Nothing, Me.GroupBox57)
         Me.Anordnen(Me.TabPage53, Me.Label257, Me.Label256, Me.Label258, Me.GroupBox60, Me.Label261, Me.Label262,
@@ -986,11 +988,11 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.GroupBox6, Me.optTreiber, Me.optInstPakete, Me.optBootDVD, Me.optWeitereDateien, Me.optProbleme, Me.optDiscard,
             Me.optIntegration, Me.optCommit, Me.optMount)
         Me.Anordnen(Me.GroupBox7, Me.Label39, Me.txtWAIK, Me.Button17, Me.LinkLabel4, Me.optWAIKnutzen, Me.optLokalesDISM)
-        Me.Anordnen(Me.GroupBox8, Me.Label16, Me.NumIndex, Me.LinkLabel5, Me.Label25, Me.txtSuchbegriff, Me.Label42,
-            Me.cmbAktion, Me.Label17, Me.txtImage, Me.Button9, Me.Label18, Me.txtUpdates,
-            Me.Button12, Me.Label19, Me.txtTreiber, Me.Button19, Me.txtSuchbegriffVerzeichnis, Me.optSuchbegriff)
-        Me.Anordnen(Me.GroupBox9, Me.Label22, Me.Label38, Me.Button11, Me.txtProduktDVD, Me.txtVolumeBezeichnung)
-        Me.Anordnen(Me.GroupBox10, Me.Label20, Me.optVerzeichnis, Me.optProduktDVDkopieren, Me.optProduktDVDbereitsKopiert)
+        Me.Anordnen(Me.GroupBox8, Me.Label16, Me.NumIndex, Me.LinkLabel5, Nothing, Me.Label25, Me.txtSuchbegriff, Nothing, Me.Label42,
+            Me.cmbAktion, Nothing, Me.Label17, Me.txtImage, Me.Button9, Nothing, Me.Label18, Me.txtUpdates,
+            Me.Button12, Nothing, Me.Label19, Me.txtTreiber, Me.Button19, Nothing, Me.optSuchbegriff, Me.txtSuchbegriffVerzeichnis)
+        Me.Anordnen(Me.GroupBox9, Me.Label22, Nothing, Me.txtProduktDVD, Me.Button11, Nothing, Me.Label38, Nothing, Me.txtVolumeBezeichnung)
+        Me.Anordnen(Me.GroupBox10, Me.optVerzeichnis, Me.optProduktDVDkopieren, Me.optProduktDVDbereitsKopiert)
         Me.Anordnen(Me.GroupBox11, Me.txtWUAComputer, Me.txtAdminPasswort, Me.lblAdminkonto, Me.optWUNetzwerkPC, Me.optWULokalerPC)
         Me.Anordnen(Me.GroupBox12, Me.chkUpdatesVerschieben, Me.cmbZeit, Me.cmbTag, Me.Label36, Me.Label35, Me.cmbOptionen,
             Me.Label34, Me.optEinstellungenEntfernen, Me.optWUNichtNutzen, Me.optWUNutzen, Me.optAutoUpdateAufWin10Verhindern)
@@ -1013,8 +1015,8 @@ Partial Class frmWillkommen2
             Me.cmbKB, Me.cmbIDUpdateinformationen, Me.LinkLabel6, Me.Label266, Me.txtPasswortInformationen)
         Me.Anordnen(Me.GroupBox25, Me.optDieserPC, Me.optNetzPC, Me.Label113, Me.txtName, Me.Label270, Me.txtPasswortBericht)
         Me.Anordnen(Me.GroupBox27, Me.optRemotePC, Me.Label116, Me.txtRemoteComputer, Me.Label260, Me.txtPasswortFehlend)
-        Me.Anordnen(Me.GroupBox29, Me.lblVolumen, Me.Label135, Me.lblWSUSServer, Me.Label132, Me.Label134, Me.Label136,
-            Me.Label137, Me.Label138, Me.txtSuchKopierenWSUS, Me.txtSuchGefundenWSUS)
+        Me.Anordnen(Me.GroupBox29, Me.Label137, Me.Label134, Nothing, Me.Label132, Me.lblWSUSServer, Nothing, Me.Label136,
+            Me.Label135, Nothing, Me.Label138, Me.lblVolumen)
         Me.Anordnen(Me.GroupBox30, Me.Label140, Me.lblErs, Me.Label141, Me.lblGr, Me.Label142, Me.lblPFad,
             Me.Label143, Me.lblUrspr)
         Me.Anordnen(Me.GroupBox31, Me.Label149, Me.txtComputerTempWSUS, Me.Label148, Me.Label154, Me.txtWSUSServer, Me.Label150,
