@@ -17,7 +17,7 @@ Public Class frmWillkommen
     ''' repeats the icon and RemoteVerbindung steps and also ends, so the program never stays open
     ''' after a failure here.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Friend Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         Dim Tools As New Tools
 
@@ -671,7 +671,7 @@ Public Class frmWillkommen
     ''' <summary>
     ''' Opens the page for DEU or ENU only. Other languages do nothing.
     ''' </summary>
-    Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
+    Friend Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
         Try
             If SpracheDiesesSystem = "DEU" Then
                 Process.Start("https://www.facebook.com/GWC.NET")

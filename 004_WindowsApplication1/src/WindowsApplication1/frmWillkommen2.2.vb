@@ -37,20 +37,10 @@ Partial Public Class frmWillkommen2
     End Sub
 
     ''' <summary>
-    ''' The picture beside the navigation buttons opens the program's page, as on frmWillkommen
-    ''' (DEU or ENU only).
+    ''' The picture beside the navigation buttons opens the program's page, as on frmWillkommen.
     ''' </summary>
     Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
-        Try
-            If SpracheDiesesSystem = "DEU" Then
-                Process.Start("https://www.facebook.com/GWC.NET")
-            End If
-            If SpracheDiesesSystem = "ENU" Then
-                Process.Start("https://www.facebook.com/GWC.NET.Int")
-            End If
-        Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
-        End Try
+        frmWillkommen.PictureBox2_Click(sender, e)
     End Sub
     'Produktverzeichnis---------------------------------------------------------------------------------------------------------------------------------
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click

@@ -68,56 +68,10 @@ Partial Public Class frmWillkommen2
     End Sub
 
     ''' <summary>
-    ''' Exit routine, the same steps as frmWillkommen.Button2_Click.
+    ''' The program's exit routine is the one of frmWillkommen's End button.
     ''' </summary>
     Private Sub btnEnde_Click(sender As Object, e As EventArgs) Handles btnEnde.Click
-        Try
-            Balloon.DeleteIcon(NotifyIcon1, "", "", Balloon.BalloonMessageType.Info, 1)
-            Using oWrite As New StreamWriter(My.Application.Info.DirectoryPath & "\LangUpdate.txt", False, System.Text.Encoding.UTF8)
-                oWrite.WriteLine(Tool.RegLesen("Software\Solvaren\GWC.NET\", "GUI"))
-            End Using
-            Try
-                My.Computer.Registry.LocalMachine.DeleteSubKeyTree("Software\Solvaren\tmpSetup\")
-            Catch ex As Exception
-            End Try
-            If IsPortable Then
-                Try
-                    Dim Rechnername As String = My.Computer.Name.ToUpper
-                    Using parser As New FileIO.TextFieldParser(GWC.InfosTXT)
-                        parser.SetDelimiters(";")
-                        Do While Not parser.EndOfData
-                            Dim currentRow As String() = parser.ReadFields()
-                            If Strings.Left(currentRow(13), 7) = "Windows" And InStr(currentRow(13), "Defender", vbTextCompare) = 0 Then
-                                Rechnername = Replace(Replace(Replace(currentRow(19).ToUpper & "_" & currentRow(13) & "_" & currentRow(9), " ", "_"), "(", ""), ")", "")
-                            End If
-                        Loop
-                    End Using
-                    Directory.CreateDirectory(GWC.Backupverzeichnis)
-                    File.Copy(GWC.InfosTXT, Path.Combine(GWC.Backupverzeichnis, "Infos_" & Rechnername & ".txt"), True)
-                    File.Copy(GWC.UpdatesCSV, Path.Combine(GWC.Backupverzeichnis, "Updates_" & Rechnername & ".csv"), True)
-                    File.Copy(GWC.ExcludeTXT, Path.Combine(GWC.Backupverzeichnis, "Exclude_" & Rechnername & ".txt"), True)
-                Catch ex As Exception
-                End Try
-                If Tool.RegLesen("Software\Solvaren\GWC.NET\", "Portable") = "1" Then
-                    File.WriteAllText(My.Application.Info.DirectoryPath & "\Portable_Startauswahl.txt", If(Startauswahl = "Automatik" Or Startauswahl = "Manuell", Startauswahl & vbCrLf, ""), System.Text.Encoding.UTF8)
-                    File.Delete(My.Application.Info.DirectoryPath & "\GWC.reg")
-                    Dim rInfo As New ProcessStartInfo(Environ("windir") & "\system32\reg.exe", "export HKEY_LOCAL_MACHINE\Software\Solvaren\GWC.NET """ & My.Application.Info.DirectoryPath & "\GWC.reg""")
-                    rInfo.CreateNoWindow = True
-                    rInfo.WindowStyle = ProcessWindowStyle.Hidden
-                    Process.Start(rInfo).WaitForExit()
-                    My.Computer.Registry.LocalMachine.DeleteSubKeyTree("Software\Solvaren\GWC.NET\")
-                End If
-            End If
-            If Tool.IsAdmin = True Then Tool.RegSchreiben("Software\Solvaren\GWC.NET", "RemoteVerbindung", "0")
-            Tool.NichtNotwendigeDateienAufräumen()
-            Me.Close()
-            End
-        Catch ex As Exception
-            If Tool.IsAdmin = True Then Tool.RegSchreiben("Software\Solvaren\GWC.NET", "RemoteVerbindung", "0")
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
-            Me.Dispose()
-            End
-        End Try
+        frmWillkommen.Button2_Click(sender, e)
     End Sub
 
 End Class
