@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' Works the uninstaller as a user would: an installation in the registry and folders of the run, message
 ''' boxes answered, buttons clicked. Sub Main starts Deinstaller.exe in a process of its own for the jobs that

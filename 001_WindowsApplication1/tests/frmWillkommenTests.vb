@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports Microsoft.Win32
 Imports WindowsApplication1
 Imports Xunit
 

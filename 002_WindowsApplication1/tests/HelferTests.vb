@@ -1,4 +1,3 @@
-Imports System.IO
 Imports WindowsApplication1
 Imports Xunit
 

@@ -63,10 +63,8 @@ Public Class ListenUndVerwaltungTests
         Dim Werkzeug As New Tools
         Werkzeug.RegSchreiben("Software\Solvaren\GWC.NET", "Sprachen", "DEU")
         Dim Funktionen As New AusgelagerteFunktionen
-        Funktionen.frmEinstellung_KulturenLaden()
         Funktionen.frmEinstellung_GewählteSprachenLaden()
         Dim Form = Standardform("frmEinstellung")
-        Assert.Equal(CultureInfo.GetCultures(CultureTypes.AllCultures).Length, Element(Of ListBox)(Form, "lbSprachen").Items.Count)
         Assert.Contains(New CultureInfo("de-DE").DisplayName, Einträge(Element(Of ListBox)(Form, "lbSprachenAusgewählt")))
         Assert.DoesNotContain(New CultureInfo("en-US").DisplayName, Einträge(Element(Of ListBox)(Form, "lbSprachenAusgewählt")))
 

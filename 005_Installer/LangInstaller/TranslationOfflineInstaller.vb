@@ -1,8 +1,8 @@
 ''' <summary>
 ''' Texts of the offline installer by number, German (DEU) and English (ENU). The numbers are the
-''' installer's own (they differ from Lang.Translation). Unknown numbers give text 0, other
-''' languages the English texts. 84 and 99 are the code of the type "other" in the CSV lists, the
-''' same in both languages.
+''' installer's own (they differ from Lang.Translation). Number 0 and unknown numbers give
+''' "Keine Angabe" / "Not specified"; other languages get the English texts. 84 and 99 are the code of the type
+''' "other" in the CSV lists, as the main program writes it there (its text 99).
 ''' </summary>
 Public Class TranslationOfflineInstaller
 
@@ -31,7 +31,7 @@ Public Class TranslationOfflineInstaller
             Case 102 : Return "Keine Beschreibung vorhanden"
             Case 103 : Return "Wiederherstellungspunkt angelegt."
             Case 104 : Return "Wiederherstellungspunkt konnte nicht angelegt werden."
-            Case 105 : Return "Installation gestartet."
+            Case 105 : Return "Offline-Installer gestartet."
             Case 106 : Return "Offline-Installation"
             Case 107 : Return "Systemsprache:"
             Case 108 : Return "System:"
@@ -57,7 +57,7 @@ Public Class TranslationOfflineInstaller
             Case 81 : Return "Operating system: "
             Case 82 : Return "64-bit system detected."
             Case 83 : Return "Miscellaneous applications"
-            Case 84, 99 : Return "sonstige"
+            Case 84, 99 : Return "Miscellaneous"
             Case 91 : Return "Computer name: "
             Case 92 : Return "Number of entries phase 1 (service packs): "
             Case 93 : Return "Number of entries phase 2 (prerequisites): "
@@ -69,7 +69,7 @@ Public Class TranslationOfflineInstaller
             Case 102 : Return "No description available"
             Case 103 : Return "Restore point created."
             Case 104 : Return "Restore point could not be created."
-            Case 105 : Return "Installation started."
+            Case 105 : Return "Offline installer started."
             Case 106 : Return "Offline installation"
             Case 107 : Return "System language:"
             Case 108 : Return "System:"

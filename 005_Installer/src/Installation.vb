@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Installs the lists of the three phases in order: phase 1 SP.csv, phase 2 Prereq.csv, phase 3
 ''' Install.csv. The rows for this system are in %TEMP%\Phase_1..3.txt (written by

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports System.Xml.Linq
-Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>

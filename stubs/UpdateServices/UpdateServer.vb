@@ -3,8 +3,6 @@
 ' the folder that the environment variable WSUS_DATA names: updates.xml (the server's updates;
 ' Decline writes back into it) and computers.xml (the computer targets). Formats in the README,
 ' "Stand-ins". The WSUS database (SUSDB) is not part of it. Only members the parts call.
-Imports System.Collections.Specialized
-Imports System.Globalization
 
 Namespace Microsoft.UpdateServices.Administration
 

@@ -3,8 +3,6 @@
 ' 006's WUApiLib.vb and works on the update catalogue of the run: the XML file catalog.xml in the
 ' folder that the environment variable WUA_DATA names (format in the README, "Stand-ins").
 ' Downloads go to %windir%\SoftwareDistribution\Download\<UpdateID>. Only members the parts call.
-Imports System.Globalization
-Imports System.Runtime.InteropServices
 
 Namespace WUApiLib
 

@@ -4,7 +4,6 @@
 ' with WindowsInstaller = 1, as Windows Installer registers them. ProductName is its DisplayName,
 ' the other properties (Version as packed number, PackageCode, URLUpdateInfo) are its values of
 ' the same name.
-Imports Microsoft.Win32
 
 <Runtime.InteropServices.ProgId("WindowsInstaller.Installer")>
 Public Class Installer

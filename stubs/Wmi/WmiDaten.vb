@@ -5,7 +5,6 @@
 '                             by an empty line (e.g. Win32_OperatingSystem.txt, Win32_Share.txt).
 '   <WMI_DATA>\<Computer>\    the same for a remote computer (ManagementScope "\\<Computer>\root\cimv2").
 '   <WMI_DATA>\calls.log      one line per method call that has no data to change (Win32Shutdown).
-Imports System.Text.RegularExpressions
 
 Namespace System.Management
 

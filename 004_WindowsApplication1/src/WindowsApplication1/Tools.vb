@@ -405,8 +405,8 @@ Public Class Tools
     End Sub
 
     ''' <summary>
-    ''' Jump lists belong to the Windows 7 taskbar, which this program's host does not have; the
-    ''' tasks stay reachable through the task tree, so nothing is registered.
+    ''' Jump lists are tasks of the Windows 7 taskbar (the Code Pack's JumpList), which no stand-in
+    ''' here holds; nothing is registered, and the tasks stay reachable through the task tree.
     ''' </summary>
     Sub Jumplists()
     End Sub
@@ -470,7 +470,6 @@ Public Class Tools
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         End Try
-        GWC.IsRunnningTask = False
         SperreStartmenüAufheben()
     End Sub
 

@@ -3,8 +3,10 @@ Namespace Global.WUApiLib
 
 
     ''' <summary>
-    ''' The values must stay as they are in the Windows Update Agent library.
+    ''' The scope GUID and name tie this enum to the Windows Update Agent type, so the values must
+    ''' stay as they are in that library.
     ''' </summary>
+    <Runtime.InteropServices.TypeIdentifier("b596cc9f-56e5-419e-a622-e01bb457431e", "WUApiLib.ServerSelection")> _
     Public Enum ServerSelection
         ssDefault = 0
         ssManagedServer = 1
@@ -16,7 +18,7 @@ Namespace Global.WUApiLib
     ''' Only the members in use are declared. Each GUID must equal the library's interface ID, or
     ''' casting a returned object fails.
     ''' </summary>
-    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("3A56BFB8-576C-43F7-9335-FE4838FD7E37")> _
+    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.TypeIdentifier(), Runtime.InteropServices.Guid("3A56BFB8-576C-43F7-9335-FE4838FD7E37")> _
     Public Interface ICategoryCollection
         Inherits System.Collections.IEnumerable
 
@@ -30,7 +32,7 @@ Namespace Global.WUApiLib
 
     End Interface
 
-    <Runtime.InteropServices.ComImport(), Reflection.DefaultMember("Name"), Runtime.InteropServices.Guid("81DDC1B8-9D35-47A6-B471-5B80F519223B")> _
+    <Runtime.InteropServices.ComImport(), Reflection.DefaultMember("Name"), Runtime.InteropServices.TypeIdentifier(), Runtime.InteropServices.Guid("81DDC1B8-9D35-47A6-B471-5B80F519223B")> _
     Public Interface ICategory
 
         <Runtime.InteropServices.DispId(0)> _
@@ -38,7 +40,7 @@ Namespace Global.WUApiLib
 
     End Interface
 
-    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("6A92B07A-D821-4682-B423-5C805022CC4D"), Reflection.DefaultMember("Title")> _
+    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("6A92B07A-D821-4682-B423-5C805022CC4D"), Reflection.DefaultMember("Title"), Runtime.InteropServices.TypeIdentifier()> _
     Public Interface IUpdate
 
         <Runtime.InteropServices.DispId(0)> _
@@ -95,21 +97,21 @@ Namespace Global.WUApiLib
     ''' Each newer interface declares Title again with Shadows at DispId 0, so Title stays the
     ''' default member at every level.
     ''' </summary>
-    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("144FE9B0-D23D-4A8B-8634-FB4457533B7A"), Reflection.DefaultMember("Title")> _
+    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("144FE9B0-D23D-4A8B-8634-FB4457533B7A"), Runtime.InteropServices.TypeIdentifier(), Reflection.DefaultMember("Title")> _
     Public Interface IUpdate2
         Inherits IUpdate
         <Runtime.InteropServices.DispId(0)> _
         Shadows ReadOnly Property Title() As String
     End Interface
 
-    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("112EDA6B-95B3-476F-9D90-AEE82C6B8181"), Reflection.DefaultMember("Title")> _
+    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("112EDA6B-95B3-476F-9D90-AEE82C6B8181"), Runtime.InteropServices.TypeIdentifier(), Reflection.DefaultMember("Title")> _
     Public Interface IUpdate3
         Inherits IUpdate2
         <Runtime.InteropServices.DispId(0)> _
         Shadows ReadOnly Property Title() As String
     End Interface
 
-    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("27E94B0D-5139-49A2-9A61-93522DC54652"), Reflection.DefaultMember("Title")> _
+    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("27E94B0D-5139-49A2-9A61-93522DC54652"), Reflection.DefaultMember("Title"), Runtime.InteropServices.TypeIdentifier()> _
     Public Interface IUpdate4
         Inherits IUpdate3
         <Runtime.InteropServices.DispId(0)> _
@@ -122,7 +124,7 @@ Namespace Global.WUApiLib
         ReadOnly Property PerUser() As Boolean
     End Interface
 
-    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("54A2CB2D-9A0C-48B6-8A50-9ABB69EE2D02")> _
+    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("54A2CB2D-9A0C-48B6-8A50-9ABB69EE2D02"), Runtime.InteropServices.TypeIdentifier()> _
     Public Interface IUpdateDownloadContent
 
         <Runtime.InteropServices.DispId(1610743809)> _
@@ -131,7 +133,7 @@ Namespace Global.WUApiLib
     End Interface
 
 
-    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.Guid("BC5513C8-B3B8-4BF7-A4D4-361C0D8C88BA")> _
+    <Runtime.InteropServices.ComImport(), Runtime.InteropServices.TypeIdentifier(), Runtime.InteropServices.Guid("BC5513C8-B3B8-4BF7-A4D4-361C0D8C88BA")> _
     Public Interface IUpdateDownloadContentCollection
         Inherits System.Collections.IEnumerable
 
