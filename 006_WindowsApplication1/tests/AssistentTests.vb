@@ -39,7 +39,12 @@ Public Class AssistentTests
         Info.EnvironmentVariables("MONO_REGISTRY_PATH") = Registrierung
         Using P = Process.Start(Info)
             Dim Ausgabe = P.StandardOutput.ReadToEndAsync()
-            Assert.True(P.WaitForExit(60000), "Das Programm endet nicht: " & String.Join(" ", Argumente))
+            If Not P.WaitForExit(60000) Then
+                ' Left running, the child would keep its window and its pipes for the rest of the run.
+                P.Kill()
+                Assert.Fail("Das Programm endet nicht: " & String.Join(" ", Argumente))
+            End If
+            Assert.True(Ausgabe.Wait(10000), "Die Ausgabe endet nicht: " & String.Join(" ", Argumente))
             Return Ausgabe.Result
         End Using
     End Function

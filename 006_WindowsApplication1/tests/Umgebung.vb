@@ -37,6 +37,9 @@ Friend Module Umgebung
         Ordner2.SetValue("Common Programs", Path.Combine(Lauf, "Startmenue"))
         Ordner2.SetValue("Common Desktop", Path.Combine(Lauf, "Desktop"))
         File.WriteAllText(Path.Combine(Lauf, "wmi", "Win32_OperatingSystem.txt"), "Version=6.1.7601" & vbLf & "OSArchitecture=64-Bit" & vbLf & "OSLanguage=1033" & vbLf)
+        ' The window thread opens its X connection now, before any child process, and holds it: Xvfb resets
+        ' whenever its last client leaves, and a connection made while it resets (right after a child ended) fails.
+        Schritt(Sub() Application.DoEvents())
     End Sub
 
     Private Sub Setzen(Name As String, Wert As String)
@@ -54,15 +57,16 @@ Friend Module Umgebung
 
     Private ReadOnly Aufträge As New Concurrent.BlockingCollection(Of Action)
     Private Oberfläche As Thread
+    Private Blockiert As String
 
     ''' <summary>
     ''' Runs a step of the wizard in the one window thread of the tests (as under Application.Run, background
     ''' jobs report back to it); afterwards all its windows are dropped, so the next step starts with new ones.
     ''' </summary>
     Friend Sub Schritt(Ablauf As Action)
+        If Blockiert IsNot Nothing Then Throw New TimeoutException("Der Fensterthread hängt seit einem früheren Schritt: " & Blockiert)
         If Oberfläche Is Nothing Then
             Oberfläche = New Thread(Sub()
-                                        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
                                         For Each Auftrag In Aufträge.GetConsumingEnumerable()
                                             Auftrag()
                                         Next
@@ -74,6 +78,9 @@ Friend Module Umgebung
         Using Fertig As New ManualResetEventSlim
             Aufträge.Add(Sub()
                              Try
+                                 ' Inside the Try: an error here (e.g. no X display) fails the step; before, it ended the
+                                 ' thread silently (the test host keeps running) and the step waited for ever.
+                                 If Not TypeOf SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
                                  Ablauf()
                              Catch ex As Exception
                                  Fehler = ex
@@ -85,7 +92,11 @@ Friend Module Umgebung
                                  Fertig.Set()
                              End Try
                          End Sub)
-            Fertig.Wait()
+            ' A step that does not return (e.g. a window that nothing closes) fails the test instead of hanging the run.
+            If Not Fertig.Wait(TimeSpan.FromSeconds(90)) Then
+                Blockiert = "Fenster: " & String.Join(",", Application.OpenForms.Cast(Of Form).ToList().Select(Function(x) x.Name & x.Visible))
+                Throw New TimeoutException("Schritt endet nicht; " & Blockiert)
+            End If
         End Using
         If Fehler IsNot Nothing Then Throw New Exception(Fehler.Message, Fehler)
     End Sub
