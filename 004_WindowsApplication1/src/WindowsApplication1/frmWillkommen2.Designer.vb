@@ -952,11 +952,10 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage35, Me.Label191, Nothing, Me.Label188, Nothing, Me.Label190, Nothing, Me.lbUnterstütztBereinigung, Me.Button42, Me.Button43, Me.Button44, Nothing,
             Me.Label189, Nothing, Me.lbAuswahlBereinigung, Nothing, Me.Label192, Me.Label193, Me.Label194,
             Me.Label195, Me.Label196, Me.Label199)
-        Me.Anordnen(Me.TabPage38, Me.Label201, Me.Label200, Me.GroupBox46, Me.rtbBeschreibungAusschluss, Me.Button46, Me.Button47,
-            Me.Button48, Me.lbAusschluss, Me.lbUpdatesGefundenTitel, Me.Label139, Me.Button51, Me.Button52,
-            Me.Label4)
+        Me.Anordnen(Me.TabPage38, Me.Label201, Nothing, Me.Label200, Nothing, Me.GroupBox46, Nothing, Me.Label4, Nothing, Me.rtbBeschreibungAusschluss,
+            Me.Button51, Me.Button52)
         Me.Anordnen(Me.TabPage39, Me.GroupBox2, Me.Label203, Me.Label202)
-        Me.Anordnen(Me.TabPage40, Me.rtbBeschreibungAusschlussAusblenden, Me.lbUpdatesZumEinUndAusblenden, Me.Label176, Me.Label208)
+        Me.Anordnen(Me.TabPage40, Me.Label139, Me.rtbBeschreibungAusschlussAusblenden, Me.lbUpdatesZumEinUndAusblenden, Me.Label176, Me.Label208)
         Me.Anordnen(Me.TabPage41, Me.GroupBox50, Me.Label216, Me.Label217)
         Me.Anordnen(Me.TabPage43, Me.lvListeAlleDateien, Me.Label209, Me.Label210)
         Me.Anordnen(Me.TabPage44, Me.lvBericht2, Me.Label211, Me.Label212)
@@ -1038,7 +1037,8 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.GroupBox44, Me.chkProxy, Nothing, Me.optProxyStandardeinstellungen, Me.optProxyBenutzerdefinierteEinstellungen, Nothing, Me.Label187, Me.txtProxy, Me.Label184,
             Me.txtProxyPort, Nothing, Me.Label231, Me.txtProxyBenutzername, Me.Label232, Me.txtProxyPasswort)
         Me.Anordnen(Me.GroupBox45, Me.chkNeustartSpäter, Me.chkSystemsteuerung, Me.chkDesktop, Me.chkHotkey)
-        Me.Anordnen(Me.GroupBox46, Me.lblKBAusschluss, Me.lblGefundeneUpdatesfürAusschluss)
+        Me.Anordnen(Me.GroupBox46, Me.lblGefundeneUpdatesfürAusschluss, Nothing, Me.lbUpdatesGefundenTitel, Me.Button48, Nothing,
+            Me.lblKBAusschluss, Nothing, Me.lbAusschluss, Me.Button46, Me.Button47)
         Me.Anordnen(Me.GroupBox47, Me.lbProdukte, Me.lnkProdukteAktualisieren, Me.LinkLabel10, Me.optHybrid, Me.optOffline, Me.optOnline)
         Me.Anordnen(Me.GroupBox50, Me.Label214, Me.txtDateiWSUSVerzeichnis, Me.Button49, Me.Label215, Me.lblPhysischeDatei, Me.Label213,
             Me.lblDatenbankeintrag)
