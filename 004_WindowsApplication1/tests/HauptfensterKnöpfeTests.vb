@@ -65,6 +65,38 @@ Public Class HauptfensterKnöpfeTests
         Form.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Next on the exclusion page rewrites Exclude_KB.txt with each KB once, sorted, and adds to
+    ''' Exclude.txt the file of each KB that it does not hold yet; its message box is answered.
+    ''' The window's start reads the paths, so they are set after it.
+    ''' </summary>
+    <Fact>
+    Public Sub Ausschluss_WeiterSchreibtDieKBsEinmalSortiertUndNeueDateienDazu()
+        Dim Ordner = Laufordner()
+        Dim Fenster = Standardform("frmWillkommen2")
+        Fenster.Show()
+        GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
+        GWC.ExcludeKBTXT = Path.Combine(Ordner, "Exclude_KB.txt")
+        GWC.ExcludeTXT = Path.Combine(Ordner, "Exclude.txt")
+        File.WriteAllLines(GWC.InfosTXT, {Infozeile("4", "Update B", "/U/kb4.msu", "3"), Infozeile("2", "Update A", "/U/kb2.msu", "5")})
+        File.WriteAllLines(GWC.ExcludeKBTXT, {"7"})
+        File.WriteAllLines(GWC.ExcludeTXT, {"kb4.msu"})
+        Element(Of ListBox)(Fenster, "lbAusschluss").Items.AddRange({"4", "2", "4"})
+        GWC.Aktion = "updates_ausschließen"
+        Using Uhr As New Timer With {.Interval = 100}
+            AddHandler Uhr.Tick, Sub()
+                                     For Each Meldung In Application.OpenForms.OfType(Of Form).Where(Function(m) m.Modal).ToList()
+                                         Meldung.DialogResult = DialogResult.OK
+                                     Next
+                                 End Sub
+            Uhr.Start()
+            Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+        End Using
+        Assert.Equal({"2", "4"}, File.ReadAllLines(GWC.ExcludeKBTXT))
+        Assert.Equal({"kb4.msu", "kb2.msu"}, File.ReadAllLines(GWC.ExcludeTXT))
+        Fenster.Dispose()
+    End Sub
+
     Private Shared Sub Warten(Bedingung As Func(Of Boolean))
         Dim Beginn = DateTime.Now
         Do Until Bedingung() OrElse (DateTime.Now - Beginn).TotalSeconds > 20
