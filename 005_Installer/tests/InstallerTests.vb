@@ -157,19 +157,6 @@ Public Class InstallerTests
     End Sub
 
     <Fact>
-    Public Sub Phase_0_passiv_installiert_ohne_Übersicht()
-        Dim Ordner As String = Lauf()
-        File.WriteAllText(Path.Combine(Ordner, "inst", "Remote.txt"), "PC1;admin;geheim")
-        RegSetzen(Ordner, "Phase", "0")
-
-        ' The program ends by itself (no overview waits): phase 1 installed, restart for phase 2.
-        Assert.True(Starten(Ordner))
-        Assert.Equal({"wusa.exe KB100.msu /quiet /norestart"}, Aufrufe(Ordner))
-        Assert.Equal("2", RegWert(Ordner, Schlüssel, "Phase"))
-        Assert.Equal("C:\GWC\GWC_Neustart.cmd", RegWert(Ordner, RunSchlüssel, "GWC"))
-    End Sub
-
-    <Fact>
     Public Sub Installation_führt_jede_Datei_in_Phasenfolge_aus_mit_Neustarts()
         Dim Ordner As String = Lauf()
         File.WriteAllText(Path.Combine(Ordner, "inst", "Remote.txt"), "PC1;admin;geheim")
@@ -178,6 +165,11 @@ Public Class InstallerTests
         Dim Phasen As New List(Of String)
         Do While Starten(Ordner)
             Phasen.Add(RegWert(Ordner, Schlüssel, "Phase") & RegWert(Ordner, Schlüssel, "ExklNeustart"))
+            If Phasen.Count = 1 Then
+                ' Phase 0 (passive, Remote.txt) ends by itself, no overview waits: phase 1 installed, restart for phase 2.
+                Assert.Equal({"wusa.exe KB100.msu /quiet /norestart"}, Aufrufe(Ordner))
+                Assert.Equal("C:\GWC\GWC_Neustart.cmd", RegWert(Ordner, RunSchlüssel, "GWC"))
+            End If
             Assert.True(Phasen.Count < 6)
         Loop
 
