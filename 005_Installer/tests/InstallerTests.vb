@@ -35,16 +35,18 @@ Public Class InstallerTests
         File.WriteAllText(Path.Combine(Ordner, "wmi", "Win32_OperatingSystem.txt"), "Caption=Microsoft Windows 11 Pro" & vbLf & "OSArchitecture=64-Bit" & vbLf & "Version=10.0.22631" & vbLf & "CSDVersion=" & vbLf)
         Directory.CreateDirectory(Programmordner)
         Dim Zeit As Date = New Date(2024, 1, 1)
+        Dim Dateien As New List(Of String)
         For Each Liste In Listen
             File.WriteAllLines(Path.Combine(Programmordner, Liste.Key), Liste.Value)
             For Each Zeile In Liste.Value
                 Dim Datei As String = Path.Combine(Programmordner, Zeile.Split(";"c)(0))
                 File.WriteAllText(Datei, "#!/bin/sh" & vbLf & "echo ""$(basename ""$0"") $*"" >> ""$WINDIR_LOG""" & vbLf)
-                Process.Start("chmod", "+x """ & Datei & """").WaitForExit()
+                Dateien.Add("""" & Datei & """")
                 Zeit = Zeit.AddDays(1)
                 File.SetLastWriteTime(Datei, Zeit)
             Next
         Next
+        Process.Start("chmod", "+x " & String.Join(" ", Dateien)).WaitForExit()
         Return Ordner
     End Function
 
@@ -57,12 +59,14 @@ Public Class InstallerTests
         Setzen("MONO_EVENTLOG_TYPE", "local:" & Path.Combine(Ordner, "ev"))
     End Sub
 
-    ''' <summary>Copies the installer into the run folder and starts it like one boot; True when it asked WMI for a restart.</summary>
+    ''' <summary>Copies the installer into the run folder (on its first boot) and starts it like one boot; True when it asked WMI for a restart.</summary>
     Private Shared Function Starten(Ordner As String) As Boolean
         Dim Inst As String = Path.Combine(Ordner, "inst")
-        For Each Datei In Directory.GetFiles(Testordner).Where(Function(d) d.EndsWith("Installer.exe") OrElse {"LangInstaller.dll", "Wmi.dll", "Shell.dll", "WindowsInstaller.dll"}.Contains(Path.GetFileName(d)))
-            File.Copy(Datei, Path.Combine(Inst, Path.GetFileName(Datei)), True)
-        Next
+        If Not File.Exists(Path.Combine(Inst, "Installer.exe")) Then
+            For Each Datei In Directory.GetFiles(Testordner).Where(Function(d) d.EndsWith("Installer.exe") OrElse {"LangInstaller.dll", "Wmi.dll", "Shell.dll", "WindowsInstaller.dll"}.Contains(Path.GetFileName(d)))
+                File.Copy(Datei, Path.Combine(Inst, Path.GetFileName(Datei)), True)
+            Next
+        End If
         Dim Vorher As Integer = Neustarts(Ordner)
         Dim Start As New ProcessStartInfo("mono", """" & Path.Combine(Inst, "Installer.exe") & """") With {.UseShellExecute = False}
         Umgebung(Ordner, Sub(n, w) Start.EnvironmentVariables(n) = w)
@@ -90,15 +94,20 @@ Public Class InstallerTests
         Return File.ReadAllLines(Log).Select(Function(z) z.Replace(Path.Combine(Ordner, "inst") & "/", "")).ToArray
     End Function
 
-    ''' <summary>A value of the run's registry (Mono keeps HKLM as values.xml files).</summary>
+    ''' <summary>The file of a key of the run's registry (Mono keeps HKLM as values.xml files).</summary>
+    Private Shared Function RegDatei(Ordner As String, Pfad As String) As String
+        Return Path.Combine(Ordner, "reg", "LocalMachine", Pfad.TrimEnd("\"c).ToLowerInvariant.Replace("\", "/"), "values.xml")
+    End Function
+
+    ''' <summary>A value of the run's registry.</summary>
     Private Shared Function RegWert(Ordner As String, Pfad As String, Name As String) As String
-        Dim Datei As String = Path.Combine(Ordner, "reg", "LocalMachine", Pfad.TrimEnd("\"c).ToLowerInvariant.Replace("\", "/"), "values.xml")
+        Dim Datei As String = RegDatei(Ordner, Pfad)
         If Not File.Exists(Datei) Then Return Nothing
         Return XDocument.Load(Datei).Root.Elements("value").Where(Function(v) v.@name = Name).Select(Function(v) v.Value).FirstOrDefault()
     End Function
 
     Private Shared Sub RegSetzen(Ordner As String, ParamArray Werte As String())
-        Dim Datei As String = Path.Combine(Ordner, "reg", "LocalMachine", Schlüssel.ToLowerInvariant.Replace("\", "/"), "values.xml")
+        Dim Datei As String = RegDatei(Ordner, Schlüssel)
         Directory.CreateDirectory(Path.GetDirectoryName(Datei))
         Dim Xml As New XElement("values")
         For i As Integer = 0 To Werte.Length - 1 Step 2
