@@ -89,8 +89,10 @@ Public Class frmWillkommenTests
         Start.Environment("temp") = Ordner & "/temp"
         Start.Environment("WMI_DATA") = Ordner & "/wmi"
         Using p As Process = Process.Start(Start)
+            ' Read while it runs: a child that fills the stderr pipe would otherwise wait for ever.
+            Dim Fehler = p.StandardError.ReadToEndAsync()
             If Not p.WaitForExit(60000) Then p.Kill()
-            Assert.True(p.HasExited AndAlso p.ExitCode = 0, p.StandardError.ReadToEnd)
+            Assert.True(p.HasExited AndAlso p.ExitCode = 0, Fehler.Result)
         End Using
         Return Ordner
     End Function
