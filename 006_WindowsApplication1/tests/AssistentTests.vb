@@ -26,9 +26,7 @@ Public Class AssistentTests
 
     ''' <summary>Clicks a button; message boxes that it opens are closed and their texts kept.</summary>
     Private Shared Sub Klicken(Knopf As Button, Optional Meldungen As List(Of String) = Nothing)
-        Using Uhr As New Timer With {.Interval = 100}
-            AddHandler Uhr.Tick, Sub() MeldungenSchließen(Meldungen)
-            Uhr.Start()
+        Using Uhr = Meldungsuhr(Meldungen)
             Knopf.PerformClick()
         End Using
     End Sub

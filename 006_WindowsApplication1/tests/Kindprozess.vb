@@ -6,8 +6,7 @@
 Module Kindprozess
     Sub Main(args() As String)
         Dim Formulare = WindowsApplication1.My.MyProject.Forms
-        Dim Uhr As New Timer With {.Interval = 100}
-        AddHandler Uhr.Tick, Sub() MeldungenSchließen(Nothing)
+        Dim Uhr = Meldungsuhr(Nothing)
         Select Case args(0)
             Case "start"
                 AddHandler Uhr.Tick, Sub()
@@ -17,7 +16,6 @@ Module Kindprozess
                                              End
                                          End If
                                      End Sub
-                Uhr.Start()
                 Module1.Main()
             Case "abschluss"
                 Neustart = (args(3) = "neustart")
@@ -29,12 +27,10 @@ Module Kindprozess
                 Schritt8.lblProgrammOrdner.Text = args(2)
                 Schritt8.lblQuelle.Text = "Windows Update Agent"
                 AddHandler Schritt8.Shown, Sub() Schritt8.Button2.PerformClick()
-                Uhr.Start()
                 Application.Run(Schritt8)
             Case "abbrechen"
                 Dim Formular = CType(CallByName(Formulare, args(1), CallType.Get), Form)
                 AddHandler Formular.Shown, Sub() CType(Formular.Controls.Find(args(2), True)(0), Button).PerformClick()
-                Uhr.Start()
                 Application.Run(Formular)
         End Select
         Console.WriteLine("nicht beendet")

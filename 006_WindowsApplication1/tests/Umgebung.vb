@@ -104,9 +104,7 @@ Friend Module Umgebung
     ''' <summary>Processes the window messages of this thread until the condition holds; message boxes are closed and their texts kept.</summary>
     Friend Sub Warten(Bedingung As Func(Of Boolean), Optional Meldungen As List(Of String) = Nothing)
         Dim Ende = Date.Now.AddSeconds(60)
-        Using Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler Uhr.Tick, Sub() MeldungenSchließen(Meldungen)
-            Uhr.Start()
+        Using Uhr = Meldungsuhr(Meldungen)
             Do Until Bedingung()
                 If Date.Now > Ende Then Throw New TimeoutException("Schritt nicht erreicht; Meldungen: " & If(Meldungen Is Nothing, "", String.Join(" | ", Meldungen)) & "; Fenster: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
                 Application.DoEvents()
@@ -114,6 +112,14 @@ Friend Module Umgebung
             Loop
         End Using
     End Sub
+
+    ''' <summary>A started timer of this thread that closes the message boxes (MeldungenSchließen) every 100 ms.</summary>
+    Friend Function Meldungsuhr(Meldungen As List(Of String)) As System.Windows.Forms.Timer
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub() MeldungenSchließen(Meldungen)
+        Uhr.Start()
+        Return Uhr
+    End Function
 
     Friend Sub MeldungenSchließen(Meldungen As List(Of String))
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
