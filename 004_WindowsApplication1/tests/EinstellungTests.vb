@@ -47,7 +47,6 @@ Public Class EinstellungTests
     Public Sub Werkzeuge_ÖffnenDieFormulareDieZurückführenOderDieAufgabeImHauptfenster()
         Laufordner()
         ModulSetzen("SpracheDiesesSystem", "ENU")
-        Dim Austausch = CType(Modul("Austausch_Modulübergreifend"), BGW_Austausch)
 
         Werkzeug(815)
         Assert.Equal("einstellungen", Austausch.Sonstiges)

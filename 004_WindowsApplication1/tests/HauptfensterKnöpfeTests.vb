@@ -116,7 +116,7 @@ Public Class HauptfensterKnöpfeTests
             "<Update UpdateId=""00000000-0000-0000-0000-00000000000{0}"" Title=""{1}"" Description="""" UpdateClassificationTitle=""Updates"" ProductTitles=""{2}"" ProductFamilyTitles=""{3}"" IsApproved=""0"" IsDeclined=""0"" ArrivalDate=""2024-01-01""/>", Nr, Titel, Produkt, Familie)
         File.WriteAllText(Path.Combine(Ordner, "updates.xml"), "<Updates>" & Eintrag(1, "Windows 10 Preview A", "Windows 10", "Windows") & Eintrag(2, "Windows 10 Preview Z", "Windows 10", "Windows") &
                           Eintrag(3, "Windows 7 Preview B", "Windows 7", "Windows") & Eintrag(4, "Office Preview C", "Office 2016", "Office") & Eintrag(5, "Security Update for Windows 10", "Windows 10", "Windows") & "</Updates>")
-        Modul("Tool").RegSchreiben("Software\Solvaren\GWC.NET", "DeclineString", "Preview;")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "DeclineString", "Preview;")
         Dim Fenster = Standardform("frmWillkommen2")
         Fenster.Show()
         GWC.Aktion = "wsus_updates_ablehnen_einstiegsbild"

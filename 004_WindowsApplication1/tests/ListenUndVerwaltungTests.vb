@@ -71,7 +71,7 @@ Public Class ListenUndVerwaltungTests
         ' frmEinstellung takes the chosen language back from Sonstiges right after storing it.
         ModulSetzen("SpracheDiesesSystem", "ENU")
         Call New Sprache_GUI().SpracheGUIAuswahlRegistrySchreiben()
-        Assert.Equal("ENU", CType(Modul("Austausch_Modulübergreifend"), BGW_Austausch).Sonstiges)
+        Assert.Equal("ENU", Austausch.Sonstiges)
         Assert.StartsWith("ENU;", Werkzeug.RegLesen("Software\Solvaren\GWC.NET", "GUI"))
     End Sub
 

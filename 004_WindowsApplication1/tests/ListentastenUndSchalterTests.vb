@@ -104,7 +104,6 @@ Public Class ListentastenUndSchalterTests
         Assert.Equal("temp_wsus_hinzufügen", GWC.Aktion)
 
         ' USBStickErstellen asks for the data partition by this flag before it reads the options.
-        Dim Austausch = CType(Modul("Austausch_Modulübergreifend"), BGW_Austausch)
         Dim Datenpartition = Element(Of TextBox)(Form, "txtLaufwerkDatenpartition")
         Element(Of RadioButton)(Form, "optPartitionierung").Checked = True
         Assert.True(Austausch.USBStickPartitionieren And Not Austausch.USBStickNurDatenKopieren And Datenpartition.Enabled)

@@ -41,6 +41,18 @@ Public Module Programm
         Return CType(Modul("GWC"), WindowsApplication1.GWC_Instanz)
     End Function
 
+    Public Function Austausch() As WindowsApplication1.BGW_Austausch
+        Return CType(Modul("Austausch_Modulübergreifend"), WindowsApplication1.BGW_Austausch)
+    End Function
+
+    Public Function SpracheGUI() As Lang.Translation
+        Return CType(Modul("SpracheGUI"), Lang.Translation)
+    End Function
+
+    Public Function Tool() As WindowsApplication1.Tools
+        Return CType(Modul("Tool"), WindowsApplication1.Tools)
+    End Function
+
     ''' <summary>The default instance (My.Forms.Name) that the program's code means by the bare form name.</summary>
     Public Function Standardform(Name As String) As Form
         Dim Forms = App.GetType("My.MyProject").GetProperty("Forms", Alle).GetValue(Nothing)

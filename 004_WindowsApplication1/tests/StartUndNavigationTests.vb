@@ -18,7 +18,6 @@ Public Class StartUndNavigationTests
     <Fact>
     Public Sub Start_ErsterLaufZeigtSetupSpätererLaufDieWillkommensseite()
         Laufordner()
-        Dim Tool = DirectCast(Modul("Tool"), Tools)
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "1")
         Dim Fenster = Hauptfenster()
         Assert.Equal("setup_schritt_0", GWC.Aktion)
@@ -39,7 +38,6 @@ Public Class StartUndNavigationTests
     <Fact>
     Public Sub Aufgabe_FavoritenSchreibtWeiterDieAuswahlInDenBaum()
         Laufordner()
-        Dim Tool = DirectCast(Modul("Tool"), Tools)
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTextIndex", "")
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTagIndex", "")

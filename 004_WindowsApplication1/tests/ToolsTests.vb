@@ -28,7 +28,6 @@ Public Class ToolsTests
     Public Sub DownloadFormatieren_EintragFürDieWarteschlange()
         Dim Ordner = Laufordner()
         Dim Tool As New Tools
-        Dim Austausch = CType(Modul("Austausch_Modulübergreifend"), BGW_Austausch)
         Austausch.Downloadeintrag = ""
 
         Tool.DownloadFormatieren("http://server/a/kb1-x64_abc.cab", Ordner, "http://info", "Titel 1", "Text", "01.02.2024", "id-1", "x")
@@ -120,6 +119,6 @@ Public Class ToolsTests
     End Sub
 
     Private Shared Function SpracheGUIText(Nummer As Integer) As String
-        Return CType(Modul("SpracheGUI"), Lang.Translation).GetText("DEU", Nummer)
+        Return SpracheGUI.GetText("DEU", Nummer)
     End Function
 End Class

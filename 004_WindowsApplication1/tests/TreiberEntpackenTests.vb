@@ -24,7 +24,7 @@ Public Class TreiberEntpackenTests
         Dim Funktion = Activator.CreateInstance(App.GetType("WindowsApplication1.BGW_Funktionen"))
         Aufrufen(Funktion, "bgw_TreiberEntpacken", New BackgroundWorker With {.WorkerReportsProgress = True}, New DoWorkEventArgs(Nothing))
 
-        Dim Ziel = Path.Combine(Gerät, CType(Modul("SpracheGUI"), Lang.Translation).GetText("DEU", 829))
+        Dim Ziel = Path.Combine(Gerät, SpracheGUI.GetText("DEU", 829))
         Assert.Equal("[Version]", File.ReadAllText(Path.Combine(Ziel, "netz.inf")))
     End Sub
 End Class
