@@ -9,11 +9,6 @@ Imports Xunit
 ''' </summary>
 Public Class HauptfensterKnöpfeTests
 
-    ' A row of Infos.txt: 1 the KB, 3 the title, 5 the file, 8 the size in MB, 12/13 the categories.
-    Private Shared Function Infozeile(KB As String, Titel As String, Datei As String, Größe As String, Optional Kategorie As String = "Updates", Optional Vorher As String = "") As String
-        Return String.Join(";", {"", KB, "", Titel, "", Datei, "", "", Größe, "", "", "", Vorher, Kategorie})
-    End Function
-
     ''' <summary>Clicks a button as the user does, on its page (a hidden page's button takes no click).</summary>
     Private Shared Sub Klick(Form As Form, Knopf As String)
         Dim Taste = Element(Of Button)(Form, Knopf)

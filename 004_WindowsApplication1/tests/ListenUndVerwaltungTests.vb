@@ -6,11 +6,6 @@ Imports Xunit
 
 Public Class ListenUndVerwaltungTests
 
-    ' A row of Infos.txt: field 4 the description, 5 the file, 8 the size in MB.
-    Private Shared Function Infozeile(Datei As String, Größe As String) As String
-        Return String.Join(";", {"", "", "", "", "Beschreibung", Datei, "", "", Größe})
-    End Function
-
     <Fact>
     Public Sub Favoriten_NurAufgabenOhneEinzugUndJedeEinmal()
         Laufordner()
@@ -37,9 +32,9 @@ Public Class ListenUndVerwaltungTests
         ModulSetzen("SpracheDiesesSystem", "DEU")
         GWC.UpdatesCSV = Path.Combine(Ordner, "Updates.csv")
         GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
-        File.WriteAllLines(GWC.InfosTXT, {Infozeile("/U/a.msu", "1")})
+        File.WriteAllLines(GWC.InfosTXT, {Infozeile("", "", "/U/a.msu", "1", Beschreibung:="Beschreibung")})
         ' The dialog reads this same list under %temp%, written the way it names it.
-        File.WriteAllLines(Environment.GetEnvironmentVariable("temp") + "\Infos.txt", {Infozeile("/U/a.msu", "1")})
+        File.WriteAllLines(Environment.GetEnvironmentVariable("temp") + "\Infos.txt", {Infozeile("", "", "/U/a.msu", "1", Beschreibung:="Beschreibung")})
         Dim Form = Standardform("frmVerwaltung")
         Dim Liste = Element(Of ListBox)(Form, "lbUpdatesVerarbeiten"), Versteckt = Element(Of ListBox)(Form, "lbVersteckt")
         Liste.Items.AddRange({"a.msu", "b.msu"})

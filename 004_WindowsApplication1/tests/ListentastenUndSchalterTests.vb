@@ -50,7 +50,7 @@ Public Class ListentastenUndSchalterTests
 
         ' Exclusions: F6 takes the KB of the selected title, the exclusion list has no "all" (F5).
         GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
-        File.WriteAllLines(GWC.InfosTXT, {";KB7;;Update 7;Beschreibung 7;/U/kb7.msu", ";KB9;;Update 9;Beschreibung 9;/U/kb9.msu"})
+        File.WriteAllLines(GWC.InfosTXT, {Infozeile("KB7", "Update 7", "/U/kb7.msu", "", Beschreibung:="Beschreibung 7"), Infozeile("KB9", "Update 9", "/U/kb9.msu", "", Beschreibung:="Beschreibung 9")})
         Dim Titel = Element(Of ListBox)(Form, "lbUpdatesGefundenTitel"), Ausschluss = Element(Of ListBox)(Form, "lbAusschluss")
         Titel.Items.AddRange({"Update 7", "Update 9"})
         Taste(Titel, Keys.F5)

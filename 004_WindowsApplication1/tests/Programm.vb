@@ -41,6 +41,11 @@ Public Module Programm
         Return CType(Modul("GWC"), WindowsApplication1.GWC_Instanz)
     End Function
 
+    ''' <summary>A row of Infos.txt: 1 the KB, 3 the title, 4 the description, 5 the file, 8 the size in MB, 12/13 the categories.</summary>
+    Public Function Infozeile(KB As String, Titel As String, Datei As String, Größe As String, Optional Kategorie As String = "Updates", Optional Vorher As String = "", Optional Beschreibung As String = "") As String
+        Return String.Join(";", {"", KB, "", Titel, Beschreibung, Datei, "", "", Größe, "", "", "", Vorher, Kategorie})
+    End Function
+
     Public Function Austausch() As WindowsApplication1.BGW_Austausch
         Return CType(Modul("Austausch_Modulübergreifend"), WindowsApplication1.BGW_Austausch)
     End Function
