@@ -391,8 +391,10 @@ Partial Public Class frmWillkommen2
         If lblVol.Text <= 0 Then lblVol.Text = 0
     End Sub
 
+    ' F6-F8 reach these lists through the form (KeyPreview, frmInstallationAuswahl_KeyDown), so the
+    ' lists add only F5.
     Private Sub lbGefunden_KeyDown(sender As Object, e As KeyEventArgs) Handles lbGefunden.KeyDown, lbKopieren.KeyDown
-        Listentaste(e, AddressOf EinträgeÜbernehmen_Alle_Download, AddressOf EinträgeÜbernehmen_Einzeln_Download, AddressOf EinträgeZurücknehmen_Alle_Download, AddressOf EinträgeZurücknehmen_Einzeln_Download)
+        Listentaste(e, AddressOf EinträgeÜbernehmen_Alle_Download, Nothing, Nothing, Nothing)
     End Sub
 
     ''' <summary>
