@@ -230,13 +230,7 @@ Partial Public Class frmWillkommen2
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
-            Dim bfolder As New FolderBrowserDialog
-            bfolder.Description = SpracheGUI.GetText(SpracheDiesesSystem, 454)
-            bfolder.ShowDialog()
-            If bfolder.SelectedPath.ToString <> "" Then
-                txtPfadWAIKDVD.Text = bfolder.SelectedPath.ToString
-                Tool.RegSchreiben("Software\Solvaren\GWC.NET", "WAIK", bfolder.SelectedPath.ToString)
-            End If
+            If VerzeichnisAuswählen(txtPfadWAIKDVD, 454) Then Tool.RegSchreiben("Software\Solvaren\GWC.NET", "WAIK", txtPfadWAIKDVD.Text)
         Catch ex As Exception
             MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         End Try
@@ -246,10 +240,7 @@ Partial Public Class frmWillkommen2
     ''' Windows DVD page: the source folder of the DVD (Next reads txtPfadDVD).
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        Dim bfolder As New FolderBrowserDialog
-        bfolder.Description = SpracheGUI.GetText(SpracheDiesesSystem, 1382)
-        bfolder.ShowDialog()
-        If bfolder.SelectedPath.ToString <> "" Then txtPfadDVD.Text = bfolder.SelectedPath.ToString
+        VerzeichnisAuswählen(txtPfadDVD, 1382)
     End Sub
 
     ''' <summary>

@@ -360,14 +360,16 @@ Partial Public Class frmWillkommen2
     End Sub
 
     ''' <summary>
-    ''' Setup: a folder for a path box; cancelling keeps the path shown.
+    ''' A folder for a path box; cancelling keeps the path shown. True when a folder was chosen.
     ''' </summary>
-    Private Sub VerzeichnisAuswählen(ByVal Feld As TextBox, ByVal Textnummer As Integer)
+    Private Function VerzeichnisAuswählen(ByVal Feld As TextBox, ByVal Textnummer As Integer) As Boolean
         Dim fbd As New FolderBrowserDialog
         fbd.Description = SpracheGUI.GetText(SpracheDiesesSystem, Textnummer)
         fbd.ShowDialog()
-        If fbd.SelectedPath.ToString <> "" Then Feld.Text = fbd.SelectedPath.ToString
-    End Sub
+        If fbd.SelectedPath.ToString = "" Then Return False
+        Feld.Text = fbd.SelectedPath.ToString
+        Return True
+    End Function
 
     Private Sub Button40_Click(sender As System.Object, e As System.EventArgs) Handles Button40.Click
         VerzeichnisAuswählen(txtUpdate, 1160)
