@@ -331,33 +331,49 @@ Partial Public Class frmWillkommen2
     End Sub
 
     ''' <summary>
-    ''' Size of a found update in MB, from field 8 of its row in Infos.txt (field 5 holds the file);
-    ''' 0 when no row names it.
+    ''' Sizes of the updates in MB by file name, from Infos.txt (field 5 holds the file, field 8 the
+    ''' size). The first row of a file whose size is a number counts; rows that fail are skipped.
     ''' </summary>
-    Private Function GrößeDownload(ByVal Eintrag As String) As Double
+    Private Function GrößenDownload() As Dictionary(Of String, Double)
+        Dim Größen As New Dictionary(Of String, Double)
         Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
             MyReader.TextFieldType = FileIO.FieldType.Delimited
             MyReader.SetDelimiters(";")
             While Not MyReader.EndOfData
                 Try
                     Dim currentRow As String() = MyReader.ReadFields()
-                    If Path.GetFileName(currentRow(5)) = Eintrag Then Return CDbl(currentRow(8))
+                    Dim Datei As String = Path.GetFileName(currentRow(5))
+                    If Not Größen.ContainsKey(Datei) Then Größen.Add(Datei, CDbl(currentRow(8)))
                 Catch ex As Exception
                 End Try
             End While
         End Using
-        Return 0
+        Return Größen
+    End Function
+
+    ''' <summary>
+    ''' Size of a found update in MB; 0 when no row of Infos.txt names it.
+    ''' </summary>
+    Private Function GrößeDownload(ByVal Eintrag As String) As Double
+        Dim Größe As Double
+        GrößenDownload().TryGetValue(Eintrag, Größe)
+        Return Größe
     End Function
 
     ''' <summary>
     ''' Replaces the download list by every found update; lblVol holds the total size in MB.
+    ''' Infos.txt is read once, at the first entry.
     ''' </summary>
     Private Sub EinträgeÜbernehmen_Alle_Download()
         lbKopieren.Items.Clear()
         lblVol.Text = 0
+        Dim Größen As Dictionary(Of String, Double) = Nothing
+        Dim Größe As Double
         For i = 0 To lbGefunden.Items.Count - 1
             lbKopieren.Items.Add(lbGefunden.Items(i))
-            lblVol.Text += GrößeDownload(lbGefunden.Items(i).ToString)
+            If Größen Is Nothing Then Größen = GrößenDownload()
+            Größen.TryGetValue(lbGefunden.Items(i).ToString, Größe)
+            lblVol.Text += Größe
         Next
     End Sub
 
