@@ -1640,7 +1640,6 @@ Partial Public Class Startmenue_Instanz
                         For Position As Integer = 0 To frmWillkommen2.lbAufgabenVerfügbar.Items.Count - 1
                             If Trim(frmWillkommen2.lbAufgabenVerfügbar.Items(Position).ToString) = Aufgabe Then TagIndex.Add(Position.ToString) : Exit For
                         Next
-                        If Aufgabe.StartsWith("+ ") Then Aufgabe = Aufgabe.Substring(2)
                         For Textnummer As Integer = 1 To 2000
                             If SpracheGUI.GetText(SpracheDiesesSystem, Textnummer) = Aufgabe Then TextIndex.Add(Textnummer.ToString) : Exit For
                         Next
