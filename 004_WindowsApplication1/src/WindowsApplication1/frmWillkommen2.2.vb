@@ -615,13 +615,9 @@ Partial Public Class frmWillkommen2
     End Sub
 
     ' The task start and Back check these two options in code, which raises no Click; the inputs
-    ' then follow the option as on a click.
-    Private Sub optProduktDVDkopieren_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optProduktDVDkopieren.CheckedChanged
-        If optProduktDVDkopieren.Checked Then optDVD_Click(sender, e)
-    End Sub
-
-    Private Sub optProduktDVDbereitsKopiert_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optProduktDVDbereitsKopiert.CheckedChanged
-        If optProduktDVDbereitsKopiert.Checked Then optProduktDVDbereitsKopiert_Click(sender, e)
+    ' then follow the option as on a click (both Click handlers do the same).
+    Private Sub optProduktDVD_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optProduktDVDkopieren.CheckedChanged, optProduktDVDbereitsKopiert.CheckedChanged
+        If CType(sender, RadioButton).Checked Then optDVD_Click(sender, e)
     End Sub
     ''' <summary>
     ''' Each image action stores its key in GWC.Aktion and disables the inputs of the other actions.
