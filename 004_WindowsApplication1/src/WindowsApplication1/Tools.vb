@@ -478,15 +478,22 @@ Public Class Tools
     ''' "stick_erstellen".
     ''' </summary>
     Sub USBStick_erstellen()
-        frmWillkommen2.cmbUSB.Items.Clear()
-        For Each Laufwerk As DriveInfo In DriveInfo.GetDrives()
-            If Laufwerk.DriveType = DriveType.Removable AndAlso Laufwerk.IsReady Then frmWillkommen2.cmbUSB.Items.Add(Laufwerk.Name)
-        Next
-        If frmWillkommen2.cmbUSB.Items.Count > 0 Then frmWillkommen2.cmbUSB.Text = frmWillkommen2.cmbUSB.Items(0).ToString
+        WechsellaufwerkeEintragen(frmWillkommen2.cmbUSB)
         GWC.AktionVorher = GWC.Aktion
         GWC.Aktion = "stick_erstellen"
         frmWillkommen2.TabControl1.SelectTab(8)
         SperreStartmenüAufheben()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the ready removable drives in a combo box and chooses the first of them.
+    ''' </summary>
+    Sub WechsellaufwerkeEintragen(ByVal Auswahl As ComboBox)
+        Auswahl.Items.Clear()
+        For Each Laufwerk As DriveInfo In DriveInfo.GetDrives()
+            If Laufwerk.DriveType = DriveType.Removable AndAlso Laufwerk.IsReady Then Auswahl.Items.Add(Laufwerk.Name)
+        Next
+        If Auswahl.Items.Count > 0 Then Auswahl.Text = Auswahl.Items(0).ToString
     End Sub
 
     ''' <summary>

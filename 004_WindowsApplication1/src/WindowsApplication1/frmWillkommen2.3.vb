@@ -544,16 +544,9 @@ Partial Public Class frmWillkommen2
     ''' </summary>
     Private Sub lnkAuffrischenUSBStick_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkAuffrischenUSBStick.LinkClicked
         Dim Gespeichert As String = Tool.RegLesen("Software\Solvaren\GWC.NET", "USB-Stick")
-        cmbAuswahlUSBStick.Items.Clear()
         cmbAuswahlUSBStick.Text = ""
-        For Each Laufwerk As System.IO.DriveInfo In System.IO.DriveInfo.GetDrives
-            If Laufwerk.DriveType = IO.DriveType.Removable AndAlso Laufwerk.IsReady Then cmbAuswahlUSBStick.Items.Add(Laufwerk.Name)
-        Next
-        If cmbAuswahlUSBStick.Items.Contains(Gespeichert) Then
-            cmbAuswahlUSBStick.Text = Gespeichert
-        ElseIf cmbAuswahlUSBStick.Items.Count > 0 Then
-            cmbAuswahlUSBStick.Text = cmbAuswahlUSBStick.Items(0).ToString
-        End If
+        Tool.WechsellaufwerkeEintragen(cmbAuswahlUSBStick)
+        If cmbAuswahlUSBStick.Items.Contains(Gespeichert) Then cmbAuswahlUSBStick.Text = Gespeichert
     End Sub
 
     ''' <summary>
