@@ -107,7 +107,7 @@ Namespace Microsoft.UpdateServices.Administration
             End Get
         End Property
 
-        Private Function AlleUpdates() As List(Of Update)
+        Friend Function AlleUpdates() As List(Of Update)
             Return XDocument.Load(Updatedatei).Root.Elements("Update").Select(Function(e) New Update(e, Me)).ToList()
         End Function
 
@@ -153,10 +153,6 @@ Namespace Microsoft.UpdateServices.Administration
                 Ergebnis.Liste.Add(New ComputerTarget(Eintrag, Me))
             Next
             Return Ergebnis
-        End Function
-
-        Friend Function UpdateMitID(UpdateId As String) As Update
-            Return AlleUpdates().First(Function(u) String.Equals(u.Wert("UpdateId"), UpdateId, StringComparison.OrdinalIgnoreCase))
         End Function
     End Class
 
@@ -383,7 +379,7 @@ Namespace Microsoft.UpdateServices.Administration
         ''' </summary>
         Public Function GetUpdateInstallationInfoPerUpdate() As UpdateInstallationInfoCollection Implements IComputerTarget.GetUpdateInstallationInfoPerUpdate
             Dim Ergebnis As New UpdateInstallationInfoCollection
-            For Each ServerUpdate As IUpdate In Server.GetUpdates(ApprovedStates.NotApproved Or ApprovedStates.LatestRevisionApproved Or ApprovedStates.HasStaleUpdateApprovals Or ApprovedStates.Declined, Date.MinValue, Date.MaxValue, Nothing, Nothing)
+            For Each ServerUpdate As IUpdate In Server.AlleUpdates()
                 Dim UpdateId As String = ServerUpdate.Id.UpdateId.ToString()
                 Dim Status As UpdateInstallationState = UpdateInstallationState.Unknown
                 For Each Meldung As XElement In Eintrag.Elements("Installation")
@@ -391,7 +387,7 @@ Namespace Microsoft.UpdateServices.Administration
                         Status = CType([Enum].Parse(GetType(UpdateInstallationState), CStr(Meldung.Attribute("State"))), UpdateInstallationState)
                     End If
                 Next
-                Ergebnis.Liste.Add(New UpdateInstallationInfo(Status, UpdateId, Server))
+                Ergebnis.Liste.Add(New UpdateInstallationInfo(Status, ServerUpdate))
             Next
             Return Ergebnis
         End Function
@@ -400,19 +396,17 @@ Namespace Microsoft.UpdateServices.Administration
     Friend Class UpdateInstallationInfo
         Implements IUpdateInstallationInfo
 
-        Private ReadOnly UpdateId As String
-        Private ReadOnly Server As UpdateServer
+        Private ReadOnly ServerUpdate As IUpdate
 
-        Friend Sub New(Status As UpdateInstallationState, ID As String, UpdateServer As UpdateServer)
+        Friend Sub New(Status As UpdateInstallationState, Eintrag As IUpdate)
             UpdateInstallationState = Status
-            UpdateId = ID
-            Server = UpdateServer
+            ServerUpdate = Eintrag
         End Sub
 
         Public ReadOnly Property UpdateInstallationState As UpdateInstallationState Implements IUpdateInstallationInfo.UpdateInstallationState
 
         Public Function GetUpdate() As IUpdate Implements IUpdateInstallationInfo.GetUpdate
-            Return Server.UpdateMitID(UpdateId)
+            Return ServerUpdate
         End Function
     End Class
 
