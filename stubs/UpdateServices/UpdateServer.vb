@@ -101,6 +101,24 @@ Namespace Microsoft.UpdateServices.Administration
             Return XDocument.Load(Datei).Root.Elements("Computer").ToList()
         End Function
 
+        Private Gruppenliste As List(Of String)
+
+        ''' <summary>
+        ''' The computer target groups: "All Computers" and each Group named in computers.xml;
+        ''' read once per server.
+        ''' </summary>
+        Friend Function Gruppen() As List(Of String)
+            If Gruppenliste Is Nothing Then
+                Dim Liste As New List(Of String) From {"All Computers"}
+                For Each Rechner As XElement In Computer()
+                    Dim Gruppe As XAttribute = Rechner.Attribute("Group")
+                    If Gruppe IsNot Nothing AndAlso Not Liste.Contains(Gruppe.Value) Then Liste.Add(Gruppe.Value)
+                Next
+                Gruppenliste = Liste
+            End If
+            Return Gruppenliste
+        End Function
+
         Public ReadOnly Property Name As String Implements IUpdateServer.Name
             Get
                 Return Environment.MachineName
@@ -254,17 +272,11 @@ Namespace Microsoft.UpdateServices.Administration
         End Property
 
         ''' <summary>
-        ''' One summary per computer target group: "All Computers" and each Group named in
-        ''' computers.xml.
+        ''' One summary per computer target group (see UpdateServer.Gruppen).
         ''' </summary>
         Public Function GetSummaryPerComputerTargetGroup() As UpdateSummaryCollection Implements IUpdate.GetSummaryPerComputerTargetGroup
-            Dim Gruppen As New List(Of String) From {"All Computers"}
-            For Each Rechner As XElement In Server.Computer()
-                Dim Gruppe As XAttribute = Rechner.Attribute("Group")
-                If Gruppe IsNot Nothing AndAlso Not Gruppen.Contains(Gruppe.Value) Then Gruppen.Add(Gruppe.Value)
-            Next
             Dim Ergebnis As New UpdateSummaryCollection
-            For Each Gruppe As String In Gruppen
+            For Each Gruppe As String In Server.Gruppen()
                 Ergebnis.Liste.Add(New UpdateSummary)
             Next
             Return Ergebnis
