@@ -182,13 +182,14 @@ Namespace Microsoft.UpdateServices.Administration
         End Sub
     End Class
 
-    Friend Class Update
-        Implements IUpdate
+    ''' <summary>
+    ''' An object of the server that stands on an element of updates.xml or computers.xml.
+    ''' </summary>
+    Friend MustInherit Class Servereintrag
+        Protected ReadOnly Eintrag As XElement
+        Protected ReadOnly Server As UpdateServer
 
-        Private ReadOnly Eintrag As XElement
-        Private ReadOnly Server As UpdateServer
-
-        Friend Sub New(Element As XElement, UpdateServer As UpdateServer)
+        Protected Sub New(Element As XElement, UpdateServer As UpdateServer)
             Eintrag = Element
             Server = UpdateServer
         End Sub
@@ -198,6 +199,15 @@ Namespace Microsoft.UpdateServices.Administration
             If Attribut Is Nothing Then Return ""
             Return Attribut.Value
         End Function
+    End Class
+
+    Friend Class Update
+        Inherits Servereintrag
+        Implements IUpdate
+
+        Friend Sub New(Element As XElement, UpdateServer As UpdateServer)
+            MyBase.New(Element, UpdateServer)
+        End Sub
 
         ''' <summary>
         ''' A list field holds its values separated by "|".
@@ -325,21 +335,12 @@ Namespace Microsoft.UpdateServices.Administration
     End Class
 
     Friend Class ComputerTarget
+        Inherits Servereintrag
         Implements IComputerTarget
 
-        Private ReadOnly Eintrag As XElement
-        Private ReadOnly Server As UpdateServer
-
         Friend Sub New(Element As XElement, UpdateServer As UpdateServer)
-            Eintrag = Element
-            Server = UpdateServer
+            MyBase.New(Element, UpdateServer)
         End Sub
-
-        Private Function Wert(Name As String) As String
-            Dim Attribut As XAttribute = Eintrag.Attribute(Name)
-            If Attribut Is Nothing Then Return ""
-            Return Attribut.Value
-        End Function
 
         Public ReadOnly Property FullDomainName As String Implements IComputerTarget.FullDomainName
             Get
