@@ -423,50 +423,39 @@ Namespace Microsoft.UpdateServices.Administration
         End Function
     End Class
 
-    Public Class UpdateCollection
+    ''' <summary>
+    ''' A collection the server hands out: its entries, to be enumerated.
+    ''' </summary>
+    Public MustInherit Class Sammlung(Of T)
         Implements IEnumerable
 
-        Friend ReadOnly Liste As New List(Of IUpdate)
+        Friend ReadOnly Liste As New List(Of T)
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Liste.GetEnumerator()
+        End Function
+    End Class
+
+    Public Class UpdateCollection
+        Inherits Sammlung(Of IUpdate)
 
         Public ReadOnly Property Count As Integer
             Get
                 Return Liste.Count
             End Get
         End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Liste.GetEnumerator()
-        End Function
     End Class
 
     Public Class UpdateSummaryCollection
-        Implements IEnumerable
-
-        Friend ReadOnly Liste As New List(Of IUpdateSummary)
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Liste.GetEnumerator()
-        End Function
+        Inherits Sammlung(Of IUpdateSummary)
     End Class
 
     Public Class ComputerTargetCollection
-        Implements IEnumerable
-
-        Friend ReadOnly Liste As New List(Of IComputerTarget)
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Liste.GetEnumerator()
-        End Function
+        Inherits Sammlung(Of IComputerTarget)
     End Class
 
     Public Class UpdateInstallationInfoCollection
-        Implements IEnumerable
-
-        Friend ReadOnly Liste As New List(Of IUpdateInstallationInfo)
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Liste.GetEnumerator()
-        End Function
+        Inherits Sammlung(Of IUpdateInstallationInfo)
     End Class
 
 End Namespace
