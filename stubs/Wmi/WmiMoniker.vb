@@ -19,9 +19,9 @@ Public Module WmiMoniker
                 Klasse = Rest.Substring(i + 1)
                 Rest = Rest.Substring(0, i)
             End If
-            Dim Computer As String = "."
-            If Rest.StartsWith("\\") OrElse Rest.StartsWith("//") Then Computer = Rest.TrimStart("\"c, "/"c).Split("\"c, "/"c)(0)
-            Dim Dienst As New WbemScripting.SWbemServices(Computer)
+            Dim Bereich As New System.Management.ManagementScope(Rest)
+            Bereich.Connect()
+            Dim Dienst As New WbemScripting.SWbemServices(Bereich)
             If Klasse IsNot Nothing Then Return Dienst.Get(Klasse)
             Return Dienst
         End If
@@ -33,15 +33,14 @@ End Module
 Namespace WbemScripting
 
     Public Class SWbemServices
-        Private ReadOnly Computer As String
+        Private ReadOnly Bereich As System.Management.ManagementScope
 
-        Friend Sub New(computer As String)
-            Me.Computer = computer
-            System.Management.WmiDaten.Ordner(computer)
+        Friend Sub New(bereich As System.Management.ManagementScope)
+            Me.Bereich = bereich
         End Sub
 
         Public Function InstancesOf(strClass As String) As SWbemObjectSet
-            Return New SWbemObjectSet(New System.Management.ManagementObjectSearcher(New System.Management.ManagementScope("\\" & Computer & "\root\cimv2"), New System.Management.SelectQuery(strClass)).Get)
+            Return New SWbemObjectSet(New System.Management.ManagementObjectSearcher(Bereich, New System.Management.SelectQuery(strClass)).Get)
         End Function
 
         Public Function [Get](strObjectPath As String) As SWbemObject
