@@ -88,12 +88,6 @@ Namespace System.Management
             Me.Objekte = objekte
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Objekte.Count
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Objekte.GetEnumerator
         End Function
@@ -104,20 +98,17 @@ Namespace System.Management
 
     Public Class PropertyData
         Private ReadOnly Objekt As ManagementBaseObject
-        Public ReadOnly Property Name As String
+        Private ReadOnly Name As String
 
         Friend Sub New(objekt As ManagementBaseObject, name As String)
             Me.Objekt = objekt
             Me.Name = name
         End Sub
 
-        Public Property Value As Object
+        Public ReadOnly Property Value As Object
             Get
                 Return Objekt(Name)
             End Get
-            Set(value As Object)
-                Objekt(Name) = value
-            End Set
         End Property
     End Class
 
@@ -182,14 +173,13 @@ Namespace System.Management
             Return WmiDaten.Methode(DatenOrdner, Klasse, methodName, Me, args)
         End Function
 
+        ''' <summary>
+        ''' The parts call it only as Win32_Share.Create; its parameters Path, Name, Type and
+        ''' Description are handed on in that order.
+        ''' </summary>
         Public Function InvokeMethod(methodName As String, inParameters As ManagementBaseObject, options As InvokeMethodOptions) As ManagementBaseObject
             Dim Werte = inParameters.Werte
-            Dim Liste As Object()
-            If String.Equals(Klasse & "." & methodName, "Win32_Share.Create", StringComparison.OrdinalIgnoreCase) Then
-                Liste = {Wert(Werte, "Path"), Wert(Werte, "Name"), Wert(Werte, "Type"), Wert(Werte, "Description")}
-            Else
-                Liste = Werte.Values.ToArray
-            End If
+            Dim Liste As Object() = {Wert(Werte, "Path"), Wert(Werte, "Name"), Wert(Werte, "Type"), Wert(Werte, "Description")}
             Dim Rückgabe As UInteger = WmiDaten.Methode(DatenOrdner, Klasse, methodName, Me, Liste)
             Return New ManagementBaseObject("__PARAMETERS", New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {{"ReturnValue", Rückgabe}}, DatenOrdner)
         End Function
