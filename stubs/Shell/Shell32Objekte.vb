@@ -81,19 +81,14 @@ Namespace Global.Shell32
         ''' <summary>The shortcut behind a .lnk/.url item.</summary>
         Public ReadOnly Property GetLink As Object Implements FolderItem.GetLink
             Get
-                Dim Endung As String = System.IO.Path.GetExtension(Pfad).ToLowerInvariant
-                If Endung <> ".lnk" AndAlso Endung <> ".url" Then Throw New InvalidOperationException("Not a shortcut: " & Pfad)
+                If Not Verknuepfung.IstVerknuepfung(Pfad) Then Throw New InvalidOperationException("Not a shortcut: " & Pfad)
                 Return New ShellLinkObject(Pfad)
             End Get
         End Property
     End Class
 
+    ''' <summary>The parts reach only Save through it; the properties are ShellLinkObject's.</summary>
     Public Interface IShellLinkDual2
-        Property Path As String
-        Property Description As String
-        Property WorkingDirectory As String
-        Property Arguments As String
-        Property Hotkey As Integer
         Sub Save()
     End Interface
 
@@ -105,7 +100,7 @@ Namespace Global.Shell32
             Link = New Verknuepfung(datei)
         End Sub
 
-        Public Property Path As String Implements IShellLinkDual2.Path
+        Public Property Path As String
             Get
                 Return Link.Werte("TargetPath")
             End Get
@@ -114,7 +109,7 @@ Namespace Global.Shell32
             End Set
         End Property
 
-        Public Property Description As String Implements IShellLinkDual2.Description
+        Public Property Description As String
             Get
                 Return Link.Werte("Description")
             End Get
@@ -123,7 +118,7 @@ Namespace Global.Shell32
             End Set
         End Property
 
-        Public Property WorkingDirectory As String Implements IShellLinkDual2.WorkingDirectory
+        Public Property WorkingDirectory As String
             Get
                 Return Link.Werte("WorkingDirectory")
             End Get
@@ -132,7 +127,7 @@ Namespace Global.Shell32
             End Set
         End Property
 
-        Public Property Arguments As String Implements IShellLinkDual2.Arguments
+        Public Property Arguments As String
             Get
                 Return Link.Werte("Arguments")
             End Get
@@ -141,7 +136,7 @@ Namespace Global.Shell32
             End Set
         End Property
 
-        Public Property Hotkey As Integer Implements IShellLinkDual2.Hotkey
+        Public Property Hotkey As Integer
             Get
                 Return CInt(Link.Werte("Hotkey"))
             End Get

@@ -37,6 +37,12 @@ Friend Class Verknuepfung
         File.WriteAllText(Datei, Text.ToString)
     End Sub
 
+    ''' <summary>Whether a path names a shortcut file: it ends in .lnk or .url (any letter case).</summary>
+    Friend Shared Function IstVerknuepfung(Pfad As String) As Boolean
+        Dim Endung As String = Path.GetExtension(Pfad).ToLowerInvariant
+        Return Endung = ".lnk" OrElse Endung = ".url"
+    End Function
+
     ''' <summary>"CTRL+G" -> 583 (as the shell stores a hotkey).</summary>
     Friend Shared Function HotkeyZahl(Text As String) As Integer
         If String.IsNullOrEmpty(Text) Then Return 0
@@ -57,22 +63,5 @@ Friend Class Verknuepfung
             End Select
         Next
         Return Wert
-    End Function
-
-    ''' <summary>583 -> "CTRL+G".</summary>
-    Friend Shared Function HotkeyText(Zahl As Integer) As String
-        If Zahl = 0 Then Return ""
-        Dim Teile As New List(Of String)
-        If (Zahl And &H100) <> 0 Then Teile.Add("SHIFT")
-        If (Zahl And &H200) <> 0 Then Teile.Add("CTRL")
-        If (Zahl And &H400) <> 0 Then Teile.Add("ALT")
-        If (Zahl And &H800) <> 0 Then Teile.Add("EXT")
-        Dim Taste As Integer = Zahl And &HFF
-        If Taste >= &H70 AndAlso Taste <= &H87 Then
-            Teile.Add("F" & (Taste - &H6F))
-        ElseIf Taste > 0 Then
-            Teile.Add(ChrW(Taste))
-        End If
-        Return String.Join("+", Teile)
     End Function
 End Class

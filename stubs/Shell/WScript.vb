@@ -7,8 +7,7 @@ Namespace IWshRuntimeLibrary
     Public Class WshShell
 
         Public Function CreateShortcut(PathLink As String) As Object
-            Dim Endung As String = System.IO.Path.GetExtension(PathLink).ToLowerInvariant
-            If Endung <> ".lnk" AndAlso Endung <> ".url" Then
+            If Not Verknuepfung.IstVerknuepfung(PathLink) Then
                 Throw New ArgumentException("The shortcut pathname must end with .lnk or .url.")
             End If
             Return New WshShortcut(PathLink)
@@ -59,11 +58,8 @@ Namespace IWshRuntimeLibrary
             End Set
         End Property
 
-        ''' <summary>As text, e.g. "CTRL+G".</summary>
-        Public Property Hotkey As String
-            Get
-                Return Verknuepfung.HotkeyText(CInt(Link.Werte("Hotkey")))
-            End Get
+        ''' <summary>As text, e.g. "CTRL+G"; the parts only set it.</summary>
+        Public WriteOnly Property Hotkey As String
             Set(value As String)
                 Link.Werte("Hotkey") = CStr(Verknuepfung.HotkeyZahl(value))
             End Set
