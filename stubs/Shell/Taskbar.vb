@@ -1,6 +1,6 @@
 ' Stand-in for the Windows 7 taskbar progress display: the COM TaskbarList (type library TaskbarLib,
 ' ITaskbarList3) and the Windows API Code Pack's TaskbarManager. Linux has no such taskbar: both
-' keep the last state and value they were given and show nothing.
+' take the state and value they are given and show nothing.
 Namespace TaskbarLib
 
     Public Enum TBPFLAG
@@ -13,20 +13,13 @@ Namespace TaskbarLib
 
     ''' <summary>New-able in place of the creation through its CLSID (which aborts Mono).</summary>
     Public Class TaskbarList
-        Private Zustand As TBPFLAG
-        Private Wert As ULong
-        Private Maximum As ULong
-
         Public Sub HrInit()
         End Sub
 
         Public Sub SetProgressState(hwnd As Integer, tbpFlags As TBPFLAG)
-            Zustand = tbpFlags
         End Sub
 
         Public Sub SetProgressValue(hwnd As Integer, ullCompleted As ULong, ullTotal As ULong)
-            Wert = ullCompleted
-            Maximum = ullTotal
         End Sub
     End Class
 
@@ -44,9 +37,6 @@ Namespace Microsoft.WindowsAPICodePack.Taskbar
 
     Public Class TaskbarManager
         Private Shared ReadOnly Einzig As New TaskbarManager
-        Private Zustand As TaskbarProgressBarState
-        Private Wert As Integer
-        Private Maximum As Integer
 
         Public Shared ReadOnly Property Instance As TaskbarManager
             Get
@@ -55,21 +45,15 @@ Namespace Microsoft.WindowsAPICodePack.Taskbar
         End Property
 
         Public Sub SetProgressState(state As TaskbarProgressBarState)
-            Zustand = state
         End Sub
 
         Public Sub SetProgressState(state As TaskbarProgressBarState, windowHandle As IntPtr)
-            Zustand = state
         End Sub
 
         Public Sub SetProgressValue(currentValue As Integer, maximumValue As Integer)
-            Wert = currentValue
-            Maximum = maximumValue
         End Sub
 
         Public Sub SetProgressValue(currentValue As Integer, maximumValue As Integer, windowHandle As IntPtr)
-            Wert = currentValue
-            Maximum = maximumValue
         End Sub
     End Class
 

@@ -181,7 +181,6 @@ Namespace WUApiLib
 
         Private ReadOnly Eintrag As XElement
         Private ReadOnly Datei As String
-        Private EulaAccepted As Boolean
 
         Friend Sub New(Element As XElement, Katalogdatei As String)
             Eintrag = Element
@@ -317,7 +316,6 @@ Namespace WUApiLib
         End Property
 
         Public Sub AcceptEula() Implements IUpdate.AcceptEula
-            EulaAccepted = True
         End Sub
 
         ''' <summary>
