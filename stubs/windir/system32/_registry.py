@@ -21,10 +21,11 @@ def split_key(key):
     for h in sorted(HIVES, key=len, reverse=True):
         if key.upper().startswith(h) and (len(key) == len(h) or key[len(h)] == "\\" or "\\" not in key):
             rest = key[len(h):]
+            name = LONG.get(h, h)
             if rest.startswith("\\") or rest == "":
-                return LONG.get(h.upper(), h.upper()), [p for p in rest.split("\\") if p]
+                return name, [p for p in rest.split("\\") if p]
             found = match(hive_dir(h), rest.lower())
-            return LONG.get(h.upper(), h.upper()), (found if found is not None else [rest])
+            return name, (found if found is not None else [rest])
     raise SystemExit("ERROR: Invalid key name.")
 
 def match(folder, rest):
@@ -77,9 +78,9 @@ def export(key, target):
         name = "\\".join([hive] + parts + ([] if rel == "." else rel.split(os.sep)))
         out.append("[%s]" % name)
         for n, typ, data in read_values(d):
-            left = "@" if n == "" else '"%s"' % n.replace("\\", "\\\\").replace('"', '\\"')
+            left = "@" if n == "" else quote(n)
             if typ == "string":
-                right = '"%s"' % data.replace("\\", "\\\\").replace('"', '\\"')
+                right = quote(data)
             elif typ == "int":
                 right = "dword:%08x" % (int(data) & 0xffffffff)
             elif typ == "long":
@@ -95,6 +96,9 @@ def export(key, target):
     with open(target, "wb") as f:
         f.write(codecs.BOM_UTF16_LE + ("\r\n".join(out) + "\r\n").encode("utf-16-le"))
     return 0
+
+def quote(s):
+    return '"%s"' % s.replace("\\", "\\\\").replace('"', '\\"')
 
 def unquote(s):
     return re.sub(r'\\(.)', r'\1', s[1:-1])
@@ -152,7 +156,7 @@ def import_file(path):
                 elif kind == "b":
                     values.append((name, "long", str(int.from_bytes(b, "little", signed=True))))
                 else:
-                    values.append((name, "binary", ",".join("%02x" % x for x in b)))
+                    values.append((name, "binary", hexbytes(b)))
     flush()
     return 0
 
