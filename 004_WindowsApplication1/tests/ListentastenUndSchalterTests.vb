@@ -128,4 +128,22 @@ Public Class ListentastenUndSchalterTests
         Assert.False(Vorhanden.Checked Or Vorhanden.Enabled Or Element(Of TextBox)(Form, "txtPfadKomponenten").Enabled)
         Form.Dispose()
     End Sub
+    ''' <summary>
+    ''' "Refresh" on the copy page lists the ready removable drives and chooses the first, also
+    ''' before a stick was ever stored (RegLesen then gives Nothing).
+    ''' </summary>
+    <Fact>
+    Public Sub StickAuffrischen_OhneGespeichertenStick()
+        Laufordner()
+        Using Schlüssel = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET")
+            Schlüssel.DeleteValue("USB-Stick", False)
+        End Using
+        Dim Form As New frmWillkommen2
+        Dim Ziel = Element(Of ComboBox)(Form, "cmbAuswahlUSBStick")
+        Ziel.Text = "alt"
+        Aufrufen(Element(Of LinkLabel)(Form, "lnkAuffrischenUSBStick"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+        Dim Erstes = DriveInfo.GetDrives().Where(Function(d) d.DriveType = DriveType.Removable AndAlso d.IsReady).Select(Function(d) d.Name).FirstOrDefault()
+        Assert.Equal(If(Erstes, ""), Ziel.Text)
+        Form.Dispose()
+    End Sub
 End Class

@@ -540,13 +540,13 @@ Partial Public Class frmWillkommen2
 
     ''' <summary>
     ''' Copy page (tab 13), "Refresh": lists the ready removable drives as targets of
-    ''' cmbAuswahlUSBStick; the stored USB-Stick drive stays chosen while it is present.
+    ''' cmbAuswahlUSBStick; the stored USB-Stick drive (if one is stored) stays chosen while it is present.
     ''' </summary>
     Private Sub lnkAuffrischenUSBStick_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkAuffrischenUSBStick.LinkClicked
         Dim Gespeichert As String = Tool.RegLesen("Software\Solvaren\GWC.NET", "USB-Stick")
         cmbAuswahlUSBStick.Text = ""
         Tool.WechsellaufwerkeEintragen(cmbAuswahlUSBStick)
-        If cmbAuswahlUSBStick.Items.Contains(Gespeichert) Then cmbAuswahlUSBStick.Text = Gespeichert
+        If Gespeichert <> "" AndAlso cmbAuswahlUSBStick.Items.Contains(Gespeichert) Then cmbAuswahlUSBStick.Text = Gespeichert
     End Sub
 
     ''' <summary>
