@@ -39,7 +39,7 @@ Module Module1
         IsPassiveInstallation = IO.File.Exists(My.Application.Info.DirectoryPath & "\Remote.txt")
 
         ' Tools.RegLesen needs the key to exist.
-        My.Computer.Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET\").Close()
+        My.Computer.Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET").Close()
 
         Dim Initialisierung As New MyPrograminitialization(New frmBegrüßung, frmÜbersicht)
     End Sub

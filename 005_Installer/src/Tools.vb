@@ -397,7 +397,9 @@ Public Class Tools
     Sub RegSchreiben(ByVal Schlüssel As String, _
                          ByVal Zeichenfolge As String, _
                          ByVal Wert As String)
-        Dim SchlüsselwertArt1 As String = Schlüssel
+        ' Without a closing backslash: Mono opens "Key\" and "Key" as two keys, each with the values
+        ' read when it was first opened, so one does not see what was written through the other.
+        Dim SchlüsselwertArt1 As String = Schlüssel.TrimEnd("\"c)
         Dim RegSchlüssel As Microsoft.Win32.RegistryKey
 
         ' CreateSubKey opens the key under HKLM, creating it if absent, so this needs write access
@@ -409,7 +411,8 @@ Public Class Tools
     Function RegLesen(ByVal Schlüssel As String, _
                                           ByVal Zeichenfolge As String) As String
         Dim RegSchlüssel As Microsoft.Win32.RegistryKey
-        Dim SchlüsselwertArt1 As String = Schlüssel
+        ' Without a closing backslash, as in RegSchreiben.
+        Dim SchlüsselwertArt1 As String = Schlüssel.TrimEnd("\"c)
 
         ' The key must exist. OpenSubKey yields Nothing for a missing key and GetValue then
         ' throws. A missing value returns Nothing.
@@ -573,9 +576,9 @@ Public Class Tools
                 End If
 
                 Austausch_Modulübergreifend.ExklusiveDatei = "eine_datei"
-                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET\", "ExklNeustart", "")
-                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET\", "Phase", CByte(Phase) + SuchZähler)
-                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET\", "PhaseInst", CByte(Phase) + SuchZähler)
+                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET", "ExklNeustart", "")
+                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET", "Phase", CByte(Phase) + SuchZähler)
+                Eventlog.RegSchreiben("Software\Solvaren\GWC.NET", "PhaseInst", CByte(Phase) + SuchZähler)
 
             End If
 

@@ -33,7 +33,8 @@ Public Class Tools
 
     End Function
     Public Function RegSchreiben(ByVal Schlüssel As String, ByVal Zeichenfolge As String, ByVal Wert As String) As Boolean
-        Dim SubKey = Schlüssel
+        ' Without a closing backslash, as in RegLesen.
+        Dim SubKey = Schlüssel.TrimEnd("\"c)
         ' CreateSubKey opens the key under HKLM or creates it; writing there needs administrator
         ' rights. The value is stored as a string.
         Dim Key = My.Computer.Registry.LocalMachine.CreateSubKey(SubKey)
@@ -41,7 +42,8 @@ Public Class Tools
     End Function
 
     Public Function RegLesen(ByVal Schlüssel As String, ByVal Zeichenfolge As String) As String
-        ' Without a closing backslash: Mono's registry takes "Key\" for another key than "Key" and misses values just written.
+        ' Without a closing backslash: Mono opens "Key\" and "Key" as two keys, each with the values
+        ' read when it was first opened, so one does not see what was written through the other.
         Dim SubKey = Schlüssel.TrimEnd("\"c)
         ' OpenSubKey returns Nothing for a missing key, so the next line then throws
         ' NullReferenceException. A missing value returns Nothing.
