@@ -13,7 +13,6 @@ Public Class MyPrograminitialization
             Try
                 ' The shell TaskbarList object.
                 uiContext = New TaskbarLib.TaskbarList
-                uiContext = New TaskbarLib.TaskbarList
                 ' Compares the first three characters of the version as text, not as a number.
                 If Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString(), 3) >= "6.1" Then
                     uiContext.SetProgressValue(CInt(frmBegrüßung.Handle), CULng(loader), 100)
