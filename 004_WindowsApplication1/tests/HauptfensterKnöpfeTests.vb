@@ -9,18 +9,6 @@ Imports Xunit
 ''' </summary>
 Public Class HauptfensterKnöpfeTests
 
-    ''' <summary>Clicks a button as the user does, on its page (a hidden page's button takes no click).</summary>
-    Private Shared Sub Klick(Form As Form, Knopf As String)
-        Dim Taste = Element(Of Button)(Form, Knopf)
-        Dim Seite As Control = Taste
-        Do Until TypeOf Seite Is TabPage
-            Seite = Seite.Parent
-        Loop
-        Element(Of TabControl)(Form, "TabControl1").SelectedTab = CType(Seite, TabPage)
-        Application.DoEvents()
-        Taste.PerformClick()
-    End Sub
-
     <Fact>
     Public Sub Listenknöpfe_DownloadMitSummeUndAusschlussNachKB()
         Dim Ordner = Laufordner()
@@ -78,26 +66,12 @@ Public Class HauptfensterKnöpfeTests
         File.WriteAllLines(GWC.ExcludeTXT, {"kb4.msu"})
         Element(Of ListBox)(Fenster, "lbAusschluss").Items.AddRange({"4", "2", "4"})
         GWC.Aktion = "updates_ausschließen"
-        Using Uhr As New Timer With {.Interval = 100}
-            AddHandler Uhr.Tick, Sub()
-                                     For Each Meldung In Application.OpenForms.OfType(Of Form).Where(Function(m) m.Modal).ToList()
-                                         Meldung.DialogResult = DialogResult.OK
-                                     Next
-                                 End Sub
-            Uhr.Start()
+        Using Meldungsuhr()
             Element(Of Button)(Fenster, "btnWeiter").PerformClick()
         End Using
         Assert.Equal({"2", "4"}, File.ReadAllLines(GWC.ExcludeKBTXT))
         Assert.Equal({"kb4.msu", "kb2.msu"}, File.ReadAllLines(GWC.ExcludeTXT))
         Fenster.Dispose()
-    End Sub
-
-    Private Shared Sub Warten(Bedingung As Func(Of Boolean))
-        Dim Beginn = DateTime.Now
-        Do Until Bedingung() OrElse (DateTime.Now - Beginn).TotalSeconds > 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
     End Sub
 
     <Fact>

@@ -75,4 +75,36 @@ Public Module Programm
     Public Function Einträge(Liste As ListBox) As String()
         Return Liste.Items.Cast(Of Object).Select(Function(x) x.ToString).ToArray
     End Function
+
+    ''' <summary>Clicks a button as the user does, on its page (a hidden page's button takes no click).</summary>
+    Public Sub Klick(Form As Form, Knopf As String)
+        Dim Taste = Element(Of Button)(Form, Knopf)
+        Dim Seite As Control = Taste
+        Do Until TypeOf Seite Is TabPage
+            Seite = Seite.Parent
+        Loop
+        Element(Of TabControl)(Form, "TabControl1").SelectedTab = CType(Seite, TabPage)
+        Application.DoEvents()
+        Taste.PerformClick()
+    End Sub
+
+    Public Sub Warten(Bedingung As Func(Of Boolean))
+        Dim Beginn = DateTime.Now
+        Do Until Bedingung() OrElse (DateTime.Now - Beginn).TotalSeconds > 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>Answers each message box (a modal form) that opens while it runs with OK, every 100 ms.</summary>
+    Public Function Meldungsuhr() As Timer
+        Dim Uhr As New Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 For Each Meldung In Application.OpenForms.OfType(Of Form).Where(Function(m) m.Modal).ToList()
+                                     Meldung.DialogResult = DialogResult.OK
+                                 Next
+                             End Sub
+        Uhr.Start()
+        Return Uhr
+    End Function
 End Module
