@@ -1,12 +1,19 @@
+Imports System.IO
 Imports System.Windows.Forms
 Imports WindowsApplication1
 Imports Xunit
 
 ''' <summary>
-''' The main window's start (first run: task Setup, later runs: welcome page) and one task taken
-''' from the tree through Next.
+''' The main window's start (first run: task Setup, later runs: welcome page, with the start-up
+''' steps of frmWillkommen_Load) and one task taken from the tree through Next.
 ''' </summary>
 Public Class StartUndNavigationTests
+    Implements IDisposable
+
+    ''' <summary>A test's settings stay out of the next test (Setup = "0" runs the start-up steps).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software\Solvaren\GWC.NET", False)
+    End Sub
 
     Private Shared Function Hauptfenster() As Form
         Dim Fenster = Standardform("frmWillkommen2")
@@ -15,9 +22,16 @@ Public Class StartUndNavigationTests
         Return Fenster
     End Function
 
+    ''' <summary>A finished setup whose update folder holds Updates.csv, so that the start-up asks nothing.</summary>
+    Private Shared Sub Eingerichtet(Ordner As String)
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", Ordner & "\")
+        File.WriteAllText(Path.Combine(Ordner, "Updates.csv"), "")
+    End Sub
+
     <Fact>
     Public Sub Start_ErsterLaufZeigtSetupSpätererLaufDieWillkommensseite()
-        Laufordner()
+        Dim Ordner = Laufordner()
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "1")
         Dim Fenster = Hauptfenster()
         Assert.Equal("setup_schritt_0", GWC.Aktion)
@@ -27,7 +41,7 @@ Public Class StartUndNavigationTests
         Assert.Equal(32, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
         Fenster.Dispose()
 
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
+        Eingerichtet(Ordner)
         Fenster = Hauptfenster()
         Assert.Equal("", GWC.Aktion)
         Assert.Equal(0, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
@@ -35,10 +49,43 @@ Public Class StartUndNavigationTests
         Fenster.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' A portable copy (Portable.txt beside GWC.exe, no key) imports the GWC.reg that End exported
+    ''' through regedit.exe and points Ziel at its own Updates folder; the imported Setup = "0"
+    ''' opens the welcome page.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_PortableKopieLiestGWCregEin()
+        Dim Ordner = Laufordner()
+        Dim Programmordner = Path.GetDirectoryName(App.Location), Suchpfad = Environment.GetEnvironmentVariable("PATH")
+        Dim Dateien = {"Portable.txt", "GWC.reg", "LangUpdate.txt"}.Select(Function(d) Path.Combine(Programmordner, d)).ToArray
+        Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/windir")) & Path.PathSeparator & Suchpfad)
+        Dispose()
+        File.WriteAllText(Dateien(0), "1")
+        File.WriteAllLines(Dateien(1), {"Windows Registry Editor Version 5.00", "", "[HKEY_LOCAL_MACHINE\SOFTWARE\Solvaren\GWC.NET]", """Setup""=""0""", """Sprachen""=""FRA;ITA"""})
+        Try
+            Dim Seite As Integer
+            Using Meldungsuhr()
+                Dim Fenster = Hauptfenster()
+                Seite = Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex
+                Fenster.Dispose()
+            End Using
+            Assert.Equal(0, Seite)
+            Assert.Equal("", GWC.Aktion)
+            Assert.Equal("FRA;ITA", Tool.RegLesen("Software\Solvaren\GWC.NET", "Sprachen"))
+            Assert.Equal(Programmordner & "\Updates\", Tool.RegLesen("Software\Solvaren\GWC.NET", "Ziel"))
+            Assert.Contains("regedit.exe /s " & Programmordner & "\GWC.reg", File.ReadAllText(Path.Combine(Ordner, "calls.log")))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", Suchpfad)
+            For Each Datei In Dateien
+                File.Delete(Datei)
+            Next
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Aufgabe_FavoritenSchreibtWeiterDieAuswahlInDenBaum()
-        Laufordner()
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
+        Eingerichtet(Laufordner())
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTextIndex", "")
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "FavoritenTagIndex", "")
         Dim Fenster = Hauptfenster()

@@ -248,6 +248,10 @@ Public Class Tools
         GWC.PortableTXT = Path.Combine(Programmverzeichnis, "Portable.txt")
         IsPortable = File.Exists(GWC.PortableTXT) Or RegWert(Schlüssel, "Portable") = "1"
         GWC.IsPortable = IsPortable
+        ' The start mode that End keeps beside the program for the next portable start, where
+        ' frmWillkommen_Load writes it back as Startauswahl.
+        Dim StartauswahlTXT As String = Path.Combine(Programmverzeichnis, "Portable_Startauswahl.txt")
+        PortableVerfahren = If(File.Exists(StartauswahlTXT), File.ReadAllText(StartauswahlTXT).Trim, "")
 
         Dim Ziel As String = RegWert(Schlüssel, "Ziel")
         If Ziel = "" And IsPortable Then Ziel = Path.Combine(Programmverzeichnis, "Updates")

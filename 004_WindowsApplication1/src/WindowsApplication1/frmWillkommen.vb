@@ -285,7 +285,7 @@ Public Class frmWillkommen
     ''' administrator rights. It sets up portable mode or removes the setup shortcut, then backs up
     ''' scan results. All steps stay on this UI thread.
     ''' </summary>
-    Private Sub frmWillkommen_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Friend Sub frmWillkommen_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim cJumpToGuiLanguage As String
         Dim oSprache As Sprache_GUI

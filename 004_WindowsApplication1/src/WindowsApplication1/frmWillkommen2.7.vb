@@ -32,6 +32,10 @@ Partial Public Class frmWillkommen2
         End Try
 
         Tool.VariablenEinlesen()
+        ' The start-up of the start form frmWillkommen, which is not shown: admin check, portable
+        ' import of GWC.reg, WUA version, jump lists, desktop link, backups and clean-up. It expects
+        ' the settings of a finished setup, or those that a portable copy imports there.
+        If IsPortable OrElse Tool.RegLesen("Software\Solvaren\GWC.NET\", "Setup") = "0" Then frmWillkommen.frmWillkommen_Load(sender, e)
         Dim oSprache As New Sprache_GUI
         oSprache.SpracheGUIinArrayEinlesen()
 
