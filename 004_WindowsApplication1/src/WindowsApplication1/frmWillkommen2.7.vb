@@ -32,6 +32,9 @@ Partial Public Class frmWillkommen2
         End Try
 
         Tool.VariablenEinlesen()
+        ' This Windows' version ("10.0.19045") for the OS detection, image servicing, the Windows
+        ' Update settings and System information, read from WMI as 005's OS_Erkennung does.
+        BSVersionWMI = New WMIQuery().LokaleWMIAbfrage("SELECT * FROM Win32_OperatingSystem", "Version")
         ' The start-up of the start form frmWillkommen, which is not shown: admin check, portable
         ' import of GWC.reg, WUA version, jump lists, desktop link, backups and clean-up. It expects
         ' the settings of a finished setup, or those that a portable copy imports there.
