@@ -11,11 +11,11 @@ Public Class frmSchritt2
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        ' Neustart becomes True only when the restart-later box is enabled and left unchecked.
+        ' Neustart becomes True only when the restart-later box is enabled and left unchecked, else False.
         If chkNeustartSpäter.Enabled = True And chkNeustartSpäter.Checked = False Then
             Neustart = True
         End If
-        If chkNeustartSpäter.Enabled = False And chkNeustartSpäter.Checked = True Then
+        If chkNeustartSpäter.Enabled = False Or chkNeustartSpäter.Checked = True Then
             Neustart = False
         End If
         Me.Hide()

@@ -158,8 +158,7 @@ Public Class frmSchritt7
                         ' case-insensitive substring of the list.
                         If InStr(Produktname.ToString, Schwester_Produktname.ToString, CompareMethod.Text) <= 0 Then
                             Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(CStr(Arr(X).ToString)) & ";" & Schwester_Produktname
-                        End If
-                        If InStr(Produktname.ToString, Schwester_Produktname.ToString, CompareMethod.Text) > 0 Then
+                        Else
                             Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(CStr(Arr(X).ToString))
                         End If
                     End If

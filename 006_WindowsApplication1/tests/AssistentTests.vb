@@ -126,6 +126,20 @@ Public Class AssistentTests
     End Sub
 
     <Fact>
+    Public Sub Verknüpfungen_SpätererNeustartNachZurückVerlangtKeinenNeustart()
+        Austausch_Modulübergreifend.Verwendungsart = "installation"
+        Schritt(Sub()
+                    F.frmSchritt2.Show()
+                    F.frmSchritt2.chkSystemsteuerung.Checked = True
+                    F.frmSchritt2.Button1.PerformClick()
+                    F.frmSchritt3.Button2.PerformClick()
+                    F.frmSchritt2.chkNeustartSpäter.Checked = True
+                    F.frmSchritt2.Button1.PerformClick()
+                End Sub)
+        Assert.False(Neustart)
+    End Sub
+
+    <Fact>
     Public Sub AlteZielsysteme_WahlStehtInDerRegistry()
         Schritt(Sub()
                     F.frmSchritt3.Show()
@@ -217,40 +231,53 @@ Public Class AssistentTests
         Assert.Equal("Manuell", Lesen(Path.Combine(Programmordner, "Portable_Startauswahl.txt")))
     End Sub
 
-    <Fact>
-    Public Sub Produktauswahl_ScanErgänztUndKürztDieUpdateliste()
-        Dim Liste = Path.Combine(Programmordner, "Updates.csv")
-        Dim Ausschluss = Path.Combine(Programmordner, "Exclude.txt")
-        Dim AlteListe = File.ReadAllText(Liste), AlterAusschluss = File.ReadAllText(Ausschluss)
-        File.WriteAllText(Liste, "Windows10.0-KB5034441-x64.msu;KB5034441;win1064;DEU;Cbs;Sicherheitsupdate" & vbCrLf &
-                                 "Windows6.1-KB2533552-x64.msu;KB2533552;win764;ENU;Cbs;Update for Windows 7" & vbCrLf)
-        File.WriteAllText(Path.Combine(Lauf, "wua", "catalog.xml"), "<Catalog ProductVersionString=""7.6.7601.24085"">" &
-            "<Update UpdateID=""a1"" Type=""Software"" Title=""Security Update for Windows 10"" Description=""Security Update for Windows 10 (KB5034441)"" KBArticleIDs=""5034441"" Categories=""Windows 10|Security Updates"" " &
-            "DownloadUrls=""http://download.windowsupdate.com/d/windows10.0-kb5034441-x64_60a8b3.msu""/></Catalog>")
+    ''' <summary>
+    ''' Chooses the products in step 7 with the given Updates.csv and a Windows of that language; returns the trimmed
+    ''' list. Updates.csv and Exclude.txt are restored afterwards.
+    ''' </summary>
+    Private Shared Function Produktwahl(Sprache As String, Liste() As String, ParamArray Produkte() As Object) As String()
+        Dim Updates = Path.Combine(Programmordner, "Updates.csv"), Ausschluss = Path.Combine(Programmordner, "Exclude.txt")
+        Dim AlteListe = File.ReadAllText(Updates), AlterAusschluss = File.ReadAllText(Ausschluss)
+        File.WriteAllLines(Updates, Liste)
         VistaUndHöher = True
         Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET").SetValue("Installationspfad", Lauf & "\")
         Austausch_Modulübergreifend_Setup.VistaUndHöher = True
-        Austausch_Modulübergreifend_Setup.SpracheAbVista = "ENU"
+        Austausch_Modulübergreifend_Setup.SpracheAbVista = Sprache
         Austausch_Modulübergreifend.Quelle = "Windows Update Agent"
-        Dim Ergebnis As String
         Try
             Schritt(Sub()
                         F.frmSchritt7.Show()
-                        F.frmSchritt7.lbAuswahl.Items.Add("Windows 10 64bit")
+                        F.frmSchritt7.lbAuswahl.Items.AddRange(Produkte)
                         F.frmSchritt7.Button2.PerformClick()
                         Warten(Function() F.frmSchritt8.Visible)
                     End Sub)
-            Ergebnis = File.ReadAllText(Liste).Trim(ChrW(&HFEFF), ChrW(13), ChrW(10))
             Assert.Contains("Updates_Backup_", File.ReadAllText(Ausschluss))
+            Return File.ReadAllLines(Updates)
         Finally
-            File.WriteAllText(Liste, AlteListe)
+            File.WriteAllText(Updates, AlteListe)
             File.WriteAllText(Ausschluss, AlterAusschluss)
             For Each Sicherung In Directory.GetFiles(Programmordner, "Updates_Backup_*.csv")
                 File.Delete(Sicherung)
             Next
         End Try
+    End Function
+
+    <Fact>
+    Public Sub Produktauswahl_ScanErgänztUndKürztDieUpdateliste()
+        File.WriteAllText(Path.Combine(Lauf, "wua", "catalog.xml"), "<Catalog ProductVersionString=""7.6.7601.24085"">" &
+            "<Update UpdateID=""a1"" Type=""Software"" Title=""Security Update for Windows 10"" Description=""Security Update for Windows 10 (KB5034441)"" KBArticleIDs=""5034441"" Categories=""Windows 10|Security Updates"" " &
+            "DownloadUrls=""http://download.windowsupdate.com/d/windows10.0-kb5034441-x64_60a8b3.msu""/></Catalog>")
+        Dim Ergebnis = Produktwahl("ENU", {"Windows10.0-KB5034441-x64.msu;KB5034441;win1064;DEU;Cbs;Sicherheitsupdate",
+                                           "Windows6.1-KB2533552-x64.msu;KB2533552;win764;ENU;Cbs;Update for Windows 7"}, "Windows 10 64bit")
         Assert.Equal("win1064;win10s", Austausch_Modulübergreifend.Sonstiges)
-        Assert.Equal("windows10.0-kb5034441-x64_60a8b3.msu;KB5034441;win1064;ENU;Cbs;Security Update for Windows 10 (KB5034441)", Ergebnis)
+        Assert.Equal({"windows10.0-kb5034441-x64_60a8b3.msu;KB5034441;win1064;ENU;Cbs;Security Update for Windows 10 (KB5034441)"}, Ergebnis)
+    End Sub
+
+    <Fact>
+    Public Sub Produktauswahl_MitSchwestersystemNimmtJedesKürzelEinmal()
+        Dim Zeilen = {"Windows6.1-KB2533552-x64.msu;KB2533552;win764;DEU;Cbs;Update fuer Windows 7", "office2010-kb2553347.exe;KB2553347;office;DEU;CommandLineInstallation;Update fuer Office 2010"}
+        Assert.Equal(Zeilen, Produktwahl("DEU", Zeilen, "Office", "Windows 7 64bit"))
+        Assert.Equal("office;win764;w2k8R264", Austausch_Modulübergreifend.Sonstiges)
     End Sub
 
     <Fact>
