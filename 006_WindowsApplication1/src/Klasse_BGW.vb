@@ -25,6 +25,7 @@ Public Class Klasse_BGW
         If Austausch_Modulübergreifend.VerwendungProxy = "1" Then
             If Austausch_Modulübergreifend.Proxy.ToString = "" Then
                 Dim a As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 86), MsgBoxStyle.Information, "Information")
+                frmSchritt4.Show()
                 Exit Sub
             End If
 
@@ -359,15 +360,12 @@ Public Class Klasse_BGW
                     Klasse_WUA.RegSchreiben("Software\Solvaren\tmpSetup", "AlteZielsysteme", Klasse_WUA.RegLesen("Software\Solvaren\GWC.NET", "AlteZielsysteme"))
                     ' Path.Combine: under Mono a program started as "folder\GWC.exe" does not find the libraries beside it.
                     Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "GWC.exe"))
-                    frmSchritt4.Close()
                     End
                 End If
 
                 If Austausch_Modulübergreifend.Quelle = "Windows Update Agent" Then
                     writer_portable.WriteLine("WUA")
                     writer_portable.Close()
-                    frmSchritt4.Close()
-                    frmSchritt6.Show()
                 End If
             End If
 
