@@ -49,6 +49,31 @@ Public Class HauptfensterKnöpfeTests
     End Sub
 
     ''' <summary>
+    ''' ">>" on the copy pages of missing updates (tab 13) and WSUS files (tab 26) takes every
+    ''' entry from the window's start on, the size sums counting from the layout's "0". The start
+    ''' reads the update folder, so it is set after it.
+    ''' </summary>
+    <Fact>
+    Public Sub AlleÜbernehmen_NimmtVomStartAnJedenEintragMitSeinerGröße()
+        Dim Ordner = Laufordner()
+        Dateien(Ordner, "a.msu:1", "b.msu:2")
+        Dim Form As New frmWillkommen2
+        Form.Show()
+        GWC.UpdateverzeichnisMitBackShlash = Ordner
+        Element(Of ListBox)(Form, "lbGefundenNeu").Items.AddRange({"a.msu", "b.msu"})
+        Klick(Form, "Button24")
+        Assert.Equal({"a.msu", "b.msu"}, Einträge(Element(Of ListBox)(Form, "lbKopierenNeu")))
+        Assert.Equal("3", Element(Of Label)(Form, "Label62").Text)
+
+        Element(Of ListBox)(Form, "lbGefundenWSUS").Items.AddRange({"a.msu", "b.msu"})
+        Element(Of ListBox)(Form, "lbVerstecktKopierenWSUS").Items.AddRange({Path.Combine(Ordner, "a.msu"), Path.Combine(Ordner, "b.msu")})
+        Klick(Form, "Button35")
+        Assert.Equal({"a.msu", "b.msu"}, Einträge(Element(Of ListBox)(Form, "lbKopierenWSUS")))
+        Assert.Equal(String.Format("{0:N}", 3.0), Element(Of Label)(Form, "lblVolumen").Text)
+        Form.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' Next on the exclusion page rewrites Exclude_KB.txt with each KB once, sorted, and adds to
     ''' Exclude.txt the file of each KB that it does not hold yet; its message box is answered.
     ''' The window's start reads the paths, so they are set after it.

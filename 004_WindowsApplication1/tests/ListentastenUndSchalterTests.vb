@@ -6,7 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The main window's list keys (F5-F8 in the lists themselves, with the sums of the copy page),
-''' the search boxes of the copy and WSUS lists, and the switches that choose a step or free inputs.
+''' the search boxes of the copy and WSUS lists, the switches that choose a step or free inputs,
+''' and the preset option and multiple choice of the Windows Update tasks.
 ''' The events are raised on the controls, so the Handles wiring is part of each case.
 ''' </summary>
 Public Class ListentastenUndSchalterTests
@@ -22,15 +23,10 @@ Public Class ListentastenUndSchalterTests
         ' Selecting a found file shows its row of Updates.csv (lbGefundenNeu_SelectedIndexChanged).
         GWC.UpdatesCSV = Path.Combine(Ordner, "Updates.csv")
         File.WriteAllText(GWC.UpdatesCSV, "")
-        For Each Datei In {"a.msu:1", "b.msu:2"}
-            Using Strom = File.Create(Path.Combine(Ordner, Datei.Split(":"c)(0)))
-                Strom.SetLength(CLng(Datei.Split(":"c)(1)) * 1024 * 1024)
-            End Using
-        Next
+        Dateien(Ordner, "a.msu:1", "b.msu:2")
         Dim Form As New frmWillkommen2
         Dim Gefunden = Element(Of ListBox)(Form, "lbGefundenNeu"), Kopieren = Element(Of ListBox)(Form, "lbKopierenNeu")
         Dim Anzahl = Element(Of Label)(Form, "Label61"), Größe = Element(Of Label)(Form, "Label62")
-        Anzahl.Text = "0" : Größe.Text = "0"
         Gefunden.Items.AddRange({"a.msu", "b.msu"})
 
         Taste(Gefunden, Keys.F5)
@@ -127,6 +123,69 @@ Public Class ListentastenUndSchalterTests
         Alte.Checked = False
         Assert.False(Vorhanden.Checked Or Vorhanden.Enabled Or Element(Of TextBox)(Form, "txtPfadKomponenten").Enabled)
         Form.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' A set-up run whose Windows Update Agent (catalogue under WUA_DATA) offers KB1001 and KB1002
+    ''' and has KB1003 installed; the update folder holds the files of KB1001 and KB1003. The main
+    ''' window is shown, with the worker results coming back to this thread.
+    ''' </summary>
+    Private Shared Function UpdateLauf() As Form
+        Dim Ordner = Laufordner()
+        Dim Updates = Path.Combine(Ordner, "Updates")
+        Directory.CreateDirectory(Updates)
+        For Each Datei In {"Exclude_KB.txt", "Exclude.txt", "Updates.csv", "kb1001.msu", "kb1003.msu"}
+            File.WriteAllText(Path.Combine(Updates, Datei), "")
+        Next
+        File.WriteAllText(Path.Combine(Ordner, "Win32_OperatingSystem.txt"), "Caption=Microsoft Windows 10 Pro" & vbLf & "OSArchitecture=64-Bit" & vbLf & "Version=10.0.19045" & vbLf & "OSLanguage=1033" & vbLf)
+        Dim Update = Function(Nr As Integer, Installiert As Integer) String.Format("<Update UpdateID=""u{0}"" Type=""Software"" Title=""Update {0}"" Description=""d"" KBArticleIDs=""{0}"" Categories=""Security Updates|Windows 10"" " &
+            "IsInstalled=""{1}"" IsHidden=""0"" DownloadPriority=""dpNormal"" MaxDownloadSize=""1048576"" LastDeploymentChangeTime=""2024-01-01"" DownloadUrls=""file:///kb{0}.msu""/>", Nr, Installiert)
+        File.WriteAllText(Path.Combine(Ordner, "catalog.xml"), "<Catalog>" & Update(1001, 0) & Update(1002, 0) & Update(1003, 1) & "</Catalog>")
+        Environment.SetEnvironmentVariable("WUA_DATA", Ordner)
+        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "KeineCD", "1")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", Updates & "\")
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim Fenster = Standardform("frmWillkommen2")
+        Fenster.Show()
+        Return Fenster
+    End Function
+
+    ''' <summary>
+    ''' Missing updates (local): Next runs with the option the page presets (this computer) and
+    ''' lists the offered updates whose files the update folder holds.
+    ''' </summary>
+    <Fact>
+    Public Sub FehlendLokal_WeiterSuchtMitDerVorbelegtenOption()
+        Dim Fenster = UpdateLauf()
+        Aufrufen(Modul("StartMenue"), "AufgabeInitialisieren", "Fehlend_Lokal")
+        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+        Warten(Function() GWC.Aktion = "dateien_kopieren")
+        Assert.Equal({"kb1001.msu"}, Einträge(Element(Of ListBox)(Fenster, "lbGefundenNeu")))
+        Fenster.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Hide updates: both updates chosen in the list are hidden in the catalogue, the third stays.
+    ''' </summary>
+    <Fact>
+    Public Sub Ausblenden_VerstecktJedesGewählteUpdate()
+        Dim Fenster = UpdateLauf()
+        Aufrufen(Modul("StartMenue"), "AufgabeInitialisieren", "ausblenden")
+        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+        Warten(Function() GWC.Aktion = "updates_ausblenden_sammeln")
+        Dim Liste = Element(Of ListBox)(Fenster, "lbUpdatesZumEinUndAusblenden")
+        Liste.SetSelected(Liste.Items.IndexOf("Update 1001"), True)
+        Liste.SetSelected(Liste.Items.IndexOf("Update 1003"), True)
+        Using Meldungsuhr()
+            Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+            Warten(Function() Not GWC.IsRunnningTask)
+        End Using
+        Dim Versteckt = XDocument.Load(Path.Combine(Environment.GetEnvironmentVariable("WUA_DATA"), "catalog.xml")).Root.Elements().
+            Where(Function(u) u.Attribute("IsHidden").Value = "1").Select(Function(u) u.Attribute("KBArticleIDs").Value)
+        Assert.Equal({"1001", "1003"}, Versteckt.ToArray)
+        Fenster.Dispose()
     End Sub
     ''' <summary>
     ''' "Refresh" on the copy page lists the ready removable drives and chooses the first, also

@@ -15,13 +15,15 @@ Public Module Programm
     Private Const Alle As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
 
     ''' <summary>
-    ''' A fresh folder of the run that "temp" names; the registry of the run lies beside it.
+    ''' A fresh folder of the run that "temp" (and "programfiles", which the preset setup option
+    ''' reads when the main window is made) names; the registry of the run lies beside it.
     ''' </summary>
     Public Function Laufordner() As String
         Dim Basis = Path.Combine(Path.GetTempPath(), "AppTests")
         Dim Ordner = Path.Combine(Basis, Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Ordner)
         Environment.SetEnvironmentVariable("temp", Ordner)
+        Environment.SetEnvironmentVariable("programfiles", Ordner)
         If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then
             Directory.CreateDirectory(Path.Combine(Basis, "registry"))
             Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Basis, "registry"))
@@ -107,4 +109,13 @@ Public Module Programm
         Uhr.Start()
         Return Uhr
     End Function
+
+    ''' <summary>Files in the folder of the given size, each "name:MB".</summary>
+    Public Sub Dateien(Ordner As String, ParamArray NameUndMB() As String)
+        For Each Datei In NameUndMB
+            Using Strom = File.Create(Path.Combine(Ordner, Datei.Split(":"c)(0)))
+                Strom.SetLength(CLng(Datei.Split(":"c)(1)) * 1024 * 1024)
+            End Using
+        Next
+    End Sub
 End Module

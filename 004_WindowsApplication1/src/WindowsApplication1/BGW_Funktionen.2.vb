@@ -457,6 +457,12 @@ Partial Friend Class BGW_Funktionen
         frmWillkommen2.Label97.Text = SpracheGuiArray(353)
         frmWillkommen2.Label92.Text = SpracheGuiArray(354)
         frmWillkommen2.Label91.Text = SpracheGuiArray(355)
+        ' The captions of language, ID, file and the two links, as frmUpdateInfos' export names them.
+        frmWillkommen2.Label99.Text = SpracheGUI.GetText(SpracheDiesesSystem, 499)
+        frmWillkommen2.Label105.Text = SpracheGUI.GetText(SpracheDiesesSystem, 496)
+        frmWillkommen2.Label106.Text = SpracheGUI.GetText(SpracheDiesesSystem, 495)
+        frmWillkommen2.Label94.Text = SpracheGUI.GetText(SpracheDiesesSystem, 502)
+        frmWillkommen2.Label95.Text = SpracheGUI.GetText(SpracheDiesesSystem, 501)
 
         frmWillkommen2.cmbKB.Text = ""
         frmWillkommen2.cmbKB.Items.Clear()

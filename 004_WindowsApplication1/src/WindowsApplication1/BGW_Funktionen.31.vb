@@ -219,6 +219,7 @@ Partial Class BGW_Funktionen
         frmWillkommen2.Label3.Text = SpracheGuiArray(202) '"WAIK"
         frmWillkommen2.lblZiel.Text = SpracheGuiArray(203) '"Image:"
 
+        frmWillkommen2.GroupBox6.Text = SpracheGuiArray(206) '"Aktionen"
         frmWillkommen2.optMount.Text = SpracheGuiArray(207) '"Image für die Bearbeitung bereitstellen"
         frmWillkommen2.optMount.Text = SpracheGuiArray(208) '"Image für die Bearbeitung bereitstellen"
         frmWillkommen2.optInstPakete.Text = SpracheGuiArray(209) '"Pakete zum bereitgestelltem Image integrieren"

@@ -400,6 +400,7 @@ Partial Public Class frmWillkommen2
     ''' <summary>
     ''' Setup step 0 (tab 51): the chosen language applies at once, matched by display name as in
     ''' frmEinstellung.cmbSpracheGUI_SelectedIndexChanged; setup_schritt_1 stores it as registry GUI.
+    ''' The captions of tabs 51 and 32 follow it; Case "Setup" raises it by choosing the first entry.
     ''' </summary>
     Private Sub cmbSpracheSetup2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbSpracheSetup2.SelectedIndexChanged
         For Each Sprache As CultureInfo In CultureInfo.GetCultures(CultureTypes.AllCultures)
@@ -411,6 +412,22 @@ Partial Public Class frmWillkommen2
         btnZurück.Text = SpracheGuiArray(650)
         btnWeiter.Text = SpracheGuiArray(651)
         btnEnde.Text = SpracheGuiArray(652)
+        GroupBox59.Text = SpracheGuiArray(637)
+        GroupBox60.Text = SpracheGuiArray(865)
+        Label180.Text = SpracheGuiArray(635)
+        Label179.Text = SpracheGuiArray(636)
+        GroupBox42.Text = SpracheGuiArray(639)
+        optPortable.Text = SpracheGuiArray(640)
+        optStationär.Text = SpracheGuiArray(641)
+        Label182.Text = SpracheGuiArray(642)
+        Label183.Text = SpracheGuiArray(643)
+        Button41.Text = SpracheGuiArray(644)
+        Button40.Text = SpracheGuiArray(644)
+        GroupBox45.Text = SpracheGuiArray(645)
+        chkHotkey.Text = SpracheGuiArray(646)
+        chkDesktop.Text = SpracheGuiArray(647)
+        chkSystemsteuerung.Text = SpracheGuiArray(648)
+        chkNeustartSpäter.Text = SpracheGuiArray(649)
     End Sub
 
     ''' <summary>

@@ -866,6 +866,8 @@ Partial Class frmWillkommen2
         Me.Button33.Text = "<<"
         Me.Button34.Text = ">"
         Me.Button35.Text = ">>"
+        Me.Button36.Text = "OK"
+        Me.Button37.Text = "..."
         Me.Button42.Text = ">"
         Me.Button43.Text = "<<"
         Me.Button44.Text = "<"
@@ -876,16 +878,27 @@ Partial Class frmWillkommen2
         Me.Button53.Text = ">"
         Me.Button54.Text = "<<"
         Me.Button55.Text = "<"
+        Me.lblVol.Text = "0"
+        Me.Label62.Text = "0"
+        Me.lblVolumen.Text = "0"
+        Me.lblSkalierungSetup2.Text = "0"
+        Me.lblProduktDVD.Text = "0"
         Me.pgrHauptMarquee.Visible = False
         Me.pgrHauptContinous.Visible = False
         Me.txtErläuterung.Multiline = True
         For Each Liste As System.Windows.Forms.ListBox In New System.Windows.Forms.ListBox() {Me.lbGefunden, Me.lbKopieren, Me.lbGefundenNeu, Me.lbKopierenNeu, Me.lbGefundenWSUS, Me.lbKopierenWSUS, Me.lbSelektion, Me.lbReihenfolge,
-            Me.lbVorhandenSequenz, Me.lbUnterstütztBereinigung, Me.lbUpdatesGefundenTitel, Me.lbVorhandenNeu, Me.lbAufgabenVerfügbar, Me.lbSprachen}
+            Me.lbVorhandenSequenz, Me.lbUnterstütztBereinigung, Me.lbUpdatesGefundenTitel, Me.lbVorhandenNeu, Me.lbAufgabenVerfügbar, Me.lbSprachen,
+            Me.lbUpdatesZumEinUndAusblenden, Me.lbAufgabenAusgewählt, Me.lbAblehnungGefunden, Me.lbSprachenAusgewählt, Me.lbGespeicherteSuchkriterien, Me.lbProdukteAblehnung, Me.lbProduktAusnahme}
             Liste.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Next
         For Each Eingabe As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.chkKomponentenVorhanden, Me.txtPfadKomponenten, Me.Button50, Me.optProxyStandardeinstellungen,
-            Me.optProxyBenutzerdefinierteEinstellungen, Me.txtProxy, Me.txtProxyPort, Me.txtProxyBenutzername, Me.txtProxyPasswort, Me.lblLaufwerkDatenpartition, Me.txtLaufwerkDatenpartition}
+            Me.optProxyBenutzerdefinierteEinstellungen, Me.txtProxy, Me.txtProxyPort, Me.txtProxyBenutzername, Me.txtProxyPasswort}
             Eingabe.Enabled = False
+        Next
+        'Vorbelegt: in jeder Gruppe, die Weiter liest, die erste Option oder die, auf die Zurück sie setzt; CheckedChanged stellt die abhängigen Eingaben ein.
+        For Each Auswahl As System.Windows.Forms.RadioButton In New System.Windows.Forms.RadioButton() {Me.optStationär, Me.optProxyStandardeinstellungen, Me.optLokalerPC, Me.optPartitionierung,
+            Me.optWULokalerPC, Me.optWUNutzen, Me.opt32bit, Me.optDieserPC, Me.optTempWSUSHerstellen}
+            Auswahl.Checked = True
         Next
         Me.lbVerstecktKopierenWSUS.Visible = False
         Me.lbVerstecktUpdateInfos.Visible = False
@@ -926,8 +939,8 @@ Partial Class frmWillkommen2
             Me.GroupBox17)
         Me.Anordnen(Me.TabPage17, Me.GroupBox18, Me.GroupBox19, Me.Label82, Me.Label84, Me.GroupBox20, Me.cmbOfficeVersion)
         Me.Anordnen(Me.TabPage18, Me.GroupBox21, Me.Label86, Me.Label85)
-        Me.Anordnen(Me.TabPage19, Me.GroupBox23, Me.Label94, Me.Label95, Me.Label98, Me.Label99, Me.Label100,
-            Me.Label105, Me.Label106, Me.Label109, Me.Label110, Me.GroupBox24, Me.Label108,
+        Me.Anordnen(Me.TabPage19, Me.GroupBox23, Me.Label98, Me.Label100,
+            Me.Label109, Me.Label110, Me.GroupBox24, Me.Label108,
             Me.lbVerstecktUpdateInfos)
         Me.Anordnen(Me.TabPage20, Me.GroupBox25, Me.Label112, Me.Label111, Me.Label115, Me.LinkLabel7, Me.LinkLabel8,
             Me.LinkLabel9)
@@ -942,18 +955,17 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.TabPage27, Me.Label145, Me.txtSuchGefundenWSUS, Nothing, Me.lbGefundenWSUS, Me.Button35, Me.Button34, Me.Button33, Me.Button32, Nothing,
             Me.txtSuchKopierenWSUS, Nothing, Me.lbKopierenWSUS, Nothing, Me.GroupBox29, Nothing, Me.Label144, Nothing, Me.GroupBox30, Me.GroupBox49, Me.lbVerstecktKopierenWSUS)
         Me.Anordnen(Me.TabPage28, Me.GroupBox31, Me.Label147, Me.Label146, Me.GroupBox32, Me.optTempWSUSEntfernen, Me.optTempWSUSHerstellen)
-        Me.Anordnen(Me.TabPage29, Me.Label158, Me.Label159, Me.GroupBox36, Me.GroupBox47, Me.Button45)
+        Me.Anordnen(Me.TabPage29, Me.Label158, Me.Label159, Me.GroupBox36, Me.GroupBox47)
         Me.Anordnen(Me.TabPage30, Me.Label161, Me.Label160, Me.GroupBox37)
         Me.Anordnen(Me.TabPage31, Me.GroupBox39, Me.Label175, Me.Label169, Me.GroupBox38)
         Me.Anordnen(Me.TabPage32, Me.GroupBox40, Me.Label197, Me.Label198, Me.GroupBox62)
-        Me.Anordnen(Me.TabPage33, Me.Label180, Me.Label179, Me.GroupBox42, Me.Label182, Me.Label183, Me.Button40,
-            Me.txtUpdate, Me.Button41, Me.txtProgrammverzeichnis, Me.GroupBox45, Me.Label181)
+        Me.Anordnen(Me.TabPage33, Me.Label180, Nothing, Me.Label179, Nothing, Me.GroupBox42, Nothing, Me.Label182, Me.txtProgrammverzeichnis, Me.Button41, Nothing,
+            Me.Label183, Me.txtUpdate, Me.Button40, Nothing, Me.GroupBox45, Me.Label181)
         Me.Anordnen(Me.TabPage34, Me.Label186, Nothing, Me.Label185, Nothing, Me.GroupBox43, Nothing, Me.GroupBox44)
         Me.Anordnen(Me.TabPage35, Me.Label191, Nothing, Me.Label188, Nothing, Me.Label190, Nothing, Me.lbUnterstütztBereinigung, Me.Button42, Me.Button43, Me.Button44, Nothing,
             Me.Label189, Nothing, Me.lbAuswahlBereinigung, Nothing, Me.Label192, Me.Label193, Me.Label194,
             Me.Label195, Me.Label196, Me.Label199)
-        Me.Anordnen(Me.TabPage38, Me.Label201, Nothing, Me.Label200, Nothing, Me.GroupBox46, Nothing, Me.Label4, Nothing, Me.rtbBeschreibungAusschluss,
-            Me.Button51, Me.Button52)
+        Me.Anordnen(Me.TabPage38, Me.Label201, Nothing, Me.Label200, Nothing, Me.GroupBox46, Nothing, Me.Label4, Nothing, Me.rtbBeschreibungAusschluss)
         Me.Anordnen(Me.TabPage39, Me.GroupBox2, Me.Label203, Me.Label202)
         Me.Anordnen(Me.TabPage40, Me.Label139, Me.rtbBeschreibungAusschlussAusblenden, Me.lbUpdatesZumEinUndAusblenden, Me.Label176, Me.Label208)
         Me.Anordnen(Me.TabPage41, Me.GroupBox50, Me.Label216, Me.Label217)
@@ -1008,7 +1020,7 @@ Partial Class frmWillkommen2
         Me.Anordnen(Me.GroupBox21, Me.chkOffline, Me.optLokalerPC)
         Me.Anordnen(Me.GroupBox23, Me.Label102, Me.lblTitelUpdateinformationen, Me.Label104, Me.lblVeröffentlichtUpdateinformationen, Me.Label91, Me.lblKlasse,
             Me.Label92, Me.lblProdukt, Me.Label93, Me.lblSchweregrad, Me.Label97, Me.lblInstalliert,
-            Me.lblSprache, Me.lblID, Me.lblDatei, Me.lnkDownload, Me.lnkWeitereInfos, Me.Label96,
+            Me.Label99, Me.lblSprache, Me.Label105, Me.lblID, Me.Label106, Me.lblDatei, Me.Label94, Me.lnkDownload, Me.Label95, Me.lnkWeitereInfos, Me.Label96,
             Me.rtbBeschreibungUpdateinformationen)
         Me.Anordnen(Me.GroupBox24, Me.Label88, Me.txtEingabeKB, Me.LinkLabel3, Me.Label90, Me.txtComputer, Me.Label107,
             Me.cmbKB, Me.cmbIDUpdateinformationen, Me.LinkLabel6, Me.Label266, Me.txtPasswortInformationen)
