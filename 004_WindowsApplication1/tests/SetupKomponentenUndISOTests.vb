@@ -1,0 +1,174 @@
+Imports System.IO
+Imports System.Net
+Imports System.Windows.Forms
+Imports WindowsApplication1
+Imports Xunit
+
+''' <summary>
+''' The task Setup to its last step, the download of the components for old systems and the
+''' Windows DVD's ISO, each from the task tree and Next as the program runs them. The jobs write
+''' into the program folder (GWC.exe's, beside the tests); what they leave there goes again.
+''' </summary>
+Public Class SetupKomponentenUndISOTests
+    Implements IDisposable
+
+    Private Const Schlüssel As String = "Software\Solvaren\GWC.NET"
+    Private Const Ordnerschlüssel As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders"
+    Private ReadOnly Windir As String = Environment.GetEnvironmentVariable("windir")
+    Private ReadOnly Programmordner As String = Path.GetDirectoryName(App.Location)
+    Private ReadOnly Vorher As String() = Directory.GetFiles(Programmordner)
+    Private ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/windir"))
+
+    ''' <summary>Under xunit GWC.exe runs from a shadow copy; its folder gets what the build puts beside GWC.exe.</summary>
+    Public Sub New()
+        For Each Datei In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
+            If Not File.Exists(Path.Combine(Programmordner, Path.GetFileName(Datei))) Then File.Copy(Datei, Path.Combine(Programmordner, Path.GetFileName(Datei)))
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("windir", Windir)
+        For Each Teil In {Schlüssel, Ordnerschlüssel}
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(Teil, False)
+        Next
+        For Each Datei In Directory.GetFiles(Programmordner).Except(Vorher)
+            File.Delete(Datei)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The main window, on the update folder &lt;Ordner&gt;\ (which holds Updates.csv) when one is
+    ''' given; the workers end on the test's thread, as on the program's.
+    ''' </summary>
+    Private Shared Function Hauptfenster(Optional Ordner As String = Nothing) As Form
+        If Ordner IsNot Nothing Then
+            File.WriteAllText(Path.Combine(Ordner, "Updates.csv"), "")
+            Tool.RegSchreiben(Schlüssel, "Ziel", Ordner & "\")
+        End If
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim Fenster = Standardform("frmWillkommen2")
+        Fenster.Show()
+        Application.DoEvents()
+        Return Fenster
+    End Function
+
+    Private Shared Sub Weiter(Fenster As Form, Ende As Func(Of Boolean))
+        Using Meldungsuhr()
+            Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+            Warten(Ende)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A stationary setup behind a proxy of this machine that answers nothing: the downloads
+    ''' fail, the worker copies the program folder, Deinstaller.exe to %windir% and the lists to
+    ''' the update folder and writes the defaults; the product choice ends it on the welcome page.
+    ''' </summary>
+    <Fact>
+    Public Sub Setup_SchreibtDieVorgabenUndEndetAufDerWillkommensseite()
+        Dim Ordner = Laufordner()
+        Dim Programm = Path.Combine(Ordner, "GWC"), Updates = Path.Combine(Ordner, "Updates")
+        Dim Windows = Directory.CreateDirectory(Path.Combine(Ordner, "windir")).FullName
+        Environment.SetEnvironmentVariable("windir", Windows)
+        Environment.SetEnvironmentVariable("programfiles", Ordner)
+        For Each Ort In {"Common Programs", "Common Desktop"}
+            Tool.RegSchreiben(Ordnerschlüssel, Ort, Ordner)
+        Next
+        Tool.RegSchreiben(Schlüssel, "Setup", "1")
+        Dim Fenster = Hauptfenster()
+        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+        Element(Of RadioButton)(Fenster, "optStationär").Checked = True
+        Element(Of TextBox)(Fenster, "txtProgrammverzeichnis").Text = Programm
+        Element(Of TextBox)(Fenster, "txtUpdate").Text = Updates
+        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+        Element(Of CheckBox)(Fenster, "chkProxy").Checked = True
+        Element(Of RadioButton)(Fenster, "optProxyBenutzerdefinierteEinstellungen").Checked = True
+        For Each Feld In {"txtProxy", "txtProxyPort", "txtProxyBenutzername", "txtProxyPasswort"}
+            Element(Of TextBox)(Fenster, Feld).Text = If(Feld = "txtProxy", "127.0.0.1", "9")
+        Next
+        Weiter(Fenster, Function() GWC.Aktion = "bereinigung")
+        Element(Of ListBox)(Fenster, "lbAuswahlBereinigung").Items.Add("Windows 10")
+        Weiter(Fenster, Function() GWC.Aktion = "")
+
+        Assert.Equal(0, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
+        Assert.Equal("0", Tool.RegLesen(Schlüssel, "Setup"))
+        Assert.Equal(Programm & "\", Tool.RegLesen(Schlüssel, "Installationspfad"))
+        Assert.Equal(Updates & "\", Tool.RegLesen(Schlüssel, "Ziel"))
+        Assert.Equal("DEU;ENU", Tool.RegLesen(Schlüssel, "Sprachen"))
+        Assert.True(File.Exists(Path.Combine(Programm, "GWC.exe")))
+        Assert.True(File.Exists(Path.Combine(Windows, "GWC_Deinstaller.exe")))
+        For Each Datei In {"Exclude.txt", "Exclude_KB.txt", "Windows_7_Update_Agent_x86.seq", "Windows_7_Update_Agent_x64.seq", "Updates.csv"}
+            Assert.True(File.Exists(Path.Combine(Updates, Datei)), Datei)
+        Next
+        Fenster.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' download.exe fetches each URL of Download_1031_old_systems.txt into the program folder,
+    ''' through the proxy of the run (answering with the URL asked for); the update folder gets
+    ''' each file, three of them under the names that the installation takes.
+    ''' </summary>
+    <Fact>
+    Public Sub KomponentenXP_LadenInsUpdateverzeichnis()
+        Dim Ordner = Laufordner()
+        For Each Datei In {"download.exe", "_windows.sh"}
+            File.Copy(Path.Combine(Stubs, "system32", Datei), Path.Combine(Programmordner, Datei))
+        Next
+        Dim Frei As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        Frei.Start()
+        Dim Port = CType(Frei.LocalEndpoint, IPEndPoint).Port
+        Frei.Stop()
+        Dim Internet As New HttpListener
+        Internet.Prefixes.Add("http://*:" & Port & "/")
+        Internet.Start()
+        Dim Antworten As New Threading.Thread(Sub()
+                                                  Try
+                                                      Do
+                                                          Dim Anfrage = Internet.GetContext()
+                                                          Dim Inhalt = Text.Encoding.ASCII.GetBytes(Anfrage.Request.Url.AbsolutePath)
+                                                          Anfrage.Response.OutputStream.Write(Inhalt, 0, Inhalt.Length)
+                                                          Anfrage.Response.Close()
+                                                      Loop
+                                                  Catch ex As Exception
+                                                  End Try
+                                              End Sub) With {.IsBackground = True}
+        Antworten.Start()
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & Port & "/")
+        Try
+            Dim Fenster = Hauptfenster(Ordner)
+            CType(Modul("StartMenue"), Startmenue_Instanz).AufgabeInitialisieren("komponenten_xp_herunterladen")
+            Weiter(Fenster, Function() Not GWC.IsRunnningTask)
+            Fenster.Dispose()
+        Finally
+            Environment.SetEnvironmentVariable("http_proxy", Nothing)
+            Internet.Close()
+        End Try
+
+        Assert.Equal("/download/1/4/7/147ded26-931c-4daf-9095-ec7baf996f46/WindowsInstaller-KB893803-v2-x86.exe", File.ReadAllText(Path.Combine(Ordner, "WinInstaller31.exe")))
+        Assert.EndsWith("/dotnetfx.exe", File.ReadAllText(Path.Combine(Ordner, "dotnet_x86.exe")))
+        Assert.EndsWith("/langpack.exe", File.ReadAllText(Path.Combine(Ordner, "langpack_x86.exe")))
+        Assert.Equal("/download/ie6sp1/finrel/6_sp1/W98NT42KMeXP/DE/BRANDING.CAB", File.ReadAllText(Path.Combine(Ordner, "BRANDING.CAB")))
+    End Sub
+
+    ''' <summary>
+    ''' Create Windows DVD: Next writes the kit's path and runs DVD-ISO.bat, whose oscdimg builds
+    ''' &lt;Ziel&gt;DVD.iso from the DVD folder.
+    ''' </summary>
+    <Fact>
+    Public Sub WindowsDVD_BautDieISOAusDemDVDOrdner()
+        Dim Ordner = Laufordner()
+        Environment.SetEnvironmentVariable("windir", Stubs)
+        Dim DVD = Directory.CreateDirectory(Path.Combine(Ordner, "DVD", "sources")).FullName
+        File.WriteAllText(Path.Combine(DVD, "install.wim"), "Abbild der Windows-DVD")
+        Dim Fenster = Hauptfenster(Ordner)
+        CType(Modul("StartMenue"), Startmenue_Instanz).AufgabeInitialisieren("windows_dvd_erstellen")
+        Element(Of TextBox)(Fenster, "txtPfadDVD").Text = Path.GetDirectoryName(DVD)
+        Element(Of TextBox)(Fenster, "txtPfadWAIKDVD").Text = Path.Combine(Ordner, "Kits")
+        Weiter(Fenster, Function() Element(Of Button)(Fenster, "btnWeiter").Enabled)
+
+        Assert.Equal(Path.Combine(Ordner, "Kits"), Tool.RegLesen(Schlüssel, "WAIK"))
+        Assert.Contains("Abbild der Windows-DVD", File.ReadAllText(Path.Combine(Ordner, "DVD.iso")))
+        Fenster.Dispose()
+    End Sub
+
+End Class
