@@ -281,7 +281,7 @@ hier_gehts_weiter4:
                                     .EnumerateFiles("*" & os_sbs(1) & "*.*", SearchOption.TopDirectoryOnly)
                                     Select file)
                                     For Each file As FileInfo In RevisionFiles
-                                        writerUpdate5.WriteLine("copy " & Austausch_Modulübergreifend.LaufwerkFürFreigabe + ":" + "\" + file.ToString.ToString() & " c:\GWC")
+                                        writerUpdate5.WriteLine("copy " & Austausch_Modulübergreifend.LaufwerkFürFreigabe + ":" + "\" + file.Name & " c:\GWC")
                                     Next
                                 Catch ex As Exception
                                 End Try
@@ -298,7 +298,7 @@ hier_gehts_weiter4:
                     .EnumerateFiles("*" & st_Split(1) & "*.*", SearchOption.TopDirectoryOnly)
                     Select file)
                     For Each file As FileInfo In RevisionFiles
-                        writerUpdate5.WriteLine("copy " & Austausch_Modulübergreifend.LaufwerkFürFreigabe + ":" + "\" + file.ToString.ToString() & " c:\GWC")
+                        writerUpdate5.WriteLine("copy " & Austausch_Modulübergreifend.LaufwerkFürFreigabe + ":" + "\" + file.Name & " c:\GWC")
                     Next
                 Catch ex As Exception
                     If LCase(Path.GetExtension(Updates(z).ToString())) = ".seq" Then

@@ -175,7 +175,7 @@ Partial Class BGW_Funktionen
                     FileList = From file In New IO.DirectoryInfo(GWC.UpdateverzeichnisOhneBackshlash).EnumerateFiles("*" & LesenKopieKB(1) & "*.*", IO.SearchOption.TopDirectoryOnly) Select file
                     For Each Files In FileList
 
-                        My.Computer.FileSystem.CopyFile(System.IO.Path.Combine(Pfad, Files.ToString), DatenTemp.ToString & "\" & Files.ToString, True)
+                        My.Computer.FileSystem.CopyFile(System.IO.Path.Combine(Pfad, Files.Name), DatenTemp.ToString & "\" & Files.Name, True)
 
                     Next
                 Catch NAExFehler
@@ -203,7 +203,7 @@ Partial Class BGW_Funktionen
                             FileList = From file In New IO.DirectoryInfo(GWC.UpdateverzeichnisOhneBackshlash).EnumerateFiles("*" & currentRowKB(1) & "*.*", IO.SearchOption.TopDirectoryOnly) Select file
                             For Each Files In FileList
 
-                                My.Computer.FileSystem.CopyFile(System.IO.Path.Combine(Pfad, Files.ToString), DatenTemp.ToString & "\" & Files.ToString, True)
+                                My.Computer.FileSystem.CopyFile(System.IO.Path.Combine(Pfad, Files.Name), DatenTemp.ToString & "\" & Files.Name, True)
 
                             Next
                         End While

@@ -261,11 +261,11 @@ Partial Friend Class BGW_Funktionen
                                         ' and overwrites the target, so abc.cab holding x.msp
                                         ' becomes abc.msp. If a cab holds several, the last one
                                         ' moved wins.
-                                        My.Computer.FileSystem.MoveFile(ExtraPack.ToString & "\" & Dateien(i).ToString, Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.GetFileNameWithoutExtension(file.Name) & ".msp"), True)
+                                        My.Computer.FileSystem.MoveFile(ExtraPack.ToString & "\" & Dateien(i).Name, Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.GetFileNameWithoutExtension(file.Name) & ".msp"), True)
                                         Dateiendung = "msp"
                                     End If
                                     If Path.GetExtension(Dateien(i).ToString) = ".msi" Then
-                                        My.Computer.FileSystem.MoveFile(ExtraPack.ToString & "\" & Dateien(i).ToString, Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.GetFileNameWithoutExtension(file.Name) & ".msi"), True)
+                                        My.Computer.FileSystem.MoveFile(ExtraPack.ToString & "\" & Dateien(i).Name, Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.GetFileNameWithoutExtension(file.Name) & ".msi"), True)
                                         Dateiendung = "msi"
                                     End If
 
