@@ -262,11 +262,9 @@ Partial Class BGW_Funktionen
             Tester.Dispose()
             Tester.Close()
 
-            Bat.Append("""")
             Bat.Append(My.Application.Info.DirectoryPath)
             Bat.Append("\")
             Bat.Append("ShellRunas.exe")
-            Bat.Append("""")
 
             ' /netonly passes the entered credentials only for network access, while the restarted
             ' tool keeps running locally. The path is quoted because the install folder can

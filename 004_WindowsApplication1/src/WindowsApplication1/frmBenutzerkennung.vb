@@ -20,7 +20,7 @@ Public Class frmBenutzerkennung
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If chkNichtMehrAnzeigen.Checked Then Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Benutzerkennung", "0")
         Try
-            Process.Start(Chr(34) & My.Application.Info.DirectoryPath & "\ShellRunas.exe" & Chr(34),
+            Process.Start(My.Application.Info.DirectoryPath & "\ShellRunas.exe",
                           "/netonly " & Chr(34) & My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe" & Chr(34))
             End
         Catch ex As Exception

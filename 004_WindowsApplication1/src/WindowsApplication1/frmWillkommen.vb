@@ -248,11 +248,9 @@ Public Class frmWillkommen
                 Dim Benutzerkennung As New Text.StringBuilder("", 0, 0, 0)
                 Dim Kommando As New Text.StringBuilder("", 0, 0, 0)
                 Try
-                    Kommando.Append(Chr(34))
                     Kommando.Append(My.Application.Info.DirectoryPath)
                     Kommando.Append("\")
                     Kommando.Append("ShellRunas.exe")
-                    Kommando.Append(Chr(34))
                     ' /netonly starts this program's own exe, quoted so that paths with spaces
                     ' work.
                     Benutzerkennung.Append("/netonly ")
