@@ -89,7 +89,7 @@ Partial Class BGW_Funktionen
                             i = i + 1
                             GoTo hier_gehts_weiter2
                         End If
-                        If OS_Architecture < "6.0" Then
+                        If Val(OS_Architecture) < 6 Then
                             If currentRow(3) = OSBuild And currentRow(2) = OSSPVersion Then
                                 Updates_build.Append(currentRow(0) & vbCr)
                                 i = i + 1
@@ -123,7 +123,7 @@ hier_gehts_weiter2:
                             i = i + 1
                             GoTo hier_gehts_weiter3
                         End If
-                        If OS_Architecture < "6.0" Then
+                        If Val(OS_Architecture) < 6 Then
                             If currentRow(3) = OSBuild And currentRow(2) = OSSPVersion Then
                                 Updates_build.Append(currentRow(0) & vbCr)
                                 i = i + 1
@@ -157,7 +157,7 @@ hier_gehts_weiter3:
                             i = i + 1
                             GoTo hier_gehts_weiter4
                         End If
-                        If OS_Architecture < "6.0" Then
+                        If Val(OS_Architecture) < 6 Then
                             If currentRow(3) = OSBuild And currentRow(2) = OSSPVersion Then
                                 Updates_build.Append(currentRow(0) & vbCr)
                                 i = i + 1
@@ -199,10 +199,10 @@ hier_gehts_weiter4:
             ' GWC_Neustart.cmd is written before the file list is built, because the Exists check
             ' at the list only adds a copy line for files already present.
             Dim sw_NeustartCmdStart As New StreamWriter(UpdatesInstallierenOrdner + "\GWC_Neustart.cmd", False, System.Text.Encoding.ASCII)
-            If OS_Architecture < "6.0" Then
+            If Val(OS_Architecture) < 6 Then
                 sw_NeustartCmdStart.WriteLine("c:\GWC\Starter.exe")
             End If
-            If OS_Architecture >= "6.0" Then
+            If Val(OS_Architecture) >= 6 Then
                 sw_NeustartCmdStart.WriteLine("c:\GWC\Installer2.exe")
             End If
             sw_NeustartCmdStart.Flush()
