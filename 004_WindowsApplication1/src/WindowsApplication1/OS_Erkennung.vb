@@ -637,10 +637,10 @@ Public Class OS_Erkennung
                     ' Appends the bit count to the coarse code, so "6.1.7601" becomes "win764". An
                     ' unknown version gets "64" appended to the fallback text as well.
                     WindowsProdukt = OS.OSGrobErmitteln(Left(WMIVersion, 3)) & BSBitVersion
-                    ' Takes characters 6 and 7 of the version and compares them as a number.
+                    ' Takes characters 6 and 7 of a 10.0 version and compares them as a number.
                     ' "10.0.26100" gives "26", and the caption then selects the Windows 11 client
                     ' code or "win2564".
-                    If Right(Left(WMIVersion, 7), 2) >= 26 Then
+                    If Left(WMIVersion, 5) = "10.0." AndAlso Right(Left(WMIVersion, 7), 2) >= 26 Then
                         ' In both registry fallbacks WMICaption is never assigned. InStr then sees
                         ' Nothing and returns 0, so the machine counts as a client.
                         If InStr(WMICaption, "Server", vbTextCompare) = 0 Then
@@ -725,7 +725,7 @@ Public Class OS_Erkennung
                     If Left(WMIVersion, 7) = "10.0.14" Then WindowsProdukt = "win16s"
                 Case 64
                     WindowsProdukt = OS.OSGrobErmitteln(Left(WMIVersion, 3)) & BSBitVersion
-                    If Right(Left(WMIVersion, 7), 2) >= 26 Then
+                    If Left(WMIVersion, 5) = "10.0." AndAlso Right(Left(WMIVersion, 7), 2) >= 26 Then
                         If InStr(WMICaption, "Server", vbTextCompare) = 0 Then
                             WindowsProdukt = "win11" & BSBitVersion
                         End If
