@@ -107,4 +107,53 @@ Public Module Programm
         Uhr.Start()
         Return Uhr
     End Function
+
+    ''' <summary>
+    ''' The main window of a later start (setup done) on the run's folder Ordner: its update folder (with
+    ''' Exclude_KB.txt, Exclude.txt and Updates.csv), the folder of the WMI, Windows Update and WSUS facts.
+    ''' </summary>
+    Public Function Hauptfenster(Ordner As String, Optional Verfahren As String = "WUA") As Form
+        For Each Name In {"WMI_DATA", "WUA_DATA", "WSUS_DATA"}
+            Environment.SetEnvironmentVariable(Name, Ordner)
+        Next
+        For Each Datei In {"Exclude_KB.txt", "Exclude.txt", "Updates.csv"}
+            File.AppendAllText(Path.Combine(Ordner, Datei), "")
+        Next
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", Ordner & "\")
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Verfahren", Verfahren)
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "OfflineScan", "0")
+        ' The steps' workers end on this thread, whose default form instance the test holds.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim Fenster = Standardform("frmWillkommen2")
+        Fenster.Show()
+        Application.DoEvents()
+        Return Fenster
+    End Function
+
+    ''' <summary>Chooses the task with this Tag in the tree, as a click on its node does.</summary>
+    Public Sub Aufgabe(Fenster As Form, Tag As String)
+        Dim Baum = Element(Of TreeView)(Fenster, "TreeView1")
+        Dim Offen As New Queue(Of TreeNode)(Baum.Nodes.Cast(Of TreeNode))
+        Dim Knoten = Offen.Dequeue()
+        Do Until CStr(Knoten.Tag) = Tag
+            For Each Kind As TreeNode In Knoten.Nodes
+                Offen.Enqueue(Kind)
+            Next
+            Knoten = Offen.Dequeue()
+        Loop
+        Aufrufen(Fenster, "TreeView1_NodeMouseClick", Baum, New TreeNodeMouseClickEventArgs(Knoten, MouseButtons.Left, 1, 0, 0))
+    End Sub
+
+    ''' <summary>Waits until a task's step ends on this page; message boxes on the way are answered with OK.</summary>
+    Public Sub WartenAufSeite(Fenster As Form, Seite As Integer)
+        Using Meldungsuhr()
+            Warten(Function() Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex = Seite)
+        End Using
+    End Sub
+
+    ''' <summary>Next, as the user clicks it.</summary>
+    Public Sub Weiter(Fenster As Form)
+        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+    End Sub
 End Module
