@@ -34,8 +34,7 @@ Public Class ToolsTests
         Tool.DownloadFormatieren("D:\WsusContent\0A\HASH.cab", Path.Combine(Ordner, "kb2.cab"), "", "kb2.cab", "1 MB", "", "", "")
 
         Dim Zeilen = Split(Austausch.Downloadeintrag, vbCr)
-        Assert.Equal(3, Zeilen.Length)
-        Assert.Equal("", Zeilen(2))
+        Assert.Equal(2, Zeilen.Length)
         Assert.Equal({"http://server/a/kb1-x64_abc.cab", Path.Combine(Ordner, "kb1-x64_abc.cab"), "http://info", "Titel 1", "Text", "01.02.2024", "id-1", "x"}, Split(Zeilen(0), ";"))
         Assert.Equal(Path.Combine(Ordner, "kb2.cab"), Split(Zeilen(1), ";")(1))
     End Sub

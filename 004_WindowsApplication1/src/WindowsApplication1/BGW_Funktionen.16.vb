@@ -34,8 +34,6 @@ Partial Class BGW_Funktionen
         Dim array() As String
         Dim Ausgabe() As String
         Try
-            ' Only vbCr splits entries, so a trailing vbCr leaves an empty last entry. That entry
-            ' fails inside the Try blocks below rather than ending the loop.
             array = Split(Austausch_Modulübergreifend.Downloadeintrag.ToString, vbCr)
         Catch ex As Exception
 

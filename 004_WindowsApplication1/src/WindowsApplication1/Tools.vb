@@ -222,14 +222,16 @@ Public Class Tools
 
     ''' <summary>
     ''' Appends one entry to the download queue Austausch_Modulübergreifend.Downloadeintrag: the
-    ''' fields "URL;Ziel;Info;Titel;Beschreibung;Veröffentlicht;ID;Zusatz" followed by vbCr, as
-    ''' the download and copy jobs split it. Ziel is the local file: a folder that exists gets the
-    ''' file name of the URL appended, any other path is taken as the file itself.
+    ''' fields "URL;Ziel;Info;Titel;Beschreibung;Veröffentlicht;ID;Zusatz", after a vbCr when the
+    ''' queue holds entries, so that the download and copy jobs, which split it on vbCr, get one
+    ''' piece per entry. Ziel is the local file: a folder that exists gets the file name of the URL
+    ''' appended, any other path is taken as the file itself.
     ''' </summary>
     Sub DownloadFormatieren(ByVal URL As String, ByVal Ziel As String, ByVal Info As String, ByVal Titel As String, ByVal Beschreibung As String, ByVal Veröffentlicht As String, ByVal Kennung As String, ByVal Zusatz As String)
         Dim LokaleDatei As String = Ziel
         If Directory.Exists(Ziel) Then LokaleDatei = Path.Combine(Ziel, Path.GetFileName(URL))
-        Austausch_Modulübergreifend.Downloadeintrag &= String.Join(";", New String() {URL, LokaleDatei, Info, Titel, Beschreibung, Veröffentlicht, Kennung, Zusatz}) & vbCr
+        If Austausch_Modulübergreifend.Downloadeintrag <> "" Then Austausch_Modulübergreifend.Downloadeintrag &= vbCr
+        Austausch_Modulübergreifend.Downloadeintrag &= String.Join(";", New String() {URL, LokaleDatei, Info, Titel, Beschreibung, Veröffentlicht, Kennung, Zusatz})
     End Sub
 
     ''' <summary>
