@@ -273,6 +273,8 @@ Partial Friend Class BGW_Funktionen
     Public Sub DownloadStarten()
 
         GWC.IsRunnningTask = True
+        ' The culture that DownloadEnde_WUA restores after the last update.
+        Austausch_Modulübergreifend.KulturVorher = CultureInfo.CurrentCulture.ToString
 
         frmWillkommen2.btnZurück.Enabled = False
         frmWillkommen2.btnWeiter.Enabled = False
