@@ -18,6 +18,9 @@ Partial Class BGW_Funktionen
         ' Creates the local DVD folder if it is missing, so the copy step has a target.
         Dim VerzeichnisWIM As IO.DirectoryInfo = New IO.DirectoryInfo(GWC.WindowsDVDLokal)
         Dim BGW As New BGW_Funktionen
+        ' Every source below ends in this copy, whose Install.wim the image actions mount and the
+        ' ESD conversion writes.
+        GWC.PfadWindowsImage = Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")
 
         If VerzeichnisWIM.Exists = False Then
             VerzeichnisWIM.Create()
