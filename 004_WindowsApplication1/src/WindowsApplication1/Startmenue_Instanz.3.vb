@@ -1287,13 +1287,13 @@ Partial Public Class Startmenue_Instanz
                     Dim x As Integer
                     Dim LeseDatei1 As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\tmpWSUS.txt", False, System.Text.Encoding.UTF8)
                     ' lbGefundenWSUS and lbVerstecktKopierenWSUS are parallel lists. A selected
-                    ' title found at index x writes the hidden entry at the same x. tmpWSUS.txt is
-                    ' overwritten each time.
+                    ' title found at index x writes the hidden entry at the same x (the source) and
+                    ' the title (the file name). tmpWSUS.txt is overwritten each time.
                     For i = 0 To frmWillkommen2.lbKopierenWSUS.Items.Count.ToString - 1
                         Dim tmpWSUS As String = frmWillkommen2.lbKopierenWSUS.Items.Item(i)
                         For x = 0 To frmWillkommen2.lbGefundenWSUS.Items.Count.ToString - 1
                             If tmpWSUS = frmWillkommen2.lbGefundenWSUS.Items(x) Then
-                                LeseDatei1.WriteLine(frmWillkommen2.lbVerstecktKopierenWSUS.Items(x))
+                                LeseDatei1.WriteLine(frmWillkommen2.lbVerstecktKopierenWSUS.Items(x) & ";" & frmWillkommen2.lbGefundenWSUS.Items(x))
                                 ' GesamtAnzahl is only increased here and not reset first, so it
                                 ' adds to any count left from before.
                                 Austausch_Modulübergreifend.GesamtAnzahl += 1
