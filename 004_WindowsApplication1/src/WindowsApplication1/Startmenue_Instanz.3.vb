@@ -1319,6 +1319,8 @@ Partial Public Class Startmenue_Instanz
                     ' and the box is cleared before the network installation starts.
                     Austausch_Modulübergreifend.PasswortFürRemoteWMI = ""
                     Austausch_Modulübergreifend.PasswortFürRemoteWMI = frmWillkommen2.txtPasswortNetzwerkinstallation.Text
+                    Austausch_Modulübergreifend.BenutzerFürVerbindung = frmWillkommen2.txtBenutzer.Text
+                    Austausch_Modulübergreifend.PasswortFürVerbindung = frmWillkommen2.txtPasswortNetzwerkinstallation.Text
                     frmWillkommen2.txtPasswortNetzwerkinstallation.Text = ""
                     Wrapper.Netzwerkinstallation()
 
