@@ -209,6 +209,7 @@ Partial Public Class frmWillkommen2
 
                 MerkeKB_Name = cmbKB.Text
                 txtEingabeKB.Text = ""
+                cmbIDUpdateinformationen.Items.Clear()
                 'Liste umfüllen 
                 Dim AnzahlReihen As Integer
                 For AnzahlReihen = 0 To lbVerstecktUpdateInfos.Items.Count - 1
