@@ -15,7 +15,7 @@ Partial Class BGW_Funktionen
     ''' </summary>
     Private Sub bgw_WSUS_Update_finden(ByVal sender As Object, ByVal e As DoWorkEventArgs)
 
-        Dim sqlVerbindung_Access As New OleDbConnection
+        Dim sqlVerbindung_Access As OleDbConnection
         Dim sqlVerbindung_Sql As New SqlConnection
 
         Dim sqlAbfrage As String
@@ -42,10 +42,6 @@ Partial Class BGW_Funktionen
             sqlVerbindung_Sql.ConnectionString = "Server=\\.\pipe\Microsoft##WID\tsql\query;Integrated Security=true"
         ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
             sqlVerbindung_Sql.ConnectionString = "Server=\\.\pipe\Microsoft##WID\tsql\query;Integrated Security=true"
-        Else
-            sqlVerbindung_Access.ConnectionString = "Server=" & SqlServerName & ";database=" & SqlDatabaseName & ";" & _
-            "Integrated Security=SSPI;" & _
-            "Provider=SQLOLEDB"
         End If
 
         Try
@@ -54,6 +50,9 @@ Partial Class BGW_Funktionen
             ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
                 sqlVerbindung_Sql.Open()
             Else
+                sqlVerbindung_Access = New OleDbConnection("Server=" & SqlServerName & ";database=" & SqlDatabaseName & ";" & _
+                "Integrated Security=SSPI;" & _
+                "Provider=SQLOLEDB")
                 sqlVerbindung_Access.Open()
             End If
 
@@ -162,7 +161,7 @@ Partial Class BGW_Funktionen
             ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
                 sqlVerbindung_Sql.Close()
             Else
-                sqlVerbindung_Access.Close()
+                sqlVerbindung_Access?.Close()
             End If
             DbErgebnis_Array = Nothing
             FileDigest_Array = Nothing

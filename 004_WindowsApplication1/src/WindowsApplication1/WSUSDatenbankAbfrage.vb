@@ -71,7 +71,7 @@ Public Class WSUSDatenbankAbfrage
     ''' message box and not passed on.
     ''' </summary>
     Public Function DateienErmitteln(ByVal UpdateID As String) As Boolean
-        Dim objWBReader As OleDbConnection = New OleDbConnection
+        Dim objWBReader As OleDbConnection
         Dim objsqlConnector As SqlConnection = New SqlConnection
         Dim SQLBefehl As String
         ' Each array holds at most 1000 entries. A further row throws inside the Try and ends in
@@ -112,13 +112,6 @@ Public Class WSUSDatenbankAbfrage
             objsqlConnector.ConnectionString = "Server=\\.\pipe\Microsoft##WID\tsql\query;Integrated Security=true"
         ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
             objsqlConnector.ConnectionString = "Server=\\.\pipe\Microsoft##WID\tsql\query;Integrated Security=true"
-
-        Else
-
-            ' This is the only place the registry server and database names are used.
-            objWBReader.ConnectionString = "Server=" & Servername & ";database=" & Datenbankname & ";Integrated Security=SSPI;Provider=SQLOLEDB"
-
-
         End If
         Try
 
@@ -127,6 +120,8 @@ Public Class WSUSDatenbankAbfrage
             ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
                 objsqlConnector.Open()
             Else
+                ' This is the only place the registry server and database names are used.
+                objWBReader = New OleDbConnection("Server=" & Servername & ";database=" & Datenbankname & ";Integrated Security=SSPI;Provider=SQLOLEDB")
                 objWBReader.Open()
             End If
 
@@ -419,8 +414,8 @@ Public Class WSUSDatenbankAbfrage
         Finally
 
 
-            ' Only the connection that the same version test opened is disposed. Both writers are
-            ' released even after an error.
+            ' Only the connection that the same version test opened (if it was made) is disposed.
+            ' Both writers are released even after an error.
             If Left(GWC.WSUSVersionIntern, 1) = "6" And Not Left(GWC.WSUSVersionIntern, 1) = "3" Then
                 objsqlConnector.Dispose()
                 objsqlConnector.Close()
@@ -428,8 +423,8 @@ Public Class WSUSDatenbankAbfrage
                 objsqlConnector.Dispose()
                 objsqlConnector.Close()
             Else
-                objWBReader.Dispose()
-                objWBReader.Close()
+                objWBReader?.Dispose()
+                objWBReader?.Close()
             End If
 
             objSWriter.Dispose()
@@ -449,7 +444,7 @@ Public Class WSUSDatenbankAbfrage
     ''' appended as "path;name" to Auflistung_WSUS.txt in the temp folder.
     ''' </summary>
     Public Function VollzugriffWSUS() As Boolean
-        Dim objWBReader As OleDbConnection = New OleDbConnection
+        Dim objWBReader As OleDbConnection
         Dim objsqlConnector As SqlConnection = New SqlConnection
         Dim SQLBefehl As String
         Dim Dateien(1) As String
@@ -478,9 +473,6 @@ Public Class WSUSDatenbankAbfrage
         ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
             objsqlConnector.ConnectionString = "Server=\\.\pipe\Microsoft##WID\tsql\query;Integrated Security=true"
 
-        Else
-            objWBReader.ConnectionString = "Server=" & Servername & ";database=" & Datenbankname & ";Integrated Security=SSPI;Provider=SQLOLEDB"
-
         End If
 
 
@@ -490,6 +482,7 @@ Public Class WSUSDatenbankAbfrage
             ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
                 objsqlConnector.Open()
             Else
+                objWBReader = New OleDbConnection("Server=" & Servername & ";database=" & Datenbankname & ";Integrated Security=SSPI;Provider=SQLOLEDB")
                 objWBReader.Open()
             End If
 
@@ -605,7 +598,7 @@ Public Class WSUSDatenbankAbfrage
             ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
                 objsqlConnector.Close()
             Else
-                objWBReader.Close()
+                objWBReader?.Close()
             End If
             Dateien = Nothing
             Filedigest = Nothing
@@ -622,7 +615,7 @@ Public Class WSUSDatenbankAbfrage
     ''' temp folder, without checking the disk.
     ''' </summary>
     Public Function DateienWSUS() As Boolean
-        Dim objWBReader As OleDbConnection = New OleDbConnection
+        Dim objWBReader As OleDbConnection
         Dim objsqlConnector As SqlConnection = New SqlConnection
         Dim SQLBefehl As String
         Dim Dateien(1) As String
@@ -649,10 +642,6 @@ Public Class WSUSDatenbankAbfrage
             objsqlConnector.ConnectionString = "Server=\\.\pipe\Microsoft##WID\tsql\query;Integrated Security=true"
         ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
             objsqlConnector.ConnectionString = "Server=\\.\pipe\Microsoft##WID\tsql\query;Integrated Security=true"
-        Else
-            objWBReader.ConnectionString = "Server=" & Servername & ";database=" & Datenbankname & ";Integrated Security=SSPI;Provider=SQLOLEDB"
-
-
         End If
 
         Try
@@ -661,6 +650,7 @@ Public Class WSUSDatenbankAbfrage
             ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
                 objsqlConnector.Open()
             Else
+                objWBReader = New OleDbConnection("Server=" & Servername & ";database=" & Datenbankname & ";Integrated Security=SSPI;Provider=SQLOLEDB")
                 objWBReader.Open()
             End If
 
@@ -781,7 +771,7 @@ Public Class WSUSDatenbankAbfrage
             ElseIf Left(GWC.WSUSVersionIntern, 2) = "10" Then
                 objsqlConnector.Close()
             Else
-                objWBReader.Close()
+                objWBReader?.Close()
             End If
 
             objsw.Dispose()
