@@ -1,0 +1,38 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports WindowsApplication1
+Imports Xunit
+
+''' <summary>
+''' Next on the network installation page starts the installation on the target computer through
+''' psexec (from the update folder's network folder) with the page's user and password.
+''' </summary>
+Public Class NetzwerkinstallationTests
+
+    <Fact>
+    Public Sub Weiter_PsexecMitBenutzerUndKennwortDerSeite()
+        Dim Ordner = Laufordner()
+        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
+        Directory.CreateDirectory(Path.Combine(Ordner, "pc1"))
+        File.WriteAllText(Path.Combine(Ordner, "pc1", "Win32_OperatingSystem.txt"), "Version=10.0.19045" & vbLf & "OSArchitecture=64-Bit" & vbLf & "OSLanguage=1031" & vbLf)
+        Dim Fenster = Standardform("frmWillkommen2")
+        Fenster.Show()
+        GWC.UpdateverzeichnisMitBackShlash = Ordner & "\"
+        Dim Netzwerk = Directory.CreateDirectory(Path.Combine(Ordner, SpracheGUI.GetText(Modul("SpracheDiesesSystem"), 786))).FullName
+        File.WriteAllText(Path.Combine(Netzwerk, "psexec.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & Path.Combine(Ordner, "psexec.txt") & """" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(Netzwerk, "psexec.exe") & """").WaitForExit()
+        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "PsExecEULA", "1")
+
+        For Each Feld In {"txtZielcomputer:pc1", "txtGastkonto:gast", "txtKennwortGastkonto:g1", "txtNetzlaufwerkZielsystem:Z", "txtBenutzer:admin", "txtPasswortNetzwerkinstallation:geheim"}
+            Element(Of TextBox)(Fenster, Feld.Split(":"c)(0)).Text = Feld.Split(":"c)(1)
+        Next
+        GWC.Aktion = "netzwerkinstallation_starten"
+
+        Using Meldungsuhr()
+            Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
+            Warten(Function() File.Exists(Path.Combine(Ordner, "psexec.txt")) AndAlso New FileInfo(Path.Combine(Ordner, "psexec.txt")).Length > 0)
+        End Using
+        Assert.StartsWith("-u admin -p geheim -i -d ", File.ReadAllText(Path.Combine(Ordner, "psexec.txt")))
+        Fenster.Dispose()
+    End Sub
+End Class
