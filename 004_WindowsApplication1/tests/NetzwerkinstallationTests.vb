@@ -5,7 +5,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Next on the network installation page starts the installation on the target computer through
-''' psexec (from the update folder's network folder) with the page's user and password.
+''' psexec (from the update folder's network folder) as the page's user of the target computer with
+''' its password; the batch copies each update of the target's system once from the share.
 ''' </summary>
 Public Class NetzwerkinstallationTests
 
@@ -18,12 +19,15 @@ Public Class NetzwerkinstallationTests
         Dim Fenster = Standardform("frmWillkommen2")
         Fenster.Show()
         GWC.UpdateverzeichnisMitBackShlash = Ordner & "\"
+        GWC.UpdateverzeichnisOhneBackshlash = Ordner
         Dim Netzwerk = Directory.CreateDirectory(Path.Combine(Ordner, SpracheGUI.GetText(Modul("SpracheDiesesSystem"), 786))).FullName
         File.WriteAllText(Path.Combine(Netzwerk, "psexec.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & Path.Combine(Ordner, "psexec.txt") & """" & vbLf)
         Process.Start("chmod", "+x """ & Path.Combine(Netzwerk, "psexec.exe") & """").WaitForExit()
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "PsExecEULA", "1")
+        File.WriteAllText(Path.Combine(Netzwerk, "SP.csv"), "windows10.0-kb1-x64.msu;/quiet;DEU;win1064" & vbLf)
+        File.WriteAllText(Path.Combine(Ordner, "windows10.0-kb1-x64.msu"), "")
 
-        For Each Feld In {"txtZielcomputer:pc1", "txtGastkonto:gast", "txtKennwortGastkonto:g1", "txtNetzlaufwerkZielsystem:Z", "txtBenutzer:admin", "txtPasswortNetzwerkinstallation:geheim"}
+        For Each Feld In {"txtZielcomputer:pc1", "txtGastkonto:gast", "txtKennwortGastkonto:g1", "txtNetzlaufwerkZielsystem:Z", "txtBenutzer:admin", "txtKennwortNeustart:kw1", "txtPasswortNetzwerkinstallation:geheim"}
             Element(Of TextBox)(Fenster, Feld.Split(":"c)(0)).Text = Feld.Split(":"c)(1)
         Next
         GWC.Aktion = "netzwerkinstallation_starten"
@@ -32,7 +36,9 @@ Public Class NetzwerkinstallationTests
             Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
             Warten(Function() File.Exists(Path.Combine(Ordner, "psexec.txt")) AndAlso New FileInfo(Path.Combine(Ordner, "psexec.txt")).Length > 0)
         End Using
-        Assert.StartsWith("-u admin -p geheim -i -d ", File.ReadAllText(Path.Combine(Ordner, "psexec.txt")))
+        Assert.StartsWith("-u admin -p kw1 -i -d ", File.ReadAllText(Path.Combine(Ordner, "psexec.txt")))
+        Dim Batch = File.ReadAllLines(Directory.GetFiles(Netzwerk, "GWC_Start_*.bat").Single())
+        Assert.Single(Batch, Function(Zeile) Zeile = "copy Z:\windows10.0-kb1-x64.msu c:\GWC")
         Fenster.Dispose()
     End Sub
 End Class

@@ -1320,7 +1320,7 @@ Partial Public Class Startmenue_Instanz
                     Austausch_Modulübergreifend.PasswortFürRemoteWMI = ""
                     Austausch_Modulübergreifend.PasswortFürRemoteWMI = frmWillkommen2.txtPasswortNetzwerkinstallation.Text
                     Austausch_Modulübergreifend.BenutzerFürVerbindung = frmWillkommen2.txtBenutzer.Text
-                    Austausch_Modulübergreifend.PasswortFürVerbindung = frmWillkommen2.txtPasswortNetzwerkinstallation.Text
+                    Austausch_Modulübergreifend.PasswortFürVerbindung = frmWillkommen2.txtKennwortNeustart.Text
                     frmWillkommen2.txtPasswortNetzwerkinstallation.Text = ""
                     Wrapper.Netzwerkinstallation()
 
