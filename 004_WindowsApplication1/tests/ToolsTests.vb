@@ -39,6 +39,17 @@ Public Class ToolsTests
         Assert.Equal(Path.Combine(Ordner, "kb2.cab"), Split(Zeilen(1), ";")(1))
     End Sub
 
+    ''' <summary>A build from 26 on is Windows 11 only on a 10.0 version: 64-bit Windows 7 ("6.1.760") stays win764.</summary>
+    <Fact>
+    Public Sub OSLokalBestimmen_Build26IstNurUnter10Punkt0Windows11()
+        Dim Ordner = Laufordner()
+        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
+        For Each Fall In {"6.1.7601:win764", "10.0.26100:win1164"}
+            File.WriteAllText(Path.Combine(Ordner, "Win32_OperatingSystem.txt"), "Version=" & Fall.Split(":"c)(0) & vbLf & "OSArchitecture=64-Bit" & vbLf & "OSLanguage=1031" & vbLf & "Caption=Windows" & vbLf)
+            Assert.Equal(Fall.Split(":"c)(1), Split(New OS_Erkennung().OSLokalBestimmen("pc"), ";")(0))
+        Next
+    End Sub
+
     <Fact>
     Public Sub VariablenEinlesen_AusDerRegistryUndOhneSchlüssel()
         Dim Ordner = Laufordner()
