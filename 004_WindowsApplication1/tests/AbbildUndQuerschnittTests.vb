@@ -6,24 +6,14 @@ Imports Xunit
 
 ''' <summary>
 ''' The Office image and the cross-functional tools, each taken from the task tree and run through
-''' Next as in ArchivAufgabenTests, with the Windows programs as the logging stand-ins of stubs/windir.
+''' Next, with the Windows programs as the logging stand-ins of stubs/windir.
 ''' </summary>
 Public Class AbbildUndQuerschnittTests
-    Implements IDisposable
+    Inherits Aufräumen
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Registry.LocalMachine.DeleteSubKeyTree(ArchivAufgabenTests.Schlüssel, False)
+    Public Sub New()
+        Environment.SetEnvironmentVariable("windir", WindowsProgramme)
     End Sub
-
-    Private Shared Function Hauptfenster(Ordner As String, ParamArray Zeilen() As String) As Form
-        Environment.SetEnvironmentVariable("windir", ArchivAufgabenTests.WindowsProgramme)
-        Return ArchivAufgabenTests.Hauptfenster(Ordner, Zeilen)
-    End Function
-
-    Private Shared Function Aufrufe(Ordner As String) As String()
-        Dim Protokoll = Path.Combine(Ordner, "calls.log")
-        Return If(File.Exists(Protokoll), File.ReadAllLines(Protokoll), {})
-    End Function
 
     ''' <summary>
     ''' With the Office DVD already in &lt;update&gt;\Office, the Office updates of Updates.csv are
@@ -33,15 +23,15 @@ Public Class AbbildUndQuerschnittTests
     <Fact>
     Public Sub OfficeAbbild_KopiertDieOfficeUpdatesUndErstelltOfficeIso()
         Dim Ordner = Laufordner()
-        Dim Fenster = Hauptfenster(Ordner, "o.msp;/q;office;DEU;update;O", "w.msu;/q;win7;DEU;update;W")
+        Dim Fenster = Hauptfenster(Ordner, Zeilen:={"o.msp;/q;office;DEU;update;O", "w.msu;/q;win7;DEU;update;W"})
         Dim Updates = Path.Combine(Ordner, "Updates")
-        File.Copy(Path.Combine(ArchivAufgabenTests.WindowsProgramme, "system32", "mkisofs.exe"), Path.Combine(Path.GetDirectoryName(App.Location), "mkisofs.exe"), True)
+        File.Copy(Path.Combine(WindowsProgramme, "system32", "mkisofs.exe"), Path.Combine(Programmordner, "mkisofs.exe"), True)
         Directory.CreateDirectory(Path.Combine(Updates, "Office", "updates"))
         For Each Name In {"o.msp", "w.msu", "Office/setup.exe"}
-            ArchivAufgabenTests.Datei(Updates, Name)
+            Datei(Updates, Name)
         Next
-        ArchivAufgabenTests.Aufgabe("Updates_integrieren_Office")
-        ArchivAufgabenTests.Weiter(Fenster)
+        Aufgabe(Fenster, "Updates_integrieren_Office")
+        Weiter(Fenster)
         Assert.Equal({"o.msp"}, Directory.GetFiles(Path.Combine(Updates, "Office", "updates")).Select(Function(d) Path.GetFileName(d)).ToArray)
         Assert.True(File.Exists(Path.Combine(Updates, "Office.iso")))
         Assert.Equal({"Office.iso"}, File.ReadAllLines(GWC.ExcludeTXT))
@@ -52,11 +42,10 @@ Public Class AbbildUndQuerschnittTests
     <Fact>
     Public Sub Ereignisprotokoll_ListetDieEinträgeDesProgramms()
         Dim Ordner = Laufordner()
-        Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:" & Path.Combine(Ordner, "eventlog"))
         Dim Fenster = Hauptfenster(Ordner)
         Tool.EventLog("Eintrag A")
-        ArchivAufgabenTests.Aufgabe("ergebnisprotokoll")
-        ArchivAufgabenTests.Weiter(Fenster)
+        Aufgabe(Fenster, "ergebnisprotokoll")
+        Weiter(Fenster)
         Dim Zeilen = Element(Of ListView)(Fenster, "lvEreignisprotokoll").Items.Cast(Of ListViewItem).ToArray
         Assert.Equal("Eintrag A", Zeilen.Single.SubItems(1).Text)
         Fenster.Dispose()
@@ -66,15 +55,14 @@ Public Class AbbildUndQuerschnittTests
     <Fact>
     Public Sub Netzwerkrechner_ZeigtSystemUndProzessorAusWMI()
         Dim Ordner = Laufordner()
-        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
         Dim Rechner = Directory.CreateDirectory(Path.Combine(Ordner, "PC7")).FullName
-        File.WriteAllLines(Path.Combine(Rechner, "Win32_OperatingSystem.txt"), {"Caption=Windows 7", "Version=6.1.7601", "CSDVersion=Service Pack 1", "OSArchitecture=64-Bit"})
-        File.WriteAllLines(Path.Combine(Rechner, "Win32_Processor.txt"), {"Name=Intel  Core"})
+        Datei(Rechner, "Win32_OperatingSystem.txt", "Caption=Windows 7" & vbLf & "Version=6.1.7601" & vbLf & "CSDVersion=Service Pack 1" & vbLf & "OSArchitecture=64-Bit")
+        Datei(Rechner, "Win32_Processor.txt", "Name=Intel  Core")
         Dim Fenster = Hauptfenster(Ordner)
-        ArchivAufgabenTests.Aufgabe("computerinformationen_netzwerkrechner")
+        Aufgabe(Fenster, "computerinformationen_netzwerkrechner")
         Element(Of TextBox)(Fenster, "txtComputerWMI").Text = "pc7"
         Element(Of TextBox)(Fenster, "txtPasswort").Text = "geheim"
-        ArchivAufgabenTests.Weiter(Fenster)
+        Weiter(Fenster)
         Dim Werte = {"lblOSWMI", "lblVersionWMI", "lblSPWMI", "lblArchitekturWMI", "lblProzessorWMI"}.Select(Function(n) Element(Of Label)(Fenster, n).Text)
         Assert.Equal({"Windows 7", "6.1.7601", "Service Pack 1", "64-Bit", "Intel Core"}, Werte.ToArray)
         Fenster.Dispose()
@@ -85,8 +73,8 @@ Public Class AbbildUndQuerschnittTests
     Public Sub Systemwiederherstellung_StartetRstrui()
         Dim Ordner = Laufordner()
         Dim Fenster = Hauptfenster(Ordner)
-        ArchivAufgabenTests.Aufgabe("Systemwiederherstellung")
-        ArchivAufgabenTests.Weiter(Fenster, Function() Aufrufe(Ordner).Contains("rstrui.exe"))
+        Aufgabe(Fenster, "Systemwiederherstellung")
+        Weiter(Fenster, Function() Aufrufe(Ordner).Contains("rstrui.exe"))
         Assert.Equal({"rstrui.exe"}, Aufrufe(Ordner))
         Fenster.Dispose()
     End Sub
@@ -99,11 +87,11 @@ Public Class AbbildUndQuerschnittTests
     Public Sub TemporärerWSUS_TrägtDenServerEinUndEntferntIhn()
         Dim Ordner = Laufordner()
         Dim Fenster = Hauptfenster(Ordner)
-        ArchivAufgabenTests.Aufgabe("Temp_WSUS")
+        Aufgabe(Fenster, "Temp_WSUS")
         For Each Feld In {"txtWSUSServer:http://wsus:8530", "txtStatusServer:http://wsus:8531", "txtComputergruppe:Clients", "txtComputerTempWSUS:" & My.Computer.Name, "txtAlternativerServer:http://alt"}
             Element(Of TextBox)(Fenster, Feld.Split(":"c)(0)).Text = Feld.Substring(Feld.IndexOf(":") + 1)
         Next
-        ArchivAufgabenTests.Weiter(Fenster)
+        Weiter(Fenster)
         ' Read through the key path that the job writes (with its closing backslash): Mono's
         ' registry keeps such a key apart from the same path without it until it is saved.
         Const Richtlinien As String = "SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate\"
@@ -112,7 +100,7 @@ Public Class AbbildUndQuerschnittTests
         Assert.Equal({"net.exe stop wuauserv", "gpupdate.exe /force", "net.exe start wuauserv"}, Aufrufe(Ordner).Take(3).ToArray)
 
         Aufrufen(Element(Of RadioButton)(Fenster, "optTempWSUSEntfernen"), "OnClick", EventArgs.Empty)
-        ArchivAufgabenTests.Weiter(Fenster)
+        Weiter(Fenster)
         Assert.DoesNotContain("windowsupdate", Registry.LocalMachine.OpenSubKey("SOFTWARE\Policies\Microsoft\Windows").GetSubKeyNames().Select(Function(n) n.ToLower))
         Fenster.Dispose()
     End Sub
@@ -124,16 +112,15 @@ Public Class AbbildUndQuerschnittTests
     <Fact>
     Public Sub WindowsUpdateEinstellungen_SchreibenDieRichtlinieUndSuchenAufWindows10()
         Dim Ordner = Laufordner()
-        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
-        File.WriteAllText(Path.Combine(Ordner, "Win32_OperatingSystem.txt"), "Version=10.0.19045")
+        Datei(Ordner, "Win32_OperatingSystem.txt", "Version=10.0.19045")
         ModulSetzen("BSVersionWMI", Nothing)
         Dim Fenster = Hauptfenster(Ordner)
-        ArchivAufgabenTests.Aufgabe("WUAEinstellungen")
+        Aufgabe(Fenster, "WUAEinstellungen")
         Element(Of RadioButton)(Fenster, "optWULokalerPC").Checked = True
         Element(Of RadioButton)(Fenster, "optWUNutzen").Checked = True
         Dim Optionen = Element(Of ComboBox)(Fenster, "cmbOptionen")
         Optionen.Text = Optionen.Items(2).ToString
-        ArchivAufgabenTests.Weiter(Fenster)
+        Weiter(Fenster)
         Dim Richtlinie = If(Environment.Is64BitOperatingSystem, "SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\WindowsUpdate\AU\", "SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate\AU\")
         Assert.Equal(4, Registry.LocalMachine.OpenSubKey(Richtlinie).GetValue("AUOptions"))
         Assert.Equal({"gpupdate.exe /force", "wuauclt.exe /detectnow"}, Aufrufe(Ordner).Where(Function(a) Not a.StartsWith("reg.exe")).ToArray)

@@ -8,16 +8,7 @@ Imports Xunit
 ''' one after another, and the WSUS copy step copies the chosen content files.
 ''' </summary>
 Public Class DownloadTests
-
-    Private Shared Function Hauptfenster(Ordner As String) As Form
-        ModulSetzen("SpracheDiesesSystem", "DEU")
-        ' The workers end on this thread, whose default form instance the test holds.
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim Fenster = Standardform("frmWillkommen2")
-        Fenster.Show()
-        GWC.UpdateverzeichnisMitBackShlash = Directory.CreateDirectory(Path.Combine(Ordner, "Updates")).FullName & "\"
-        Return Fenster
-    End Function
+    Inherits Aufräumen
 
     ''' <summary>
     ''' After the last file the job goes on to preparing the update folder (tab 4), the window open.
@@ -28,22 +19,24 @@ Public Class DownloadTests
         Dim Fenster = Hauptfenster(Ordner)
         ModulSetzen("Verfahren", "WUA")
         ModulSetzen("Zähler", 0)
+        ' As the task Updates_herunterladen leaves it (an earlier driver job sets "treiber").
+        Austausch.Art = Nothing
         GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
         Dim Dateien = {"kb1.msu", "kb2.msu", "kb3.msu"}
-        For Each Datei In Dateien
-            File.WriteAllText(Path.Combine(Ordner, Datei), Datei)
-            File.AppendAllText(GWC.InfosTXT, String.Join(";", {"", "1", "", "Titel", "", New Uri(Path.Combine(Ordner, Datei)).AbsoluteUri, "", "2024-01-02", "1", "", "", "", "", ""}) & vbCrLf)
+        For Each Name In Dateien
+            Datei(Ordner, Name, Name)
+            File.AppendAllText(GWC.InfosTXT, String.Join(";", {"", "1", "", "Titel", "", New Uri(Path.Combine(Ordner, Name)).AbsoluteUri, "", "2024-01-02", "1", "", "", "", "", ""}) & vbCrLf)
         Next
         Element(Of ListBox)(Fenster, "lbKopieren").Items.AddRange(Dateien)
         GWC.Aktion = "download_wua"
 
-        Using Meldungsuhr()
-            Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
-            Warten(Function() Fenster.IsDisposed OrElse Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex = 4)
-        End Using
+        ' The preparation may end (and go on to the next scan) before a look at the page sees tab 4.
+        Dim Seiten As New List(Of Integer)
+        AddHandler Element(Of TabControl)(Fenster, "TabControl1").SelectedIndexChanged, Sub() Seiten.Add(Seite(Fenster))
+        Weiter(Fenster, Function() Fenster.IsDisposed OrElse Seiten.Contains(4))
         Assert.False(Fenster.IsDisposed)
-        Assert.Equal(4, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
-        Assert.All(Dateien, Sub(Datei) Assert.Equal(Datei, File.ReadAllText(Path.Combine(Ordner, "Updates", Datei))))
+        Assert.Contains(4, Seiten)
+        Assert.All(Dateien, Sub(Name) Assert.Equal(Name, File.ReadAllText(Path.Combine(Ordner, "Updates", Name))))
         Fenster.Dispose()
     End Sub
 
@@ -56,8 +49,8 @@ Public Class DownloadTests
         Dim Ordner = Laufordner()
         Dim Fenster = Hauptfenster(Ordner)
         Dim Inhalt = Directory.CreateDirectory(Path.Combine(Ordner, "WsusContent", "0A")).FullName
-        File.WriteAllText(Path.Combine(Inhalt, "AB0A.cab"), "a")
-        File.WriteAllText(Path.Combine(Inhalt, "CD0A.cab"), "b")
+        Datei(Inhalt, "AB0A.cab", "a")
+        Datei(Inhalt, "CD0A.cab", "b")
         Element(Of ListBox)(Fenster, "lbGefundenWSUS").Items.AddRange({"kb1-x64.cab", "kb2-x64.cab"})
         Element(Of ListBox)(Fenster, "lbVerstecktKopierenWSUS").Items.AddRange({Path.Combine(Inhalt, "AB0A.cab"), Path.Combine(Inhalt, "CD0A.cab")})
         Element(Of ListBox)(Fenster, "lbKopierenWSUS").Items.Add("kb2-x64.cab")
@@ -66,12 +59,10 @@ Public Class DownloadTests
         GWC.Aktion = "wsus_dateien_kopieren"
 
         Dim Kopie = Path.Combine(Ordner, "Updates", "kb2-x64.cab")
-        Using Meldungsuhr()
-            Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
-            Warten(Function() File.Exists(Kopie) AndAlso Element(Of Button)(Fenster, "btnWeiter").Enabled)
-        End Using
+        Dim Vorher = Directory.GetFiles(Path.Combine(Ordner, "Updates"))
+        Weiter(Fenster, Function() File.Exists(Kopie) AndAlso Element(Of Button)(Fenster, "btnWeiter").Enabled)
         Assert.Equal("b", File.ReadAllText(Kopie))
-        Assert.Equal({"kb2-x64.cab"}, Directory.GetFiles(Path.Combine(Ordner, "Updates")).Select(Function(d) Path.GetFileName(d)))
+        Assert.Equal({Kopie}, Directory.GetFiles(Path.Combine(Ordner, "Updates")).Except(Vorher))
         Fenster.Dispose()
     End Sub
 End Class

@@ -7,6 +7,7 @@ Imports Xunit
 ''' frmEinstellung: the language lists (Add/Remove) and the "More tools" dispatch of Button5.
 ''' </summary>
 Public Class EinstellungTests
+    Inherits Aufräumen
 
     Private Shared Function Name(Kultur As String) As String
         Return New CultureInfo(Kultur).DisplayName
@@ -73,7 +74,7 @@ Public Class EinstellungTests
         Dim Hauptfenster = Standardform("frmWillkommen2")
         Assert.True(Hauptfenster.Visible)
         Assert.Equal("SHA1_Werte", GWC.Aktion)
-        Assert.Equal(38, Element(Of TabControl)(Hauptfenster, "TabControl1").SelectedIndex)
+        Assert.Equal(38, Seite(Hauptfenster))
         Hauptfenster.Dispose()
     End Sub
 

@@ -8,7 +8,7 @@ Imports Xunit
 ''' information, a new update folder and End.
 ''' </summary>
 Public Class EinstellungenUndSystemTests
-    Private Const Schlüssel As String = "Software\Solvaren\GWC.NET"
+    Inherits Aufräumen
 
     <Fact>
     Public Sub Allgemein_WeiterSchreibtSpracheZielUndInstallationsart()
@@ -20,9 +20,7 @@ Public Class EinstellungenUndSystemTests
         Element(Of TextBox)(Fenster, "txtZiel").Text = Path.Combine(Ordner, "Neu")
         Element(Of RadioButton)(Fenster, "optFestplatte").Checked = True
         Element(Of TrackBar)(Fenster, "trckSkalierung").Value = 20
-        Using Meldungsuhr()
-            Weiter(Fenster)
-        End Using
+        Weiter(Fenster)
         Assert.Equal({"ENU;1033", Path.Combine(Ordner, "Neu") & "\", "1", "0", "20"},
                      {"GUI", "Ziel", "KeineCD", "Netzwerkinstallation", "Skalierung"}.Select(Function(Wert) Tool.RegLesen(Schlüssel, Wert)))
         Fenster.Dispose()
@@ -34,9 +32,7 @@ Public Class EinstellungenUndSystemTests
         Aufgabe(Fenster, "WUA")
         Element(Of ComboBox)(Fenster, "cmbUpdatequelle").SelectedItem = "ManagedServer"
         Element(Of RadioButton)(Fenster, "optHybrid").Checked = True
-        Using Meldungsuhr()
-            Weiter(Fenster)
-        End Using
+        Weiter(Fenster)
         Assert.Equal({"ManagedServer", "2"}, {Tool.RegLesen(Schlüssel, "Server"), Tool.RegLesen(Schlüssel, "OfflineScan")})
         Fenster.Dispose()
     End Sub
@@ -46,9 +42,7 @@ Public Class EinstellungenUndSystemTests
         Dim Fenster = Hauptfenster(Laufordner())
         Aufgabe(Fenster, "WSUS")
         Element(Of TextBox)(Fenster, "txtAblehnungRegistry").Text = "Preview;Beta;"
-        Using Meldungsuhr()
-            Weiter(Fenster)
-        End Using
+        Weiter(Fenster)
         Assert.Equal("Preview;Beta", Tool.RegLesen(Schlüssel, "DeclineString"))
         Fenster.Dispose()
     End Sub
@@ -56,12 +50,12 @@ Public Class EinstellungenUndSystemTests
     <Fact>
     Public Sub Systeminformation_ZeigtBenutzerUndServicePackAusWMI()
         Dim Ordner = Laufordner()
-        File.WriteAllText(Path.Combine(Ordner, "Win32_OperatingSystem.txt"), "CSDVersion=Service Pack 1" & vbLf)
-        File.WriteAllText(Path.Combine(Ordner, "Win32_Process.txt"), "Name=mono" & vbLf & vbLf & "Name=GWC.exe" & vbLf & "User=anna" & vbLf)
+        Datei(Ordner, "Win32_OperatingSystem.txt", "CSDVersion=Service Pack 1" & vbLf)
+        Datei(Ordner, "Win32_Process.txt", "Name=mono" & vbLf & vbLf & "Name=GWC.exe" & vbLf & "User=anna" & vbLf)
         Dim Fenster = Hauptfenster(Ordner)
         GWC.ReleaseID = ""
         Aufgabe(Fenster, "Umgebung")
-        Assert.Equal(29, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
+        Assert.Equal(29, Seite(Fenster))
         Assert.Equal("anna", Element(Of Label)(Fenster, "lblBenutzer").Text)
         Assert.EndsWith(" (Service Pack 1)", Element(Of Label)(Fenster, "lblWindows").Text)
         Fenster.Dispose()
@@ -71,17 +65,13 @@ Public Class EinstellungenUndSystemTests
     <Fact>
     Public Sub NeuesUpdateverzeichnis_WeiterKopiertDieDateienDesProgrammordners()
         Dim Ordner = Laufordner()
-        Dim Vorlage = Path.Combine(Path.GetDirectoryName(App.Location), "Windows_7_Update_Agent_x64.seq")
-        Dim Angelegt = Not File.Exists(Vorlage)
-        If Angelegt Then File.WriteAllText(Vorlage, "Windows6.1-KB3138612-x64.msu")
+        Dim Vorlage = Path.Combine(Programmordner, "Windows_7_Update_Agent_x64.seq")
         Tool.RegSchreiben(Schlüssel, "AlteZielsysteme", "0")
         Dim Fenster = Hauptfenster(Ordner)
         GWC.UpdateverzeichnisMitBackShlash = Path.Combine(Ordner, "Neu") & "\"
         Aufgabe(Fenster, "updateverzeichnis_neu_erstellen")
         Weiter(Fenster)
-        Warten(Function() Not GWC.IsRunnningTask)
         Assert.Equal(File.ReadAllText(Vorlage), File.ReadAllText(Path.Combine(Ordner, "Neu", "Windows_7_Update_Agent_x64.seq")))
-        If Angelegt Then File.Delete(Vorlage)
         Fenster.Dispose()
     End Sub
 
@@ -92,7 +82,7 @@ Public Class EinstellungenUndSystemTests
     <Fact>
     Public Sub Ende_SchreibtDieSpracheRäumtTempAufUndBeendet()
         Dim Ordner = Laufordner()
-        File.WriteAllText(Path.Combine(Ordner, "Output.csv"), "")
+        Datei(Ordner, "Output.csv", "")
         Dim Kindprogramm = New Uri(GetType(Kindprozess).Assembly.CodeBase).LocalPath
         Dim Sprachdatei = Path.Combine(Path.GetDirectoryName(Kindprogramm), "LangUpdate.txt")
         File.Delete(Sprachdatei)
@@ -105,6 +95,7 @@ Public Class EinstellungenUndSystemTests
         End Using
         Assert.Equal("DEU;1031", File.ReadAllText(Sprachdatei).Trim)
         Assert.False(File.Exists(Path.Combine(Ordner, "Output.csv")))
+        File.Delete(Sprachdatei)
     End Sub
 
 End Class
@@ -112,7 +103,7 @@ End Class
 ''' <summary>AppTests.exe as a child process: the program's own start on a registry of the run, then End.</summary>
 Module Kindprozess
     Sub Main()
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "GUI", "DEU;1031")
+        Tool.RegSchreiben(Schlüssel, "GUI", "DEU;1031")
         Dim Uhr As New Timer With {.Interval = 200}
         AddHandler Uhr.Tick, Sub()
                                  Dim Fenster = Application.OpenForms.OfType(Of WindowsApplication1.frmWillkommen2).FirstOrDefault

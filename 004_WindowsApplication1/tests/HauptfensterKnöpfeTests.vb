@@ -8,6 +8,7 @@ Imports Xunit
 ''' decline criteria of the WSUS pages and the refresh of the identified products.
 ''' </summary>
 Public Class HauptfensterKnöpfeTests
+    Inherits Aufräumen
 
     <Fact>
     Public Sub Listenknöpfe_DownloadMitSummeUndAusschlussNachKB()
@@ -81,8 +82,7 @@ Public Class HauptfensterKnöpfeTests
     <Fact>
     Public Sub Ausschluss_WeiterSchreibtDieKBsEinmalSortiertUndNeueDateienDazu()
         Dim Ordner = Laufordner()
-        Dim Fenster = Standardform("frmWillkommen2")
-        Fenster.Show()
+        Dim Fenster = Hauptfenster()
         GWC.InfosTXT = Path.Combine(Ordner, "Infos.txt")
         GWC.ExcludeKBTXT = Path.Combine(Ordner, "Exclude_KB.txt")
         GWC.ExcludeTXT = Path.Combine(Ordner, "Exclude.txt")
@@ -91,9 +91,7 @@ Public Class HauptfensterKnöpfeTests
         File.WriteAllLines(GWC.ExcludeTXT, {"kb4.msu"})
         Element(Of ListBox)(Fenster, "lbAusschluss").Items.AddRange({"4", "2", "4"})
         GWC.Aktion = "updates_ausschließen"
-        Using Meldungsuhr()
-            Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-        End Using
+        Weiter(Fenster)
         Assert.Equal({"2", "4"}, File.ReadAllLines(GWC.ExcludeKBTXT))
         Assert.Equal({"kb4.msu", "kb2.msu"}, File.ReadAllLines(GWC.ExcludeTXT))
         Fenster.Dispose()
@@ -104,18 +102,14 @@ Public Class HauptfensterKnöpfeTests
         Dim Ordner = Laufordner()
         ModulSetzen("SpracheDiesesSystem", "ENU")
         Environment.SetEnvironmentVariable("WSUS_DATA", Ordner)
-        ' The steps end on this thread, whose default form instance the test holds.
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim Eintrag = Function(Nr As Integer, Titel As String, Produkt As String, Familie As String) String.Format(
             "<Update UpdateId=""00000000-0000-0000-0000-00000000000{0}"" Title=""{1}"" Description="""" UpdateClassificationTitle=""Updates"" ProductTitles=""{2}"" ProductFamilyTitles=""{3}"" IsApproved=""0"" IsDeclined=""0"" ArrivalDate=""2024-01-01""/>", Nr, Titel, Produkt, Familie)
-        File.WriteAllText(Path.Combine(Ordner, "updates.xml"), "<Updates>" & Eintrag(1, "Windows 10 Preview A", "Windows 10", "Windows") & Eintrag(2, "Windows 10 Preview Z", "Windows 10", "Windows") &
+        Datei(Ordner, "updates.xml", "<Updates>" & Eintrag(1, "Windows 10 Preview A", "Windows 10", "Windows") & Eintrag(2, "Windows 10 Preview Z", "Windows 10", "Windows") &
                           Eintrag(3, "Windows 7 Preview B", "Windows 7", "Windows") & Eintrag(4, "Office Preview C", "Office 2016", "Office") & Eintrag(5, "Security Update for Windows 10", "Windows 10", "Windows") & "</Updates>")
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "DeclineString", "Preview;")
-        Dim Fenster = Standardform("frmWillkommen2")
-        Fenster.Show()
+        Tool.RegSchreiben(Schlüssel, "DeclineString", "Preview;")
+        Dim Fenster = Hauptfenster()
         GWC.Aktion = "wsus_updates_ablehnen_einstiegsbild"
-        Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
-        Warten(Function() GWC.Aktion = "wsus_updates_ablehnen")
+        Weiter(Fenster, Function() GWC.Aktion = "wsus_updates_ablehnen")
 
         ' The empty saved pattern ("Preview;") would be found in every title, so "All" leaves it out.
         Klick(Fenster, "Button58")
@@ -123,8 +117,7 @@ Public Class HauptfensterKnöpfeTests
         Klick(Fenster, "Button59")
         Element(Of ListBox)(Fenster, "lbProduktAusnahme").SelectedItem = "Windows 7"
         Klick(Fenster, "Button60")
-        Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
-        Warten(Function() GWC.Aktion = "wsus_updates_ablehnen_durchführen")
+        Weiter(Fenster, Function() GWC.Aktion = "wsus_updates_ablehnen_durchführen")
         Dim Ergebnisse = Element(Of ListBox)(Fenster, "lbAblehnungGefunden")
         Assert.Equal({"Windows 10 Preview A", "Windows 10 Preview Z"}, Einträge(Ergebnisse))
 

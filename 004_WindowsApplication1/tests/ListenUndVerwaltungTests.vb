@@ -5,6 +5,7 @@ Imports WindowsApplication1
 Imports Xunit
 
 Public Class ListenUndVerwaltungTests
+    Inherits Aufräumen
 
     <Fact>
     Public Sub Favoriten_NurAufgabenOhneEinzugUndJedeEinmal()
@@ -56,7 +57,7 @@ Public Class ListenUndVerwaltungTests
     Public Sub Einstellungen_SprachlistenAusKulturenUndRegistryUndGewählteOberflächensprache()
         Laufordner()
         Dim Werkzeug As New Tools
-        Werkzeug.RegSchreiben("Software\Solvaren\GWC.NET", "Sprachen", "DEU")
+        Werkzeug.RegSchreiben(Schlüssel, "Sprachen", "DEU")
         Dim Funktionen As New AusgelagerteFunktionen
         Funktionen.frmEinstellung_GewählteSprachenLaden()
         Dim Form = Standardform("frmEinstellung")
@@ -67,7 +68,7 @@ Public Class ListenUndVerwaltungTests
         ModulSetzen("SpracheDiesesSystem", "ENU")
         Call New Sprache_GUI().SpracheGUIAuswahlRegistrySchreiben()
         Assert.Equal("ENU", Austausch.Sonstiges)
-        Assert.StartsWith("ENU;", Werkzeug.RegLesen("Software\Solvaren\GWC.NET", "GUI"))
+        Assert.StartsWith("ENU;", Werkzeug.RegLesen(Schlüssel, "GUI"))
     End Sub
 
 End Class

@@ -11,6 +11,7 @@ Imports Xunit
 ''' The events are raised on the controls, so the Handles wiring is part of each case.
 ''' </summary>
 Public Class ListentastenUndSchalterTests
+    Inherits Aufräumen
 
     Private Shared Sub Taste(Liste As Control, Taste As Keys)
         Aufrufen(Liste, "OnKeyDown", New KeyEventArgs(Taste))
@@ -22,7 +23,7 @@ Public Class ListentastenUndSchalterTests
         GWC.UpdateverzeichnisMitBackShlash = Ordner
         ' Selecting a found file shows its row of Updates.csv (lbGefundenNeu_SelectedIndexChanged).
         GWC.UpdatesCSV = Path.Combine(Ordner, "Updates.csv")
-        File.WriteAllText(GWC.UpdatesCSV, "")
+        Datei(Ordner, "Updates.csv", "")
         Dateien(Ordner, "a.msu:1", "b.msu:2")
         Dim Form As New frmWillkommen2
         Dim Gefunden = Element(Of ListBox)(Form, "lbGefundenNeu"), Kopieren = Element(Of ListBox)(Form, "lbKopierenNeu")
@@ -132,23 +133,15 @@ Public Class ListentastenUndSchalterTests
     ''' </summary>
     Private Shared Function UpdateLauf() As Form
         Dim Ordner = Laufordner()
-        Dim Updates = Path.Combine(Ordner, "Updates")
-        Directory.CreateDirectory(Updates)
-        For Each Datei In {"Exclude_KB.txt", "Exclude.txt", "Updates.csv", "kb1001.msu", "kb1003.msu"}
-            File.WriteAllText(Path.Combine(Updates, Datei), "")
-        Next
-        File.WriteAllText(Path.Combine(Ordner, "Win32_OperatingSystem.txt"), "Caption=Microsoft Windows 10 Pro" & vbLf & "OSArchitecture=64-Bit" & vbLf & "Version=10.0.19045" & vbLf & "OSLanguage=1033" & vbLf)
+        Datei(Ordner, "Win32_OperatingSystem.txt", "Caption=Microsoft Windows 10 Pro" & vbLf & "OSArchitecture=64-Bit" & vbLf & "Version=10.0.19045" & vbLf & "OSLanguage=1033" & vbLf)
         Dim Update = Function(Nr As Integer, Installiert As Integer) String.Format("<Update UpdateID=""u{0}"" Type=""Software"" Title=""Update {0}"" Description=""d"" KBArticleIDs=""{0}"" Categories=""Security Updates|Windows 10"" " &
             "IsInstalled=""{1}"" IsHidden=""0"" DownloadPriority=""dpNormal"" MaxDownloadSize=""1048576"" LastDeploymentChangeTime=""2024-01-01"" DownloadUrls=""file:///kb{0}.msu""/>", Nr, Installiert)
-        File.WriteAllText(Path.Combine(Ordner, "catalog.xml"), "<Catalog>" & Update(1001, 0) & Update(1002, 0) & Update(1003, 1) & "</Catalog>")
-        Environment.SetEnvironmentVariable("WUA_DATA", Ordner)
-        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "KeineCD", "1")
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", Updates & "\")
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim Fenster = Standardform("frmWillkommen2")
-        Fenster.Show()
+        Datei(Ordner, "catalog.xml", "<Catalog>" & Update(1001, 0) & Update(1002, 0) & Update(1003, 1) & "</Catalog>")
+        Tool.RegSchreiben(Schlüssel, "KeineCD", "1")
+        Dim Fenster = Hauptfenster(Ordner)
+        For Each Name In {"kb1001.msu", "kb1003.msu"}
+            Datei(Path.Combine(Ordner, "Updates"), Name, "")
+        Next
         Return Fenster
     End Function
 
@@ -159,9 +152,8 @@ Public Class ListentastenUndSchalterTests
     <Fact>
     Public Sub FehlendLokal_WeiterSuchtMitDerVorbelegtenOption()
         Dim Fenster = UpdateLauf()
-        Aufrufen(Modul("StartMenue"), "AufgabeInitialisieren", "Fehlend_Lokal")
-        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-        Warten(Function() GWC.Aktion = "dateien_kopieren")
+        Aufgabe(Fenster, "Fehlend_Lokal")
+        Weiter(Fenster, Function() GWC.Aktion = "dateien_kopieren")
         Assert.Equal({"kb1001.msu"}, Einträge(Element(Of ListBox)(Fenster, "lbGefundenNeu")))
         Fenster.Dispose()
     End Sub
@@ -172,16 +164,12 @@ Public Class ListentastenUndSchalterTests
     <Fact>
     Public Sub Ausblenden_VerstecktJedesGewählteUpdate()
         Dim Fenster = UpdateLauf()
-        Aufrufen(Modul("StartMenue"), "AufgabeInitialisieren", "ausblenden")
-        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-        Warten(Function() GWC.Aktion = "updates_ausblenden_sammeln")
+        Aufgabe(Fenster, "ausblenden")
+        Weiter(Fenster, Function() GWC.Aktion = "updates_ausblenden_sammeln")
         Dim Liste = Element(Of ListBox)(Fenster, "lbUpdatesZumEinUndAusblenden")
         Liste.SetSelected(Liste.Items.IndexOf("Update 1001"), True)
         Liste.SetSelected(Liste.Items.IndexOf("Update 1003"), True)
-        Using Meldungsuhr()
-            Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-            Warten(Function() Not GWC.IsRunnningTask)
-        End Using
+        Weiter(Fenster)
         Dim Versteckt = XDocument.Load(Path.Combine(Environment.GetEnvironmentVariable("WUA_DATA"), "catalog.xml")).Root.Elements().
             Where(Function(u) u.Attribute("IsHidden").Value = "1").Select(Function(u) u.Attribute("KBArticleIDs").Value)
         Assert.Equal({"1001", "1003"}, Versteckt.ToArray)
@@ -194,8 +182,8 @@ Public Class ListentastenUndSchalterTests
     <Fact>
     Public Sub StickAuffrischen_OhneGespeichertenStick()
         Laufordner()
-        Using Schlüssel = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Solvaren\GWC.NET")
-            Schlüssel.DeleteValue("USB-Stick", False)
+        Using Einstellungen = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(Schlüssel)
+            Einstellungen.DeleteValue("USB-Stick", False)
         End Using
         Dim Form As New frmWillkommen2
         Dim Ziel = Element(Of ComboBox)(Form, "cmbAuswahlUSBStick")

@@ -9,33 +9,27 @@ Imports Xunit
 ''' its password; the batch copies each update of the target's system once from the share.
 ''' </summary>
 Public Class NetzwerkinstallationTests
+    Inherits Aufräumen
 
     <Fact>
     Public Sub Weiter_PsexecMitBenutzerUndKennwortDerSeite()
         Dim Ordner = Laufordner()
-        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
-        Directory.CreateDirectory(Path.Combine(Ordner, "pc1"))
-        File.WriteAllText(Path.Combine(Ordner, "pc1", "Win32_OperatingSystem.txt"), "Version=10.0.19045" & vbLf & "OSArchitecture=64-Bit" & vbLf & "OSLanguage=1031" & vbLf)
-        Dim Fenster = Standardform("frmWillkommen2")
-        Fenster.Show()
-        GWC.UpdateverzeichnisMitBackShlash = Ordner & "\"
-        GWC.UpdateverzeichnisOhneBackshlash = Ordner
-        Dim Netzwerk = Directory.CreateDirectory(Path.Combine(Ordner, SpracheGUI.GetText(Modul("SpracheDiesesSystem"), 786))).FullName
-        File.WriteAllText(Path.Combine(Netzwerk, "psexec.exe"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & Path.Combine(Ordner, "psexec.txt") & """" & vbLf)
+        Datei(Directory.CreateDirectory(Path.Combine(Ordner, "pc1")).FullName, "Win32_OperatingSystem.txt", "Version=10.0.19045" & vbLf & "OSArchitecture=64-Bit" & vbLf & "OSLanguage=1031" & vbLf)
+        Dim Fenster = Hauptfenster(Ordner)
+        Dim Updates = Path.Combine(Ordner, "Updates")
+        Dim Netzwerk = Directory.CreateDirectory(Path.Combine(Updates, SpracheGUI.GetText(Modul("SpracheDiesesSystem"), 786))).FullName
+        Datei(Netzwerk, "psexec.exe", "#!/bin/sh" & vbLf & "echo ""$@"" > """ & Path.Combine(Ordner, "psexec.txt") & """" & vbLf)
         Process.Start("chmod", "+x """ & Path.Combine(Netzwerk, "psexec.exe") & """").WaitForExit()
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "PsExecEULA", "1")
-        File.WriteAllText(Path.Combine(Netzwerk, "SP.csv"), "windows10.0-kb1-x64.msu;/quiet;DEU;win1064" & vbLf)
-        File.WriteAllText(Path.Combine(Ordner, "windows10.0-kb1-x64.msu"), "")
+        Tool.RegSchreiben(Schlüssel, "PsExecEULA", "1")
+        Datei(Netzwerk, "SP.csv", "windows10.0-kb1-x64.msu;/quiet;DEU;win1064" & vbLf)
+        Datei(Updates, "windows10.0-kb1-x64.msu", "")
 
         For Each Feld In {"txtZielcomputer:pc1", "txtGastkonto:gast", "txtKennwortGastkonto:g1", "txtNetzlaufwerkZielsystem:Z", "txtBenutzer:admin", "txtKennwortNeustart:kw1", "txtPasswortNetzwerkinstallation:geheim"}
             Element(Of TextBox)(Fenster, Feld.Split(":"c)(0)).Text = Feld.Split(":"c)(1)
         Next
         GWC.Aktion = "netzwerkinstallation_starten"
 
-        Using Meldungsuhr()
-            Aufrufen(Fenster, "btnWeiter_Click", Fenster, EventArgs.Empty)
-            Warten(Function() File.Exists(Path.Combine(Ordner, "psexec.txt")) AndAlso New FileInfo(Path.Combine(Ordner, "psexec.txt")).Length > 0)
-        End Using
+        Weiter(Fenster, Function() File.Exists(Path.Combine(Ordner, "psexec.txt")) AndAlso New FileInfo(Path.Combine(Ordner, "psexec.txt")).Length > 0)
         Assert.StartsWith("-u admin -p kw1 -i -d ", File.ReadAllText(Path.Combine(Ordner, "psexec.txt")))
         Dim Batch = File.ReadAllLines(Directory.GetFiles(Netzwerk, "GWC_Start_*.bat").Single())
         Assert.Single(Batch, Function(Zeile) Zeile = "copy Z:\windows10.0-kb1-x64.msu c:\GWC")

@@ -13,10 +13,16 @@ Imports Xunit
 Public Module Programm
     Public ReadOnly App As Assembly = GetType(WindowsApplication1.GWC_Instanz).Assembly
     Private Const Alle As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Public Const Schlüssel As String = "Software\Solvaren\GWC.NET"
+    ''' <summary>GWC.exe's folder, beside the tests, with what the build puts there (xunit.runner.json: no shadow copy).</summary>
+    Public ReadOnly Programmordner As String = Path.GetDirectoryName(App.Location)
+    ''' <summary>The stand-ins for the Windows programs (windir), each of which logs its call in %temp%\calls.log.</summary>
+    Public ReadOnly WindowsProgramme As String = Path.GetFullPath(Path.Combine(Programmordner, "../../../../../stubs/windir"))
 
     ''' <summary>
     ''' A fresh folder of the run that "temp" (and "programfiles", which the preset setup option
-    ''' reads when the main window is made) names; the registry of the run lies beside it.
+    ''' reads when the main window is made) names, with the program's event log; the registry of the
+    ''' run lies beside it.
     ''' </summary>
     Public Function Laufordner() As String
         Dim Basis = Path.Combine(Path.GetTempPath(), "AppTests")
@@ -24,6 +30,7 @@ Public Module Programm
         Directory.CreateDirectory(Ordner)
         Environment.SetEnvironmentVariable("temp", Ordner)
         Environment.SetEnvironmentVariable("programfiles", Ordner)
+        Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:" & Path.Combine(Ordner, "eventlog"))
         If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then
             Directory.CreateDirectory(Path.Combine(Basis, "registry"))
             Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Basis, "registry"))
@@ -90,12 +97,15 @@ Public Module Programm
         Taste.PerformClick()
     End Sub
 
+    ''' <summary>Waits until the condition holds (20 s at the most); message boxes on the way are answered with OK.</summary>
     Public Sub Warten(Bedingung As Func(Of Boolean))
         Dim Beginn = DateTime.Now
-        Do Until Bedingung() OrElse (DateTime.Now - Beginn).TotalSeconds > 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Using Meldungsuhr()
+            Do Until Bedingung() OrElse (DateTime.Now - Beginn).TotalSeconds > 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+        End Using
     End Sub
 
     ''' <summary>Answers each message box (a modal form) that opens while it runs with OK, every 100 ms.</summary>
@@ -112,29 +122,49 @@ Public Module Programm
 
     ''' <summary>Files in the folder of the given size, each "name:MB".</summary>
     Public Sub Dateien(Ordner As String, ParamArray NameUndMB() As String)
-        For Each Datei In NameUndMB
-            Using Strom = File.Create(Path.Combine(Ordner, Datei.Split(":"c)(0)))
-                Strom.SetLength(CLng(Datei.Split(":"c)(1)) * 1024 * 1024)
+        For Each Eintrag In NameUndMB
+            Using Strom = File.Create(Path.Combine(Ordner, Eintrag.Split(":"c)(0)))
+                Strom.SetLength(CLng(Eintrag.Split(":"c)(1)) * 1024 * 1024)
             End Using
         Next
     End Sub
 
+    ''' <summary>A file of the folder with this text; its path.</summary>
+    Public Function Datei(Ordner As String, Name As String, Optional Inhalt As String = "x") As String
+        Dim Pfad = Path.Combine(Ordner, Name)
+        File.WriteAllText(Pfad, Inhalt)
+        Return Pfad
+    End Function
+
+    ''' <summary>The calls that the stand-ins of the Windows programs logged in %temp%\calls.log.</summary>
+    Public Function Aufrufe(Ordner As String) As String()
+        Dim Protokoll = Path.Combine(Ordner, "calls.log")
+        Return If(File.Exists(Protokoll), File.ReadAllLines(Protokoll), {})
+    End Function
+
     ''' <summary>
-    ''' The main window of a later start (setup done) on the run's folder Ordner: its update folder (with
-    ''' Exclude_KB.txt, Exclude.txt and Updates.csv), the folder of the WMI, Windows Update and WSUS facts.
+    ''' The main window as the program starts it; the steps' workers end on this thread, whose default
+    ''' form instance the test holds. Given the run's folder Ordner, a later start (setup done) whose
+    ''' update folder is &lt;Ordner&gt;\Updates (Updates.csv with the given rows); Ordner stands for the
+    ''' program folder (ExcludeKill.txt) and holds the WMI, Windows Update and WSUS facts.
     ''' </summary>
-    Public Function Hauptfenster(Ordner As String, Optional Verfahren As String = "WUA") As Form
-        For Each Name In {"WMI_DATA", "WUA_DATA", "WSUS_DATA"}
-            Environment.SetEnvironmentVariable(Name, Ordner)
-        Next
-        For Each Datei In {"Exclude_KB.txt", "Exclude.txt", "Updates.csv"}
-            File.AppendAllText(Path.Combine(Ordner, Datei), "")
-        Next
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", Ordner & "\")
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Verfahren", Verfahren)
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "OfflineScan", "0")
-        ' The steps' workers end on this thread, whose default form instance the test holds.
+    Public Function Hauptfenster(Optional Ordner As String = Nothing, Optional Verfahren As String = "WUA", Optional Zeilen As String() = Nothing) As Form
+        If Ordner IsNot Nothing Then
+            For Each Name In {"WMI_DATA", "WUA_DATA", "WSUS_DATA"}
+                Environment.SetEnvironmentVariable(Name, Ordner)
+            Next
+            Dim Updates = Directory.CreateDirectory(Path.Combine(Ordner, "Updates")).FullName
+            File.WriteAllLines(Path.Combine(Updates, "Updates.csv"), If(Zeilen, New String() {}))
+            For Each Name In {"Exclude_KB.txt", "Exclude.txt"}
+                File.AppendAllText(Path.Combine(Updates, Name), "")
+            Next
+            File.WriteAllLines(Path.Combine(Ordner, "ExcludeKill.txt"), {"Updates.csv"})
+            Tool.RegSchreiben(Schlüssel, "Setup", "0")
+            Tool.RegSchreiben(Schlüssel, "Ziel", Updates & "\")
+            Tool.RegSchreiben(Schlüssel, "Installationspfad", Ordner & "\")
+            Tool.RegSchreiben(Schlüssel, "Verfahren", Verfahren)
+            Tool.RegSchreiben(Schlüssel, "OfflineScan", "0")
+        End If
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim Fenster = Standardform("frmWillkommen2")
         Fenster.Show()
@@ -156,15 +186,40 @@ Public Module Programm
         Aufrufen(Fenster, "TreeView1_NodeMouseClick", Baum, New TreeNodeMouseClickEventArgs(Knoten, MouseButtons.Left, 1, 0, 0))
     End Sub
 
-    ''' <summary>Waits until a task's step ends on this page; message boxes on the way are answered with OK.</summary>
-    Public Sub WartenAufSeite(Fenster As Form, Seite As Integer)
+    ''' <summary>The main window's page (tab).</summary>
+    Public Function Seite(Fenster As Form) As Integer
+        Return Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex
+    End Function
+
+    ''' <summary>
+    ''' Next, as the user clicks it, then waiting until the step has ended (by default until its worker
+    ''' has released the running-task flag); its message boxes are answered.
+    ''' </summary>
+    Public Sub Weiter(Fenster As Form, Optional Ende As Func(Of Boolean) = Nothing)
         Using Meldungsuhr()
-            Warten(Function() Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex = Seite)
+            Element(Of Button)(Fenster, "btnWeiter").PerformClick()
+            Warten(If(Ende, Function() Not GWC.IsRunnningTask))
         End Using
     End Sub
-
-    ''' <summary>Next, as the user clicks it.</summary>
-    Public Sub Weiter(Fenster As Form)
-        Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-    End Sub
 End Module
+
+''' <summary>
+''' For the test classes whose tests write the program's settings, windir or files beside GWC.exe:
+''' after each test they are as before it.
+''' </summary>
+Public MustInherit Class Aufräumen
+    Implements IDisposable
+
+    Private ReadOnly Windir As String = Environment.GetEnvironmentVariable("windir")
+    Private ReadOnly Vorher As String() = Directory.GetFiles(Programmordner)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("windir", Windir)
+        For Each Teil In {Schlüssel, "SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders"}
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(Teil, False)
+        Next
+        For Each Neu In Directory.GetFiles(Programmordner).Except(Vorher)
+            File.Delete(Neu)
+        Next
+    End Sub
+End Class

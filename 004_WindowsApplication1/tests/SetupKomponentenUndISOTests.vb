@@ -7,57 +7,10 @@ Imports Xunit
 ''' <summary>
 ''' The task Setup to its last step, the download of the components for old systems and the
 ''' Windows DVD's ISO, each from the task tree and Next as the program runs them. The jobs write
-''' into the program folder (GWC.exe's, beside the tests); what they leave there goes again.
+''' into the program folder (GWC.exe's, beside the tests); what they leave there goes again (Aufräumen).
 ''' </summary>
 Public Class SetupKomponentenUndISOTests
-    Implements IDisposable
-
-    Private Const Schlüssel As String = "Software\Solvaren\GWC.NET"
-    Private Const Ordnerschlüssel As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders"
-    Private ReadOnly Windir As String = Environment.GetEnvironmentVariable("windir")
-    Private ReadOnly Programmordner As String = Path.GetDirectoryName(App.Location)
-    Private ReadOnly Vorher As String() = Directory.GetFiles(Programmordner)
-    Private ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/windir"))
-
-    ''' <summary>Under xunit GWC.exe runs from a shadow copy; its folder gets what the build puts beside GWC.exe.</summary>
-    Public Sub New()
-        For Each Datei In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
-            If Not File.Exists(Path.Combine(Programmordner, Path.GetFileName(Datei))) Then File.Copy(Datei, Path.Combine(Programmordner, Path.GetFileName(Datei)))
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.SetEnvironmentVariable("windir", Windir)
-        For Each Teil In {Schlüssel, Ordnerschlüssel}
-            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(Teil, False)
-        Next
-        For Each Datei In Directory.GetFiles(Programmordner).Except(Vorher)
-            File.Delete(Datei)
-        Next
-    End Sub
-
-    ''' <summary>
-    ''' The main window, on the update folder &lt;Ordner&gt;\ (which holds Updates.csv) when one is
-    ''' given; the workers end on the test's thread, as on the program's.
-    ''' </summary>
-    Private Shared Function Hauptfenster(Optional Ordner As String = Nothing) As Form
-        If Ordner IsNot Nothing Then
-            File.WriteAllText(Path.Combine(Ordner, "Updates.csv"), "")
-            Tool.RegSchreiben(Schlüssel, "Ziel", Ordner & "\")
-        End If
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim Fenster = Standardform("frmWillkommen2")
-        Fenster.Show()
-        Application.DoEvents()
-        Return Fenster
-    End Function
-
-    Private Shared Sub Weiter(Fenster As Form, Ende As Func(Of Boolean))
-        Using Meldungsuhr()
-            Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-            Warten(Ende)
-        End Using
-    End Sub
+    Inherits Aufräumen
 
     ''' <summary>
     ''' A stationary setup behind a proxy of this machine that answers nothing: the downloads
@@ -72,7 +25,7 @@ Public Class SetupKomponentenUndISOTests
         Environment.SetEnvironmentVariable("windir", Windows)
         Environment.SetEnvironmentVariable("programfiles", Ordner)
         For Each Ort In {"Common Programs", "Common Desktop"}
-            Tool.RegSchreiben(Ordnerschlüssel, Ort, Ordner)
+            Tool.RegSchreiben("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", Ort, Ordner)
         Next
         Tool.RegSchreiben(Schlüssel, "Setup", "1")
         Dim Fenster = Hauptfenster()
@@ -90,15 +43,15 @@ Public Class SetupKomponentenUndISOTests
         Element(Of ListBox)(Fenster, "lbAuswahlBereinigung").Items.Add("Windows 10")
         Weiter(Fenster, Function() GWC.Aktion = "")
 
-        Assert.Equal(0, Element(Of TabControl)(Fenster, "TabControl1").SelectedIndex)
+        Assert.Equal(0, Seite(Fenster))
         Assert.Equal("0", Tool.RegLesen(Schlüssel, "Setup"))
         Assert.Equal(Programm & "\", Tool.RegLesen(Schlüssel, "Installationspfad"))
         Assert.Equal(Updates & "\", Tool.RegLesen(Schlüssel, "Ziel"))
         Assert.Equal("DEU;ENU", Tool.RegLesen(Schlüssel, "Sprachen"))
         Assert.True(File.Exists(Path.Combine(Programm, "GWC.exe")))
         Assert.True(File.Exists(Path.Combine(Windows, "GWC_Deinstaller.exe")))
-        For Each Datei In {"Exclude.txt", "Exclude_KB.txt", "Windows_7_Update_Agent_x86.seq", "Windows_7_Update_Agent_x64.seq", "Updates.csv"}
-            Assert.True(File.Exists(Path.Combine(Updates, Datei)), Datei)
+        For Each Name In {"Exclude.txt", "Exclude_KB.txt", "Windows_7_Update_Agent_x86.seq", "Windows_7_Update_Agent_x64.seq", "Updates.csv"}
+            Assert.True(File.Exists(Path.Combine(Updates, Name)), Name)
         Next
         Fenster.Dispose()
     End Sub
@@ -111,8 +64,8 @@ Public Class SetupKomponentenUndISOTests
     <Fact>
     Public Sub KomponentenXP_LadenInsUpdateverzeichnis()
         Dim Ordner = Laufordner()
-        For Each Datei In {"download.exe", "_windows.sh"}
-            File.Copy(Path.Combine(Stubs, "system32", Datei), Path.Combine(Programmordner, Datei))
+        For Each Name In {"download.exe", "_windows.sh"}
+            File.Copy(Path.Combine(WindowsProgramme, "system32", Name), Path.Combine(Programmordner, Name), True)
         Next
         Dim Frei As New Sockets.TcpListener(IPAddress.Loopback, 0)
         Frei.Start()
@@ -136,18 +89,18 @@ Public Class SetupKomponentenUndISOTests
         Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & Port & "/")
         Try
             Dim Fenster = Hauptfenster(Ordner)
-            CType(Modul("StartMenue"), Startmenue_Instanz).AufgabeInitialisieren("komponenten_xp_herunterladen")
-            Weiter(Fenster, Function() Not GWC.IsRunnningTask)
+            Aufgabe(Fenster, "komponenten_xp_herunterladen")
+            Weiter(Fenster)
             Fenster.Dispose()
         Finally
             Environment.SetEnvironmentVariable("http_proxy", Nothing)
             Internet.Close()
         End Try
 
-        Assert.Equal("/download/1/4/7/147ded26-931c-4daf-9095-ec7baf996f46/WindowsInstaller-KB893803-v2-x86.exe", File.ReadAllText(Path.Combine(Ordner, "WinInstaller31.exe")))
-        Assert.EndsWith("/dotnetfx.exe", File.ReadAllText(Path.Combine(Ordner, "dotnet_x86.exe")))
-        Assert.EndsWith("/langpack.exe", File.ReadAllText(Path.Combine(Ordner, "langpack_x86.exe")))
-        Assert.Equal("/download/ie6sp1/finrel/6_sp1/W98NT42KMeXP/DE/BRANDING.CAB", File.ReadAllText(Path.Combine(Ordner, "BRANDING.CAB")))
+        Assert.Equal("/download/1/4/7/147ded26-931c-4daf-9095-ec7baf996f46/WindowsInstaller-KB893803-v2-x86.exe", File.ReadAllText(Path.Combine(Ordner, "Updates", "WinInstaller31.exe")))
+        Assert.EndsWith("/dotnetfx.exe", File.ReadAllText(Path.Combine(Ordner, "Updates", "dotnet_x86.exe")))
+        Assert.EndsWith("/langpack.exe", File.ReadAllText(Path.Combine(Ordner, "Updates", "langpack_x86.exe")))
+        Assert.Equal("/download/ie6sp1/finrel/6_sp1/W98NT42KMeXP/DE/BRANDING.CAB", File.ReadAllText(Path.Combine(Ordner, "Updates", "BRANDING.CAB")))
     End Sub
 
     ''' <summary>
@@ -157,17 +110,17 @@ Public Class SetupKomponentenUndISOTests
     <Fact>
     Public Sub WindowsDVD_BautDieISOAusDemDVDOrdner()
         Dim Ordner = Laufordner()
-        Environment.SetEnvironmentVariable("windir", Stubs)
+        Environment.SetEnvironmentVariable("windir", WindowsProgramme)
         Dim DVD = Directory.CreateDirectory(Path.Combine(Ordner, "DVD", "sources")).FullName
-        File.WriteAllText(Path.Combine(DVD, "install.wim"), "Abbild der Windows-DVD")
+        Datei(DVD, "install.wim", "Abbild der Windows-DVD")
         Dim Fenster = Hauptfenster(Ordner)
-        CType(Modul("StartMenue"), Startmenue_Instanz).AufgabeInitialisieren("windows_dvd_erstellen")
+        Aufgabe(Fenster, "windows_dvd_erstellen")
         Element(Of TextBox)(Fenster, "txtPfadDVD").Text = Path.GetDirectoryName(DVD)
         Element(Of TextBox)(Fenster, "txtPfadWAIKDVD").Text = Path.Combine(Ordner, "Kits")
         Weiter(Fenster, Function() Element(Of Button)(Fenster, "btnWeiter").Enabled)
 
         Assert.Equal(Path.Combine(Ordner, "Kits"), Tool.RegLesen(Schlüssel, "WAIK"))
-        Assert.Contains("Abbild der Windows-DVD", File.ReadAllText(Path.Combine(Ordner, "DVD.iso")))
+        Assert.Contains("Abbild der Windows-DVD", File.ReadAllText(Path.Combine(Ordner, "Updates", "DVD.iso")))
         Fenster.Dispose()
     End Sub
 

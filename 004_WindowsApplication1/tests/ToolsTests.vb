@@ -9,7 +9,7 @@ Imports Xunit
 ''' installation set.
 ''' </summary>
 Public Class ToolsTests
-    Private Const Schlüssel As String = "Software\Solvaren\GWC.NET"
+    Inherits Aufräumen
 
     <Fact>
     Public Sub KBAusgeschlossen_TeilstückDerExcludeDatei()
@@ -54,7 +54,7 @@ Public Class ToolsTests
     Public Sub VariablenEinlesen_AusDerRegistryUndOhneSchlüssel()
         Dim Ordner = Laufordner()
         Dim Tool As New Tools
-        SchlüsselLöschen()
+        My.Computer.Registry.LocalMachine.DeleteSubKeyTree(Schlüssel, False)
         Assert.Null(Tool.RegLesen(Schlüssel, "Setup"))
         Tool.VariablenEinlesen()
         Assert.Equal("", GWC.UpdateverzeichnisMitBackShlash)
@@ -81,15 +81,8 @@ Public Class ToolsTests
         Assert.True(GWC.HybridModus)
         Assert.False(GWC.OfflineScanVerwenden)
         Assert.False(GWC.WillkommensbildschirmAnzeigen)
-        SchlüsselLöschen()
+        My.Computer.Registry.LocalMachine.DeleteSubKeyTree(Schlüssel, False)
         Tool.VariablenEinlesen()
-    End Sub
-
-    Private Shared Sub SchlüsselLöschen()
-        Try
-            My.Computer.Registry.LocalMachine.DeleteSubKeyTree(Schlüssel)
-        Catch ex As ArgumentException
-        End Try
     End Sub
 
     <Fact>

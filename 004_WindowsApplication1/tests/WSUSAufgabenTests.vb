@@ -8,9 +8,10 @@ Imports Xunit
 ''' list, declining and the computer list.
 ''' </summary>
 Public Class WSUSAufgabenTests
+    Inherits Aufräumen
 
     Private Shared Sub Updates(Ordner As String, ParamArray Einträge() As String)
-        File.WriteAllText(Path.Combine(Ordner, "updates.xml"), "<Updates>" & String.Concat(Einträge) & "</Updates>")
+        Datei(Ordner, "updates.xml", "<Updates>" & String.Concat(Einträge) & "</Updates>")
     End Sub
 
     Private Shared Function Update(Nr As Integer, Titel As String, Optional Genehmigt As Integer = 0, Optional Abgelehnt As Integer = 0) As String
@@ -24,12 +25,11 @@ Public Class WSUSAufgabenTests
         Dim Ordner = Laufordner()
         Tool.RegSchreiben("SOFTWARE\Microsoft\Update Services\Server\Setup", "ContentDir", Ordner)
         Directory.CreateDirectory(Path.Combine(Ordner, "WsusContent", "3F"))
-        File.WriteAllText(Path.Combine(Ordner, "WsusContent", "3F", "ABC3F.cab"), "Inhalt")
+        Datei(Path.Combine(Ordner, "WsusContent", "3F"), "ABC3F.cab", "Inhalt")
         Clipboard.SetText("windows6.1-kb5-x64.cab" & vbTab & "ABC3F.cab")
         Dim Fenster = Hauptfenster(Ordner, "WSUS")
         Aufgabe(Fenster, "Zwischenablage")
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 5)
+        Weiter(Fenster, Function() Seite(Fenster) = 5)
         Assert.Equal("Inhalt", File.ReadAllText(Path.Combine(Ordner, "GWC", "windows6.1-kb5-x64.cab")))
         Assert.Equal(Ordner & "\GWC\windows6.1-kb5-x64.cab", Element(Of TextBox)(Fenster, "txtDatei").Text)
         Fenster.Dispose()
@@ -42,8 +42,7 @@ Public Class WSUSAufgabenTests
         Updates(Ordner, Update(1, "Update A"), Update(2, "Update B", Genehmigt:=1), Update(3, "Update C", Abgelehnt:=1))
         Dim Fenster = Hauptfenster(Ordner, "WSUS")
         Aufgabe(Fenster, "Updateinformationen_WSUS")
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 25)
+        Weiter(Fenster, Function() Seite(Fenster) = 25)
         Assert.Equal({"Update A;Updates;Windows 10;False;False;Text 1;00000000-0000-0000-0000-000000000001", "Update B;Updates;Windows 10;True;False;Text 2;00000000-0000-0000-0000-000000000002"},
                      Element(Of ListView)(Fenster, "lvBerichtWSUS").Items.Cast(Of ListViewItem).Select(Function(z) String.Join(";", z.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))))
         Fenster.Dispose()
@@ -54,20 +53,15 @@ Public Class WSUSAufgabenTests
     Public Sub Ablehnen_Schritt3LehntDieGefundenenUpdatesAb()
         Dim Ordner = Laufordner()
         Updates(Ordner, Update(1, "Windows 10 Preview A"), Update(2, "Security Update"))
-        Tool.RegSchreiben("Software\Solvaren\GWC.NET", "DeclineString", "Preview")
+        Tool.RegSchreiben(Schlüssel, "DeclineString", "Preview")
         Dim Fenster = Hauptfenster(Ordner, "WSUS")
         Aufgabe(Fenster, "WSUS_Updates_ablehnen")
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 53)
+        Weiter(Fenster, Function() Seite(Fenster) = 53)
         Klick(Fenster, "Button58")
         Klick(Fenster, "Button56")
         Klick(Fenster, "Button60")
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 52)
-        Weiter(Fenster)
-        Using Meldungsuhr()
-            Warten(Function() Element(Of Button)(Fenster, "btnWeiter").Enabled)
-        End Using
+        Weiter(Fenster, Function() Seite(Fenster) = 52)
+        Weiter(Fenster, Function() Element(Of Button)(Fenster, "btnWeiter").Enabled)
         Assert.Equal({"1", "0"}, XDocument.Load(Path.Combine(Ordner, "updates.xml")).Root.Elements().Select(Function(u) u.Attribute("IsDeclined").Value))
         ' The program keeps the list of a run for the next one.
         CType(Modul("GefundeneElementeAblehnung"), List(Of String)).Clear()
@@ -77,13 +71,13 @@ Public Class WSUSAufgabenTests
     <Fact>
     Public Sub Computer_ListetDieRechnerDesServersUndZeigtDenGewählten()
         Dim Ordner = Laufordner()
-        File.WriteAllText(Path.Combine(Ordner, "computers.xml"), "<Computers>" &
+        Datei(Ordner, "computers.xml", "<Computers>" &
             "<Computer FullDomainName=""PC1.example.local"" IPAddress=""10.0.0.1"" OSDescription=""Windows 10"" OSVersion=""10.0.19045"" OSArchitecture=""AMD64"" ClientVersion=""10.0"" Model=""M1""/>" &
             "<Computer FullDomainName=""pc2.example.local"" IPAddress=""10.0.0.2"" OSDescription=""Windows 7"" OSVersion=""6.1.7601"" ServicePackMajor=""1"" OSArchitecture=""X86"" ClientVersion=""7.6"" Model=""M2""/></Computers>")
         Updates(Ordner)
         Dim Fenster = Hauptfenster(Ordner, "WSUS")
         Aufgabe(Fenster, "Computer")
-        WartenAufSeite(Fenster, 24)
+        Warten(Function() Seite(Fenster) = 24)
         Assert.Equal({"pc1.example.local;10.0.0.1;Windows 10;10.0.19045;0;AMD64;10.0;M1", "pc2.example.local;10.0.0.2;Windows 7;6.1.7601;1;X86;7.6;M2"},
                      File.ReadAllLines(Path.Combine(Ordner, "Computer.txt")))
         Dim Rechner = Element(Of ComboBox)(Fenster, "cmdComputer")

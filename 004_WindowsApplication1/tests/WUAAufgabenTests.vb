@@ -8,11 +8,12 @@ Imports Xunit
 ''' PC), unhiding, the update information and the report.
 ''' </summary>
 Public Class WUAAufgabenTests
+    Inherits Aufräumen
 
     ''' <summary>The catalogue of the Windows Update stand-in and the facts of a 64-bit Windows 7.</summary>
     Private Shared Sub Katalog(Ordner As String, ParamArray Updates() As String)
-        File.WriteAllText(Path.Combine(Ordner, "catalog.xml"), "<Catalog>" & String.Concat(Updates) & "</Catalog>")
-        File.WriteAllText(Path.Combine(Ordner, "Win32_OperatingSystem.txt"), "Version=6.1.7601" & vbLf & "OSArchitecture=64-Bit" & vbLf & "OSLanguage=1033" & vbLf)
+        Datei(Ordner, "catalog.xml", "<Catalog>" & String.Concat(Updates) & "</Catalog>")
+        Datei(Ordner, "Win32_OperatingSystem.txt", "Version=6.1.7601" & vbLf & "OSArchitecture=64-Bit" & vbLf & "OSLanguage=1033" & vbLf)
     End Sub
 
     Private Shared Function Update(Nr As Integer, Optional Installiert As String = "0", Optional Versteckt As String = "0", Optional Datum As String = "2016-07-12") As String
@@ -25,11 +26,10 @@ Public Class WUAAufgabenTests
     Public Sub Scan_DieserPC_SchreibtInfosUndListetWasImUpdateordnerFehlt()
         Dim Ordner = Laufordner()
         Katalog(Ordner, Update(1), Update(2))
-        File.WriteAllText(Path.Combine(Ordner, "windows6.1-kb1-x64_ab1.msu"), "")
         Dim Fenster = Hauptfenster(Ordner)
+        Datei(Path.Combine(Ordner, "Updates"), "windows6.1-kb1-x64_ab1.msu", "")
         Aufgabe(Fenster, "Updates_herunterladen")
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 1)
+        Weiter(Fenster, Function() Seite(Fenster) = 1)
         Assert.Equal({"u1;1;Update 1;Security Updates;Windows 7", "u2;2;Update 2;Security Updates;Windows 7"},
                      File.ReadAllLines(GWC.InfosTXT).Select(Function(Zeile) String.Join(";", Zeile.Split(";"c).Where(Function(f, i) {0, 1, 3, 12, 13}.Contains(i)))))
         Assert.Equal({"windows6.1-kb2-x64_ab2.msu"}, Einträge(Element(Of ListBox)(Fenster, "lbGefunden")))
@@ -42,8 +42,6 @@ Public Class WUAAufgabenTests
         Katalog(Ordner, Update(1))
         Directory.CreateDirectory(Path.Combine(Ordner, "pc2"))
         File.Move(Path.Combine(Ordner, "Win32_OperatingSystem.txt"), Path.Combine(Ordner, "pc2", "Win32_OperatingSystem.txt"))
-        ' Its results are matched with the list of updates in the program folder.
-        File.AppendAllText(Path.Combine(Path.GetDirectoryName(App.Location), "Updates.csv"), "")
         Dim Fenster = Hauptfenster(Ordner)
         ' Set only by the adoption of another PC's update database (frmNetzwerkcomputer), which lists nothing here.
         Austausch.ÜbernahmeDeutscheUpdates = False
@@ -51,8 +49,7 @@ Public Class WUAAufgabenTests
         Element(Of RadioButton)(Fenster, "optNetzwerkcomputer").Checked = True
         Element(Of TextBox)(Fenster, "txtNetzwerk").Text = "pc2"
         Element(Of TextBox)(Fenster, "txtPasswortDownload").Text = "geheim"
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 1)
+        Weiter(Fenster, Function() Seite(Fenster) = 1)
         Assert.Equal("pc2", File.ReadAllLines(GWC.InfosTXT).Single.Split(";"c)(19))
         Assert.Equal({"windows6.1-kb1-x64_ab1.msu"}, Einträge(Element(Of ListBox)(Fenster, "lbGefunden")))
         Fenster.Dispose()
@@ -66,8 +63,7 @@ Public Class WUAAufgabenTests
         Element(Of RadioButton)(Fenster, "optDritte").Checked = True
         File.WriteAllText(GWC.InfosTXT, String.Join(";", {"u1", "1", "http://info", "Update 1", "Text 1", "http://download/windows6.1-kb1-x64_ab1.msu", "No", "7/12/2016", "1",
                                                           "ENU", "English", "Important", "Security Updates", "Windows 7", "http://handler", "", "", "", "", "pc3", "en-US", "ab1", "", "", "", "", "win764", "", ""}))
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 1)
+        Weiter(Fenster, Function() Seite(Fenster) = 1)
         Assert.Equal({"windows6.1-kb1-x64_ab1.msu"}, Einträge(Element(Of ListBox)(Fenster, "lbGefunden")))
         Assert.Contains("windows6.1-kb1-x64_ab1.msu;win764;win764;ENU;update;Text 1", File.ReadAllLines(GWC.UpdatesCSV))
         Fenster.Dispose()
@@ -79,15 +75,11 @@ Public Class WUAAufgabenTests
         Katalog(Ordner, Update(1, Versteckt:="1"), Update(2))
         Dim Fenster = Hauptfenster(Ordner)
         Aufgabe(Fenster, "einblenden")
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 39)
+        Weiter(Fenster, Function() Seite(Fenster) = 39)
         Dim Versteckte = Element(Of ListBox)(Fenster, "lbUpdatesZumEinUndAusblenden")
         Assert.Equal({"Update 1"}, Einträge(Versteckte))
         Versteckte.SetSelected(0, True)
         Weiter(Fenster)
-        Using Meldungsuhr()
-            Warten(Function() Not GWC.IsRunnningTask)
-        End Using
         Assert.DoesNotContain("IsHidden=""1""", File.ReadAllText(Path.Combine(Ordner, "catalog.xml")))
         Fenster.Dispose()
     End Sub
@@ -97,7 +89,7 @@ Public Class WUAAufgabenTests
         Dim Fenster = Hauptfenster(Laufordner())
         File.WriteAllLines(GWC.InfosTXT, {"u1" & Infozeile("KB1", "Update 1", "/U/kb1.msu", "1"), "u2" & Infozeile("KB2", "Update 2", "/U/kb2.msu", "2", Beschreibung:="Text 2")})
         Aufgabe(Fenster, "Updateinformationen")
-        WartenAufSeite(Fenster, 18)
+        Warten(Function() Seite(Fenster) = 18)
         Dim KB = Element(Of ComboBox)(Fenster, "cmbKB")
         Assert.Equal({"KB2", "KB1"}, KB.Items.Cast(Of String))
         Assert.Equal({"KB2", "u2", "Update 2", "kb2.msu", "Text 2"}, {KB.Text, Element(Of ComboBox)(Fenster, "cmbIDUpdateinformationen").Text,
@@ -114,8 +106,7 @@ Public Class WUAAufgabenTests
         Dim Fenster = Hauptfenster(Ordner)
         Aufgabe(Fenster, "Berichte")
         Element(Of RadioButton)(Fenster, "optDieserPC").Checked = True
-        Weiter(Fenster)
-        WartenAufSeite(Fenster, 20)
+        Weiter(Fenster, Function() Seite(Fenster) = 20)
         Dim Bericht = Element(Of ListView)(Fenster, "lvBericht")
         Dim Zeilen = Function() Bericht.Items.Cast(Of ListViewItem).Select(Function(z) z.Text).ToArray
         Assert.Equal({"1"}, Zeilen())
