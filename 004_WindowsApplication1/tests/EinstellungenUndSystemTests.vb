@@ -47,17 +47,21 @@ Public Class EinstellungenUndSystemTests
         Fenster.Dispose()
     End Sub
 
+    ''' <summary>System information shows WMI's facts; the version is the one the start read from WMI.</summary>
     <Fact>
-    Public Sub Systeminformation_ZeigtBenutzerUndServicePackAusWMI()
+    Public Sub Systeminformation_ZeigtBenutzerServicePackUndVersionAusWMI()
         Dim Ordner = Laufordner()
-        Datei(Ordner, "Win32_OperatingSystem.txt", "CSDVersion=Service Pack 1" & vbLf)
+        Datei(Ordner, "Win32_OperatingSystem.txt", "CSDVersion=Service Pack 1" & vbLf & "Version=10.0.19045" & vbLf)
         Datei(Ordner, "Win32_Process.txt", "Name=mono" & vbLf & vbLf & "Name=GWC.exe" & vbLf & "User=anna" & vbLf)
+        ModulSetzen("BSVersionWMI", Nothing)
         Dim Fenster = Hauptfenster(Ordner)
         GWC.ReleaseID = ""
+        GWC.IsVistaUndHöher = True
         Aufgabe(Fenster, "Umgebung")
         Assert.Equal(29, Seite(Fenster))
         Assert.Equal("anna", Element(Of Label)(Fenster, "lblBenutzer").Text)
         Assert.EndsWith(" (Service Pack 1)", Element(Of Label)(Fenster, "lblWindows").Text)
+        Assert.Equal("10.0.19045", Element(Of Label)(Fenster, "lblVersion").Text)
         Fenster.Dispose()
     End Sub
 

@@ -63,20 +63,6 @@ Public Class StartUndNavigationTests
         End Try
     End Sub
 
-    ''' <summary>The start reads this Windows' version from WMI, which System information shows.</summary>
-    <Fact>
-    Public Sub Start_SystemInformationZeigtDieWindowsVersionAusWMI()
-        Dim Ordner = Laufordner()
-        Environment.SetEnvironmentVariable("WMI_DATA", Ordner)
-        Datei(Ordner, "Win32_OperatingSystem.txt", "Version=10.0.19045")
-        ModulSetzen("BSVersionWMI", Nothing)
-        Dim Fenster = Hauptfenster()
-        GWC.IsVistaUndHöher = True
-        Aufgabe(Fenster, "Umgebung")
-        Assert.Equal("10.0.19045", Element(Of Label)(Fenster, "lblVersion").Text)
-        Fenster.Dispose()
-    End Sub
-
     <Fact>
     Public Sub Aufgabe_FavoritenSchreibtWeiterDieAuswahlInDenBaum()
         Tool.RegSchreiben(Schlüssel, "FavoritenTextIndex", "")
