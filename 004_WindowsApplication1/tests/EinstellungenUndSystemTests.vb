@@ -47,13 +47,14 @@ Public Class EinstellungenUndSystemTests
         Fenster.Dispose()
     End Sub
 
-    ''' <summary>System information shows WMI's facts; the version is the one the start read from WMI.</summary>
+    ''' <summary>System information shows WMI's facts; the version and system type are the ones the start read from WMI.</summary>
     <Fact>
-    Public Sub Systeminformation_ZeigtBenutzerServicePackUndVersionAusWMI()
+    Public Sub Systeminformation_ZeigtBenutzerServicePackVersionUndSystemtypAusWMI()
         Dim Ordner = Laufordner()
-        Datei(Ordner, "Win32_OperatingSystem.txt", "CSDVersion=Service Pack 1" & vbLf & "Version=10.0.19045" & vbLf)
+        Datei(Ordner, "Win32_OperatingSystem.txt", "CSDVersion=Service Pack 1" & vbLf & "Version=10.0.19045" & vbLf & "OSArchitecture=64-bit" & vbLf)
         Datei(Ordner, "Win32_Process.txt", "Name=mono" & vbLf & vbLf & "Name=GWC.exe" & vbLf & "User=anna" & vbLf)
         ModulSetzen("BSVersionWMI", Nothing)
+        ModulSetzen("SystemTyp", Nothing)
         Dim Fenster = Hauptfenster(Ordner)
         GWC.ReleaseID = ""
         GWC.IsVistaUndHöher = True
@@ -62,6 +63,7 @@ Public Class EinstellungenUndSystemTests
         Assert.Equal("anna", Element(Of Label)(Fenster, "lblBenutzer").Text)
         Assert.EndsWith(" (Service Pack 1)", Element(Of Label)(Fenster, "lblWindows").Text)
         Assert.Equal("10.0.19045", Element(Of Label)(Fenster, "lblVersion").Text)
+        Assert.Equal("64-bit", Element(Of Label)(Fenster, "lblSystemtyp").Text)
         Fenster.Dispose()
     End Sub
 

@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' Next on the network installation page starts the installation on the target computer through
 ''' psexec (from the update folder's network folder) as the page's user of the target computer with
-''' its password; the batch copies each update of the target's system once from the share.
+''' its password; the batch copies each update of the target's system once from the share and starts
+''' Installer2.exe, not the old systems' Starter.exe, on a Windows 10 target.
 ''' </summary>
 Public Class NetzwerkinstallationTests
     Inherits Aufräumen
@@ -33,6 +34,7 @@ Public Class NetzwerkinstallationTests
         Assert.StartsWith("-u admin -p kw1 -i -d ", File.ReadAllText(Path.Combine(Ordner, "psexec.txt")))
         Dim Batch = File.ReadAllLines(Directory.GetFiles(Netzwerk, "GWC_Start_*.bat").Single())
         Assert.Single(Batch, Function(Zeile) Zeile = "copy Z:\windows10.0-kb1-x64.msu c:\GWC")
+        Assert.Equal({"c:\GWC\Installer2.exe"}, Batch.Where(Function(Zeile) Zeile.StartsWith("c:\GWC\")))
         Fenster.Dispose()
     End Sub
 End Class

@@ -311,7 +311,7 @@ hier_gehts_weiter4:
             writerUpdate5.WriteLine("")
             writerUpdate5.WriteLine("net use * /d /yes")
             writerUpdate5.WriteLine("rd /s /q c:\GWC_")
-            If OS_Architecture < "6.0" Then
+            If Val(OS_Architecture) < 6 Then
                 writerUpdate5.WriteLine("c:\GWC\Starter.exe")
             End If
             If OS_Architecture = "10." Then

@@ -33,8 +33,10 @@ Partial Public Class frmWillkommen2
 
         Tool.VariablenEinlesen()
         ' This Windows' version ("10.0.19045") for the OS detection, image servicing, the Windows
-        ' Update settings and System information, read from WMI as 005's OS_Erkennung does.
+        ' Update settings and System information, read from WMI as 005's OS_Erkennung does, and
+        ' its system type ("64-bit") for System information and the settings.
         BSVersionWMI = New WMIQuery().LokaleWMIAbfrage("SELECT * FROM Win32_OperatingSystem", "Version")
+        SystemTyp = New WMIQuery().LokaleWMIAbfrage("SELECT * FROM Win32_OperatingSystem", "OSArchitecture")
         ' The start-up of the start form frmWillkommen, which is not shown: admin check, portable
         ' import of GWC.reg, WUA version, jump lists, desktop link, backups and clean-up. It expects
         ' the settings of a finished setup, or those that a portable copy imports there.
