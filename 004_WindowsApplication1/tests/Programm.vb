@@ -198,8 +198,8 @@ Public Module Programm
     Public Sub Weiter(Fenster As Form, Optional Ende As Func(Of Boolean) = Nothing)
         Using Meldungsuhr()
             Element(Of Button)(Fenster, "btnWeiter").PerformClick()
-            Warten(If(Ende, Function() Not GWC.IsRunnningTask))
         End Using
+        Warten(If(Ende, Function() Not GWC.IsRunnningTask))
     End Sub
 End Module
 

@@ -95,7 +95,7 @@ Public Class ToolsTests
         Assert.Equal(Produkte, Einträge(Element(Of ListBox)(Standardform("frmInstallationAuswahl"), "lbVorhanden")))
         Dim OS As New OS_Erkennung
         Dim Kürzel = Produkte.Select(Function(p) OS.ProduktZuKürzel(p)).ToList
-        Assert.DoesNotContain(SpracheGUIText(0), Kürzel)
+        Assert.DoesNotContain(SpracheGUI.GetText("DEU", 0), Kürzel)
         Assert.Equal(Kürzel.Count, Kürzel.Distinct.Count + 1)   ' Home Server and Server 2003 share "w2k3s"
     End Sub
 
@@ -120,8 +120,4 @@ Public Class ToolsTests
         Assert.Equal("Keine Angabe", Tool.RegLesen(Schlüssel, "Temp"))
         Assert.Equal("Keine Angabe", Tool.RegLesen(Schlüssel, "TempFile"))
     End Sub
-
-    Private Shared Function SpracheGUIText(Nummer As Integer) As String
-        Return SpracheGUI.GetText("DEU", Nummer)
-    End Function
 End Class
