@@ -126,7 +126,7 @@ namespace GWC.Views.Pages {
                 return;
             }
             _contentLoaded = true;
-            System.Uri resourceLocater = new System.Uri("/GWC;V3.0.1.0;component/views/pages/aktualisierungen_durchf%c3%bchren.xaml", System.UriKind.Relative);
+            System.Uri resourceLocater = new System.Uri("/GWC;V3.0.1.0;component/views/pages/aktualiserungendurchf%c3%bchren.xaml", System.UriKind.Relative);
             
             #line 1 "..\..\..\..\..\Views\Pages\AktualiserungenDurchführen.xaml"
             System.Windows.Application.LoadComponent(this, resourceLocater);
