@@ -110,10 +110,9 @@ namespace GWC.Views.Pages
                             // Label vorhanden?
                             var labelExists = new System.Windows.Controls.TextBlock();
                             labelExists.Text = "";
-                            // WPF only accepts a Name that is a valid identifier. A field value
-                            // containing dots, dashes or spaces throws here, and the row is
-                            // handled by the catch below.
-                            labelExists.Name = "txt_" + WSUSContentResults[6];
+                            // WPF only accepts a Name that is a valid identifier, so characters
+                            // such as dots, dashes or spaces are replaced with underscores.
+                            labelExists.Name = "txt_" + System.Text.RegularExpressions.Regex.Replace(WSUSContentResults[6], "[^A-Za-z0-9_]", "_");
                             labelExists.TextWrapping = TextWrapping.Wrap;
                             labelExists.VerticalAlignment = VerticalAlignment.Top;
                             labelExists.Background = (SolidColorBrush)Application.Current.Resources["LayerOnMicaBaseAltFillColorSecondaryBrush"];
@@ -258,12 +257,7 @@ namespace GWC.Views.Pages
                             pgr_Status.IsIndeterminate = false;
                             ParentWindow.TaskbarItemInfo.ProgressState = System.Windows.Shell.TaskbarItemProgressState.None;
 
-                            // After closing here, the next ReadLine in the loop throws on the
-                            // closed reader, and control moves to the outer catch. So one bad row
-                            // ends the whole read.
-                            reader.Close();
-                            reader.Dispose();
-
+                            // The reader stays open, so the loop continues with the next row.
                             EventLog.WriteEntry("Get WSUS Content .NET", e1.Message, System.Diagnostics.EventLogEntryType.Information);
                             new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(LangNET6.TranslationNET6.GetText(Sprache, 97)).AddText(e1.Message).Show();
                         }
@@ -273,6 +267,8 @@ namespace GWC.Views.Pages
                 existiertnicht = true;
 
                 zeile = null;
+                reader.Close();
+                reader.Dispose();
                 reader = null;
             }
             catch (Exception e2)
