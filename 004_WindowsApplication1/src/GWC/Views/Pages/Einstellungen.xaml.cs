@@ -776,7 +776,7 @@ namespace GWC.Views.Pages
                     #region Updatedaten
                     // Update data is copied only when the running program is itself not portable;
                     // the constructor also disables the button when Portable is "1".
-                    if (Tool.RegLesen(@"SOFTWARE\Solvaren\GWC.NET", "Portable") == "0")
+                    if (Tool.RegLesen(@"SOFTWARE\Solvaren\GWC.NET", "Portable") != "1")
                     {
                         // The counter restarts, so the progress ring runs from 0 to 100 a second
                         // time for the update data.
