@@ -355,9 +355,6 @@ namespace GWC.Views.Pages
                                     {
                                         // A failure on one line is logged to the event log and
                                         // shown as a toast instead of ending the scan.
-                                        dateileser.Close();
-                                        dateileser.Dispose();
-
                                         EventLog.WriteEntry("Get WSUS Content .NET", GetWSUSContentException.Message, EventLogEntryType.Information);
 
                                         new ToastContentBuilder()
