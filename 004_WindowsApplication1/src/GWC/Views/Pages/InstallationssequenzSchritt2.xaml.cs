@@ -329,9 +329,6 @@ namespace GWC.Views.Pages
 
                                     catch (Exception ex)
                                     {
-                                        sr.Close();
-                                        sr.Dispose();
-                                        
                                         EventLog.WriteEntry("Get WSUS Content .NET", ex.Message, EventLogEntryType.Information);
 
                                         var toastContent = new ToastContentBuilder()
@@ -732,9 +729,6 @@ namespace GWC.Views.Pages
 
                                 catch (Exception ex)
                                 {
-                                    sr.Close();
-                                    sr.Dispose();
-                                    
                                     EventLog.WriteEntry("Get WSUS Content .NET", ex.Message, EventLogEntryType.Information);
 
                                     var toastContent = new ToastContentBuilder()
