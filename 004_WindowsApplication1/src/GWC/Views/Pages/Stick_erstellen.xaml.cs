@@ -61,7 +61,7 @@ public partial class StickErstellen : INavigableView<Stick_erstellen>
                     cmb_HDD_Vorbereiten.Items.Add(drive);
                     cmb_HDD_Daten_kopieren.Items.Add(drive);
                     // Size in MiB; e.g. 16,000,000,000 bytes / 1024 / 1024 gives 15258.
-                    txt_Größe_Datenpartition.Text = (drive.TotalSize / 1024 / 1024).ToString();
+                    if (drive.IsReady) txt_Größe_Datenpartition.Text = (drive.TotalSize / 1024 / 1024).ToString();
                 }
         }
         catch (Exception ex)
@@ -160,7 +160,7 @@ public partial class StickErstellen : INavigableView<Stick_erstellen>
                         {
                             cmb_HDD_Vorbereiten.Items.Add(drive);
                             cmb_HDD_Daten_kopieren.Items.Add(drive);
-                            txt_Größe_Datenpartition.Text = (drive.TotalSize / 1024 / 1024).ToString();
+                            if (drive.IsReady) txt_Größe_Datenpartition.Text = (drive.TotalSize / 1024 / 1024).ToString();
                         }
                 }
                 catch (Exception ex)
@@ -259,11 +259,10 @@ public partial class StickErstellen : INavigableView<Stick_erstellen>
         try
         {
             foreach (var drive in drives)
-                if (drive.DriveType == DriveType.Fixed || drive.DriveType == DriveType.Removable)
+                if (drive.IsReady && (drive.DriveType == DriveType.Fixed || drive.DriveType == DriveType.Removable))
                 {
                     // The two partitions are found by their exact volume labels; if no drive
-                    // carries a label, its root stays empty and the paths built from it are
-                    // relative.
+                    // carries a label, its root stays empty and copying is not started.
                     if (drive.VolumeLabel == "GWC-BOOT") _boot = drive.Name;
                     if (drive.VolumeLabel == "GWC-Data")
                         _daten = drive.Name;
@@ -279,6 +278,14 @@ public partial class StickErstellen : INavigableView<Stick_erstellen>
                 .Show();
         }
 
+        if (_boot == string.Empty || _daten == string.Empty)
+        {
+            win.TaskbarItemInfo.ProgressState = System.Windows.Shell.TaskbarItemProgressState.None;
+            btn_HHD_Daten_kopieren.IsEnabled = true;
+            btn_HHD_partitionieren.IsEnabled = true;
+            return;
+        }
+
         try
         {
             // The boot drive gets the boot and efi folders and the boot manager files before the
@@ -291,9 +298,9 @@ public partial class StickErstellen : INavigableView<Stick_erstellen>
                         true);
                     IO.CopyDirectory(Path.Combine(Tool.RegLesen(@"SOFTWARE\Solvaren\GWC.NET", "Ziel"), "DVD", "efi"), Path.Combine(_boot, "efi"), true);
                     File.Copy(Path.Combine(Tool.RegLesen(@"SOFTWARE\Solvaren\GWC.NET", "Ziel"), "DVD", "bootmgr.efi"),
-                        Path.Combine(_boot, "bootmgr"), true);
-                    File.Copy(Path.Combine(Tool.RegLesen(@"SOFTWARE\Solvaren\GWC.NET", "Ziel"), "DVD", "bootmgr"),
                         Path.Combine(_boot, "bootmgr.efi"), true);
+                    File.Copy(Path.Combine(Tool.RegLesen(@"SOFTWARE\Solvaren\GWC.NET", "Ziel"), "DVD", "bootmgr"),
+                        Path.Combine(_boot, "bootmgr"), true);
                 }
                 catch (Exception ex)
                 {
