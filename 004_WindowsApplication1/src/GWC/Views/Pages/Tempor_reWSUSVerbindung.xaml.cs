@@ -151,6 +151,8 @@ namespace GWC.Views.Pages
             // The settings change, the event-log entry and the toast run off the UI thread, so no
             // control may be touched inside this lambda. Everything after the await runs back on
             // the UI thread and restores the buttons and progress.
+            try
+            {
             await Task.Run(() =>
             {
 
@@ -168,9 +170,20 @@ namespace GWC.Views.Pages
 
 
             });
-            // This reset runs only when the work completes normally. If the task throws, the
-            // exception comes back through the await and the buttons stay disabled with the ring
-            // spinning.
+            }
+            catch (System.Exception ex)
+            {
+                System.Windows.MessageBox.Show(ex.Message);
+                pgr_Status.IsIndeterminate = false;
+                pgr_Status.Progress = 0;
+                win.TaskbarItemInfo!.ProgressState = System.Windows.Shell.TaskbarItemProgressState.None;
+                lbl_Status_Temp_WSUS.Content = LangNET6.TranslationNET6.GetText(_sprachediesessystem, 1672);
+                btn_WSUS_Verbindung_herstellen.IsEnabled = true;
+                btn_WSUS_Verbindung_entfernen.IsEnabled = true;
+                return;
+            }
+            // This reset runs when the work completes normally. If the task throws, the catch
+            // above reports the error and restores the buttons and progress.
             btn_WSUS_Verbindung_herstellen.IsEnabled = true;
             btn_WSUS_Verbindung_entfernen.IsEnabled = true;
             lbl_Status_Temp_WSUS.Content = LangNET6.TranslationNET6.GetText(_sprachediesessystem, 1674);
@@ -211,6 +224,8 @@ namespace GWC.Views.Pages
             pgr_Status.IsIndeterminate = true;
             lbl_Status_Temp_WSUS.Content = LangNET6.TranslationNET6.GetText(_sprachediesessystem, 1675);
 
+            try
+            {
             await Task.Run(() =>
             {
                 GWC_Functions.GWC_Functions.Temp_WSUS_entfernen();
@@ -227,6 +242,18 @@ namespace GWC.Views.Pages
                    .Show();
 
             });
+            }
+            catch (System.Exception ex)
+            {
+                System.Windows.MessageBox.Show(ex.Message);
+                btn_WSUS_Verbindung_herstellen.IsEnabled = true;
+                btn_WSUS_Verbindung_entfernen.IsEnabled = true;
+                lbl_Status_Temp_WSUS.Content = LangNET6.TranslationNET6.GetText(_sprachediesessystem, 1672);
+                pgr_Status.IsIndeterminate = false;
+                pgr_Status.Progress = 0;
+                win.TaskbarItemInfo!.ProgressState = System.Windows.Shell.TaskbarItemProgressState.None;
+                return;
+            }
             btn_WSUS_Verbindung_herstellen.IsEnabled = true;
             btn_WSUS_Verbindung_entfernen.IsEnabled = true;
             lbl_Status_Temp_WSUS.Content = LangNET6.TranslationNET6.GetText(_sprachediesessystem, 1676);
