@@ -51,11 +51,24 @@ namespace GWC.Views.Pages
             lbl_Updatedienst_neustarten_Status.Content = LangNET6.TranslationNET6.GetText(_sprachediesessystem, 1655);
 
 
-            await Task.Run(() =>
+            try
             {
+                await Task.Run(() =>
+                {
 
-                GWC_Functions.GWC_Functions.UpdatedienstNeustart();
-            });
+                    GWC_Functions.GWC_Functions.UpdatedienstNeustart();
+                });
+            }
+            catch (Exception ex)
+            {
+                lbl_Updatedienst_neustarten_Status.Content = ex.Message;
+                pgr_Updateverzeichnis_Aufbereiten.IsIndeterminate = false;
+                pgr_Updateverzeichnis_Aufbereiten.Progress = 0;
+                win.TaskbarItemInfo!.ProgressState = System.Windows.Shell.TaskbarItemProgressState.Normal;
+                win.TaskbarItemInfo.ProgressValue = 0;
+                btn_Updateverzeichnis_Aufbereiten.IsEnabled = true;
+                return;
+            }
 
             // The time stamp is written only for the "DEU" and "ENU" language codes. For any other
             // code the status label keeps the in-progress text from before the restart.
@@ -81,7 +94,7 @@ namespace GWC.Views.Pages
             win.TaskbarItemInfo.ProgressValue = 0;
             btn_Updateverzeichnis_Aufbereiten.IsEnabled = true;
             // The log entry and the toast come only after the awaited restart. If the restart
-            // throws, neither is written and the button stays disabled.
+            // throws, neither is written.
             EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(_sprachediesessystem, 1656), EventLogEntryType.Information);
 
             new Microsoft.Toolkit.Uwp.Notifications.ToastContentBuilder()
