@@ -225,7 +225,7 @@ public partial class UpdatesIntegrieren : INavigableView<ViewModels.Pages.Update
 	/// <summary>
 	/// Converts the chosen index of the label's image into "Ziel\DVD\sources\install.esd" with DISM
 	/// on a worker thread, then deletes the source image. Only install.wim has to exist; the source
-	/// path itself comes from lbl_Image.
+	/// path comes from lbl_Image, or is install.wim when lbl_Image names the target .esd.
 	/// </summary>
 	private async void btn_Image_zu_esd_konvertieren_Click(object sender, RoutedEventArgs e)
 	{
@@ -251,6 +251,10 @@ public partial class UpdatesIntegrieren : INavigableView<ViewModels.Pages.Update
 			// non-string content.
 			string _pfadwim = (string)lbl_Image.Content;
 			string _pfadesd = Path.GetFullPath(Klassen.Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Ziel") + Path.DirectorySeparatorChar + "DVD" + Path.DirectorySeparatorChar + "sources" + Path.DirectorySeparatorChar + "install.esd");
+			if (string.Equals(Path.GetFullPath(_pfadwim), _pfadesd, StringComparison.OrdinalIgnoreCase))
+			{
+				_pfadwim = Path.GetFullPath(Klassen.Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Ziel") + Path.DirectorySeparatorChar + "DVD" + Path.DirectorySeparatorChar + "sources" + Path.DirectorySeparatorChar + "install.wim");
+			}
 			try
 			{
 				object slr_Index_gefunden = FindName("slr_Index");
@@ -287,13 +291,28 @@ public partial class UpdatesIntegrieren : INavigableView<ViewModels.Pages.Update
 
 			// Conversion and delete run off the UI thread, and the await resumes on the UI thread,
 			// so the control updates below are safe to make.
-			await Task.Run(() =>
+			try
 			{
-				GWC_Functions.BGW_Funktionen.WIM_zu_ESD_konvertieren(_dism, _pfadwim, _pfadesd, _indeximage);
-				// The source is deleted only after the conversion call returns. An exception
-				// thrown by the conversion skips the delete and the rest of this handler.
-				File.Delete(@_pfadwim);
-			});
+				await Task.Run(() =>
+				{
+					GWC_Functions.BGW_Funktionen.WIM_zu_ESD_konvertieren(_dism, _pfadwim, _pfadesd, _indeximage);
+					// The source is deleted only after the conversion call returns. An exception
+					// thrown by the conversion skips the delete and the rest of this handler.
+					File.Delete(@_pfadwim);
+				});
+			}
+			catch (Exception excep)
+			{
+				EventLog.WriteEntry("Get WSUS Content .NET", excep.Message, EventLogEntryType.Error);
+				new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(sprachediesessystem, 97)).AddText(excep.Message).Show();
+				pgr_esd_erstellen.IsIndeterminate = false;
+				win.TaskbarItemInfo.ProgressState = TaskbarItemProgressState.None;
+				if (FindName("btn_Image_zu_esd_konvertieren") is Button btn_nach_fehler)
+				{
+					btn_nach_fehler.IsEnabled = true;
+				}
+				return;
+			}
 
 			try
 			{
