@@ -32,7 +32,7 @@ public partial class UpdatesAusblenden : Page, Wpf.Ui.Controls.INavigableView<GW
     /// </summary>
     private async void ToggleSwitchvor_Click(object sender, RoutedEventArgs e)
     {
-        if (toggleSwitchUpdatevor.IsChecked == false)
+        if (toggleSwitchUpdatevor.IsChecked == null)
             return;
 
         string registryKeyPath = @"Software\GWC\MessageBoxYesNo_UpdatesAusblenden_abteilung_winget";
