@@ -14,6 +14,7 @@ public partial class UpdatesAusblenden : Page, INavigableView<ViewModels.Pages.U
             ViewModel = viewModel;
             // Bindings and commands in the XAML resolve against the view model.
             DataContext= ViewModel;
+            InitializeComponent();
         }
     }
 }
