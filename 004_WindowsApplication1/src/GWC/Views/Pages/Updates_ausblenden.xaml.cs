@@ -267,14 +267,14 @@ namespace GWC.Views.Pages
                     // used for the download here.
                     if (_wsusscn2 != null && File.Exists(_wsusscn2))
                     {
-                        // Unlike the online scan above and the offline-only branch, this scan
-                        // takes its hide and show lists from wj.wg._ausblenden and
-                        // wj.wg._einblenden, not _liste_ausblenden and _liste_einblenden, so the
-                        // two halves of a hybrid result can follow different lists.
+                        // Like the online scan above and the offline-only branch, this scan
+                        // takes its hide and show lists from _liste_ausblenden and
+                        // _liste_einblenden, so both halves of a hybrid result follow the same
+                        // lists.
                         _retvaloffline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, true,
                             this.wj._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
                             wj._sprachediesessystem, _einausblenden,
-                            wj.wg._ausblenden, wj.wg._einblenden);
+                            _liste_ausblenden, _liste_einblenden);
 
                         // Online hits go in first, then offline hits, so with duplicates kept the
                         // online entries lead the list. _retvalhybrid is only added to here, so
