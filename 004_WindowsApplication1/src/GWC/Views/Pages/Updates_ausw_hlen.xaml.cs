@@ -276,7 +276,7 @@ namespace GWC.Views.Pages
                             i = ++i;
                             // The file is opened again for each KB number, and the row is built
                             // from the first line whose column 6 matches that number.
-                            StreamReader sr2 = new StreamReader(Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Ziel") + "Updates.csv");
+                            using StreamReader sr2 = new StreamReader(Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Ziel") + "Updates.csv");
                             string? line2 = sr2.ReadLine();
                             while (line2 != null)
                             {
@@ -419,8 +419,6 @@ namespace GWC.Views.Pages
                                     }
                                     catch (Exception ex2)
                                     {
-                                        sr2.Close();
-                                        sr2.Dispose();
                                         EventLog.WriteEntry("Get WSUS Content .NET", ex2.Message, EventLogEntryType.Information);
 
                                         new ToastContentBuilder()
@@ -735,7 +733,7 @@ namespace GWC.Views.Pages
                 foreach (string k in _liste_einträge)
                 {
                     i = ++i;
-                    StreamReader sr2 = new StreamReader(Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Ziel") + "Updates.csv");
+                    using StreamReader sr2 = new StreamReader(Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Ziel") + "Updates.csv");
                     string? line2 = sr2.ReadLine();
                     while (line2 != null)
                     {
@@ -849,8 +847,6 @@ namespace GWC.Views.Pages
                             }
                             catch (Exception ex2)
                             {
-                                sr2.Close();
-                                sr2.Dispose();
                                 EventLog.WriteEntry("Get WSUS Content .NET", ex2.Message, EventLogEntryType.Information);
 
                                 new ToastContentBuilder()
