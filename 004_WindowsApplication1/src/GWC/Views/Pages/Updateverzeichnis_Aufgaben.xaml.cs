@@ -202,6 +202,7 @@ public partial class UpdateverzeichnisAufgaben : Page, INavigableView<Updateverz
 			{
 				EventLog.WriteEntry("Get WSUS Content .NET", GetText(SpracheDiesesSystem, 1017) + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Warning);
 				NeuXmlListe1 = ScanSoftware(Environment.MachineName, false, Ziel, false, SpracheDiesesSystem, CopyCatalogs2017ESDCAB, "WindowsUpdate", false, true, SpracheDiesesSystem, ComparemitAlt, DeleteorgX, DeleteorgX86);
+				NeuXmlListe3 = NeuXmlListe1;
 
 				// und dann die Offlineliste
 				// lokale CAB löschen falls vorhanden
@@ -228,8 +229,8 @@ public partial class UpdateverzeichnisAufgaben : Page, INavigableView<Updateverz
 					}
 					catch (Exception ex) { EventLog.WriteEntry("Get WSUS Content .NET", ex.Message, EventLogEntryType.Warning); new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(GetText(SpracheDiesesSystem, 97)).AddText(ex.Message).Show(); } // wsusscn2.cab Problem aufgetreten
 				}
-				// If the catalog path is null or the file is missing, NeuXmlListe3 stays empty
-				// even though the online scan produced results.
+				// If the catalog path is null or the file is missing, NeuXmlListe3 keeps only
+				// the online results.
 				if (CopyCatalogs2017ESDCAB != null)
 				{
 					if (File.Exists(CopyCatalogs2017ESDCAB) == true)
