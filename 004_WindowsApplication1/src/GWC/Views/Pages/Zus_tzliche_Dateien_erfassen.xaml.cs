@@ -403,6 +403,7 @@ public partial class ZusätzlicheDateienErfassen : INavigableView<Zusätzliche_D
             // parameter text is cleared on the next line anyway.
             cmb_Produkt.SelectedIndex = 0;
             txt_Parameter.Text = "";
+            txt_Parameter.IsEnabled = true;
             txt_Parameter.PlaceholderText = TranslationNET6.GetText(_sprachediesessystem, 533);
             txt_Parameter.Width = cmb_Installationsphase.Width;
             cmb_Installationsphase.SelectedIndex = 0;
