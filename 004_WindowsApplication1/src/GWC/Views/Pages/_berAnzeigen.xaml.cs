@@ -72,8 +72,9 @@ public partial class ÜberAnzeigen : INavigableView<Über_anzeigen>
         RegistryKey rk = Registry.CurrentUser;
         RegistryKey sk1 = rk.OpenSubKey(sStartpfad);
         // AppsUseLightTheme is the Windows per-user app theme flag: 0 means dark, 1 means light.
-        // Windows stores it as a DWORD, so the cast to int matches what the registry returns.
-        int iHellDunkel = (int)sk1.GetValue("AppsUseLightTheme");
+        // Windows stores it as a DWORD, so it reads back as int; a missing key or value counts as
+        // light (1), the Windows default.
+        int iHellDunkel = sk1?.GetValue("AppsUseLightTheme") as int? ?? 1;
 
         // Any other stored value matches neither check, so no theme is applied, but "Default" is
         // still saved below.
