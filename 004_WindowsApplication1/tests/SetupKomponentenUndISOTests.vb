@@ -5,9 +5,10 @@ Imports WindowsApplication1
 Imports Xunit
 
 ''' <summary>
-''' The task Setup to its last step, the download of the components for old systems and the
-''' Windows DVD's ISO, each from the task tree and Next as the program runs them. The jobs write
-''' into the program folder (GWC.exe's, beside the tests); what they leave there goes again (Aufräumen).
+''' The task Setup to its last step, the download of the components for old systems, the
+''' Windows DVD's ISO and the USB stick, each from the task tree and Next as the program runs
+''' them. The jobs write into the program folder (GWC.exe's, beside the tests); what they leave
+''' there goes again (Aufräumen).
 ''' </summary>
 Public Class SetupKomponentenUndISOTests
     Inherits Aufräumen
@@ -121,6 +122,36 @@ Public Class SetupKomponentenUndISOTests
 
         Assert.Equal(Path.Combine(Ordner, "Kits"), Tool.RegLesen(Schlüssel, "WAIK"))
         Assert.Contains("Abbild der Windows-DVD", File.ReadAllText(Path.Combine(Ordner, "Updates", "DVD.iso")))
+        Fenster.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' USB stick, copy only, onto this machine's root drive, which carries neither the GWC-BOOT nor
+    ''' the GWC-Data label: the task ends without copying anything, also not the boot files into
+    ''' the working folder.
+    ''' </summary>
+    <Fact>
+    Public Sub USBStick_KopiertOhneDieBeschriftetenPartitionenNichts()
+        Dim Ordner = Laufordner()
+        Environment.SetEnvironmentVariable("windir", WindowsProgramme)
+        Dim DVD = Path.Combine(Ordner, "Updates", "DVD")
+        Directory.CreateDirectory(Path.Combine(DVD, "boot"))
+        Directory.CreateDirectory(Path.Combine(DVD, "efi", "microsoft", "boot"))
+        For Each Name In {"boot\bcd", "efi\microsoft\boot\bcd", "bootmgr", "bootmgr.efi", "setup.exe"}
+            Datei(DVD, Name)
+        Next
+        Datei(DVD, "autorun.inf", "[Autorun]")
+        Dim Arbeitsordner = Directory.CreateDirectory(Path.Combine(Ordner, "Arbeitsordner")).FullName
+        Dim Vorher = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Arbeitsordner
+        Dim Fenster = Hauptfenster(Ordner)
+        Aufgabe(Fenster, "Stick")
+        Element(Of ComboBox)(Fenster, "cmbUSB").Text = Path.GetPathRoot(Ordner)
+        Element(Of RadioButton)(Fenster, "optNurKopieren").Checked = True
+        Weiter(Fenster)
+        Environment.CurrentDirectory = Vorher
+        Assert.False(GWC.IsRunnningTask)
+        Assert.Empty(Directory.GetFileSystemEntries(Arbeitsordner))
         Fenster.Dispose()
     End Sub
 

@@ -307,7 +307,7 @@ Partial Friend Class BGW_Funktionen
             If laufwerk.IsReady = True Then
               ' FAT32 stores labels in upper case, so "GWC-Boot" reads back as "GWC-BOOT". NTFS
               ' keeps "GWC-Data" as written. Lookup errors are ignored, so an unfound partition
-              ' leaves its variable Nothing.
+              ' leaves its variable Nothing, and then nothing is copied.
               If laufwerk.VolumeLabel = "GWC-BOOT" Then
                 laufwerkUsteuerung = laufwerk.Name
                 Austausch_Modulübergreifend.LaufwerkGWCBoot = Left(laufwerkUsteuerung, 1)
@@ -321,6 +321,7 @@ Partial Friend Class BGW_Funktionen
         Next
       Catch ex As Exception
       End Try
+      If laufwerkUsteuerung Is Nothing OrElse laufwerkDatenUsteuerungkopieren Is Nothing Then Exit Sub
 
       'Start kopieren
       Try
