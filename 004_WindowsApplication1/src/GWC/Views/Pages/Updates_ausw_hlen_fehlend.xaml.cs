@@ -217,10 +217,8 @@ namespace GWC.Views.Pages
                                 try
                                 {
                                     // A line with fewer than eight fields throws
-                                    // IndexOutOfRangeException here; the inner catch then closes
-                                    // the reader, so the next ReadLine throws and the outer catch
-                                    // ends the whole read after one more notification. Entries
-                                    // added before that line stay on the page.
+                                    // IndexOutOfRangeException here; the inner catch reports it
+                                    // and the loop goes on with the next line.
                                     string[] _segmente = _dateiinhalt.Split(';');
                                     _fehlt = GWC_Functions.GWC_Functions.KBAusgeschlossen(_segmente[0]);
                                     if (_fehlt == false)
@@ -361,11 +359,6 @@ namespace GWC.Views.Pages
                                 }
                                 catch (Exception er)
                                 {
-                                    // After a bad line the reader is closed, but the loop goes on
-                                    // and its next ReadLine fails on the closed reader, which the
-                                    // outer catch reports.
-                                    dateiinhalt.Close();
-                                    dateiinhalt.Dispose();
                                     System.Diagnostics.EventLog.WriteEntry("Get WSUS Content .NET", er.Message, System.Diagnostics.EventLogEntryType.Information);
                                     new ToastContentBuilder()
                                     .AddArgument("action", "viewConversation")
@@ -376,9 +369,9 @@ namespace GWC.Views.Pages
                                 }
                             }
                         }
-                        // The reader is only closed when a line fails; on a normal end of file it
-                        // is left to the garbage collector, so the file can stay open until then.
                         _dateiinhalt = null;
+                        dateiinhalt.Close();
+                        dateiinhalt.Dispose();
                         dateiinhalt = null;
                     }
                     catch (Exception er)
@@ -717,8 +710,6 @@ namespace GWC.Views.Pages
                         }
                         catch (Exception er)
                         {
-                            dateiinhalt.Close();
-                            dateiinhalt.Dispose();
                             System.Diagnostics.EventLog.WriteEntry("Get WSUS Content .NET", er.Message, System.Diagnostics.EventLogEntryType.Information);
                             new ToastContentBuilder()
                             .AddArgument("action", "viewConversation")
@@ -730,6 +721,8 @@ namespace GWC.Views.Pages
                     }
                 }
                 _dateiinhalt = null;
+                dateiinhalt.Close();
+                dateiinhalt.Dispose();
                 dateiinhalt = null;
             }
             catch (Exception er)
