@@ -1058,7 +1058,7 @@ public partial class App
 
                             // The archive is copied to the install folder only for non-portable
                             // installs.
-                            if (Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Portable") == "0")
+                            if (Tool.RegLesen("SOFTWARE\\Solvaren\\GWC.NET", "Portable") != "1")
                             {
                                 System.IO.File.Copy(archivepfad,
                                     Path.Combine(zielpfad1, "Segoe-Fluent-Icons.zip"), true);
