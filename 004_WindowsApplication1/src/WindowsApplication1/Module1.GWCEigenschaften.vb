@@ -1,5 +1,6 @@
-' The rest of Module1: names of the older global API that the forms and Startmenue_Instanz.2 use bare
-' (or as Module1.X); they read and write the same state in GWC, the program's GWC_Instanz.
+' The rest of Module1: names of the older global API that the forms and
+' Startmenue_Instanz.AufgabeInitialisieren use bare (or as Module1.X); they read and write the
+' same state in GWC, the program's GWC_Instanz.
 Namespace WindowsApplication1
 Partial Module Module1
 
