@@ -91,7 +91,7 @@ Label:
         Dim InfoDateiOnlineNeu As New StreamReader(GWC.InfosTXT, System.Text.Encoding.Default)
         ' Opened in append mode, so any existing content of this temp file stays ahead of the new
         ' lines and moves into InfosTXT with them.
-        Dim fileuoxsns5 As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Infos_no_duplicates.txt", True, System.Text.Encoding.UTF8)
+        Dim OhneDoubletten As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Infos_no_duplicates.txt", True, System.Text.Encoding.UTF8)
         Try
             'Doppelte Einträge entfernen'
             While Not InfoDateiOnlineNeu.EndOfStream
@@ -103,13 +103,13 @@ Label:
             Infoeinträge = Tool.DeleteDoublicates(Of String)(Infoeinträge)
 
             For Each element In Infoeinträge
-                fileuoxsns5.WriteLine(element)
+                OhneDoubletten.WriteLine(element)
             Next
         Catch ex As Exception
         Finally
-            fileuoxsns5.Flush()
-            fileuoxsns5.Dispose()
-            fileuoxsns5.Close()
+            OhneDoubletten.Flush()
+            OhneDoubletten.Dispose()
+            OhneDoubletten.Close()
         End Try
 
         ' Overwrites InfosTXT with the deduplicated list.
@@ -122,46 +122,46 @@ Label:
 
         ' Appends the file name from field 5 of every InfosTXT row after the exclude list. The
         ' path part is cut off because only folder file names are compared.
-        Dim fileuakxnpndefkd1 As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Veraltet.txt", True, System.Text.Encoding.UTF8)
+        Dim Veraltet As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Veraltet.txt", True, System.Text.Encoding.UTF8)
         ' Kill.txt is truncated on every run, so it holds only this run's delete candidates.
-        Dim fileuakxnpndefkd As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Kill.txt", False, System.Text.Encoding.UTF8)
+        Dim Kill As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Kill.txt", False, System.Text.Encoding.UTF8)
 
         Using parser As FileIO.TextFieldParser = New FileIO.TextFieldParser(GWC.InfosTXT)
             parser.TextFieldType = FileIO.FieldType.Delimited
             parser.SetDelimiters(";")
-            Dim fieldserse As String()
+            Dim Felder As String()
             While Not parser.EndOfData
-                fieldserse = parser.ReadFields()
-                fileuakxnpndefkd1.WriteLine(Path.GetFileName(fieldserse(5)))
+                Felder = parser.ReadFields()
+                Veraltet.WriteLine(Path.GetFileName(Felder(5)))
             End While
         End Using
-        fileuakxnpndefkd1.Dispose()
-        fileuakxnpndefkd1.Close()
+        Veraltet.Dispose()
+        Veraltet.Close()
 
         Dim Updateverzeichnis1 As New DirectoryInfo(GWC.UpdateverzeichnisMitBackShlash)
         ' Only the top level of the update folder is checked. Files in subfolders never become
         ' delete candidates.
         Dim Dateien = From file In New DirectoryInfo(Updateverzeichnis1.ToString()).EnumerateFiles("*.*", IO.SearchOption.TopDirectoryOnly) Select file
-        For Each dateieung In Dateien
+        For Each Datei In Dateien
             Dim Vorhanden As Boolean = False
             Using parser2 As FileIO.TextFieldParser = New FileIO.TextFieldParser(Environment.GetEnvironmentVariable("temp").ToString & "\Veraltet.txt")
                 parser2.TextFieldType = FileIO.FieldType.Delimited
                 parser2.SetDelimiters(";")
-                Dim fieldserse As String()
+                Dim Felder As String()
                 While Not parser2.EndOfData
                     Try
-                        fieldserse = parser2.ReadFields()
+                        Felder = parser2.ReadFields()
                         'Liste durchgehen'
-                        If fieldserse(0) = dateieung.Name Then
+                        If Felder(0) = Datei.Name Then
                             Vorhanden = True
                             Exit While
                         End If
                         'Liste durchgehen'
-                        If Path.GetFileNameWithoutExtension(fieldserse(0)) & ".msp" = dateieung.Name Then
+                        If Path.GetFileNameWithoutExtension(Felder(0)) & ".msp" = Datei.Name Then
                             Vorhanden = True
                             Exit While
                         End If
-                        If Path.GetFileNameWithoutExtension(fieldserse(0)) & ".msi" = dateieung.Name Then
+                        If Path.GetFileNameWithoutExtension(Felder(0)) & ".msi" = Datei.Name Then
                             Vorhanden = True
                             Exit While
                         End If
@@ -172,18 +172,18 @@ Label:
             End Using
             ' A file with no match is written to Kill.txt and shown as removable.
             If Vorhanden = False Then
-                fileuakxnpndefkd.WriteLine(dateieung.Name)
-                frmWillkommen2.lbEntfernen.Items.Add(dateieung.Name)
+                Kill.WriteLine(Datei.Name)
+                frmWillkommen2.lbEntfernen.Items.Add(Datei.Name)
             End If
-        Next dateieung
+        Next Datei
         Updateverzeichnis1 = Nothing
 
         TaskbarAnzeige("wua", "ende", 0, 0)
         ' Marks deletion as the next step for the rest of the program.
         GWC.Aktion = "dateien_löschen"
         ' Kill.txt is closed only after every folder file has been checked.
-        fileuakxnpndefkd.Dispose()
-        fileuakxnpndefkd.Close()
+        Kill.Dispose()
+        Kill.Close()
 
         frmWillkommen2.lbEntfernen.Enabled = True
 

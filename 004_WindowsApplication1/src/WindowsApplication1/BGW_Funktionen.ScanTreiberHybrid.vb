@@ -79,33 +79,33 @@ Partial Class BGW_Funktionen
 
             Dim string_LoggingWSUS As New StringBuilder("", 0, 0, 0)
 
-            Using local_vb_Parser As New TextFieldParser(GWC.InfosTXT)
+            Using Parser As New TextFieldParser(GWC.InfosTXT)
                 string_LoggingWSUS.Append(SpracheGUI.GetText(SpracheDiesesSystem, 573))
-                local_vb_Parser.TextFieldType = FieldType.Delimited
-                local_vb_Parser.SetDelimiters(";")
-                Dim tarraysets As String()
-                While Not local_vb_Parser.EndOfData
-                    tarraysets = local_vb_Parser.ReadFields
+                Parser.TextFieldType = FieldType.Delimited
+                Parser.SetDelimiters(";")
+                Dim Felder As String()
+                While Not Parser.EndOfData
+                    Felder = Parser.ReadFields
                     ' Only rows whose field 6 equals text 401 are listed. Reading fields 0 to 7
                     ' means each row needs at least eight fields; a shorter row throws.
-                    If tarraysets(6) = SpracheGUI.GetText(SpracheDiesesSystem, 401) Then
+                    If Felder(6) = SpracheGUI.GetText(SpracheDiesesSystem, 401) Then
 
-                        Dim lvi0 As ListViewItem = frmWillkommen2.lvBericht.Items.Add(tarraysets(1))
+                        Dim lvi0 As ListViewItem = frmWillkommen2.lvBericht.Items.Add(Felder(1))
 
-                        lvi0.SubItems.Add(tarraysets(3))
-                        lvi0.SubItems.Add(tarraysets(6))
-                        lvi0.SubItems.Add(Path.GetFileName(tarraysets(5)))
+                        lvi0.SubItems.Add(Felder(3))
+                        lvi0.SubItems.Add(Felder(6))
+                        lvi0.SubItems.Add(Path.GetFileName(Felder(5)))
                         ' Exactly one of texts 400 and 401 is added, depending on whether the file
                         ' name exists in the update directory. This keeps every row at ten
                         ' columns.
-                        If File.Exists(UpdateverzeichnisMitBackShlash + Path.GetFileName(tarraysets(5))) Then
+                        If File.Exists(UpdateverzeichnisMitBackShlash + Path.GetFileName(Felder(5))) Then
                             lvi0.SubItems.Add(SpracheGUI.GetText(SpracheDiesesSystem, 400))
                         End If
-                        If Not File.Exists(UpdateverzeichnisMitBackShlash + Path.GetFileName(tarraysets(5))) Then
+                        If Not File.Exists(UpdateverzeichnisMitBackShlash + Path.GetFileName(Felder(5))) Then
                             lvi0.SubItems.Add(SpracheGUI.GetText(SpracheDiesesSystem, 401))
                         End If
-                        lvi0.SubItems.Add(tarraysets(5))
-                        lvi0.SubItems.Add(tarraysets(7))
+                        lvi0.SubItems.Add(Felder(5))
+                        lvi0.SubItems.Add(Felder(7))
                         lvi0.SubItems.Add(Austausch_Modulübergreifend.Computer)
                         lvi0.SubItems.Add(Austausch_Modulübergreifend.OS)
                         lvi0.SubItems.Add(Austausch_Modulübergreifend.OSVersion)
@@ -504,18 +504,18 @@ Partial Class BGW_Funktionen
         Dim sbarrayupdateinfos As New StringBuilder("", 0, 0, 0)
 
         Try
-            Using local_vb_Parser_infos As New TextFieldParser(GWC.InfosTXT)
+            Using Parser As New TextFieldParser(GWC.InfosTXT)
 
-                local_vb_Parser_infos.TextFieldType = FieldType.Delimited
-                local_vb_Parser_infos.SetDelimiters(";")
-                Dim tarraysets As String()
-                Do Until local_vb_Parser_infos.EndOfData = True
-                    tarraysets = local_vb_Parser_infos.ReadFields
+                Parser.TextFieldType = FieldType.Delimited
+                Parser.SetDelimiters(";")
+                Dim Felder As String()
+                Do Until Parser.EndOfData = True
+                    Felder = Parser.ReadFields
                     ' Field 1 feeds the KB combo box. The hidden list box pairs it with field 0 as
                     ' "field1_field0" so the two can be matched later.
-                    sbarrayupdateinfos.Append(tarraysets(1))
+                    sbarrayupdateinfos.Append(Felder(1))
                     sbarrayupdateinfos.Append(";")
-                    frmWillkommen2.lbVerstecktUpdateInfos.Items.Add(tarraysets(1) + "_" + tarraysets(0))
+                    frmWillkommen2.lbVerstecktUpdateInfos.Items.Add(Felder(1) + "_" + Felder(0))
 
                 Loop
                 If Right(sbarrayupdateinfos.ToString, 1) = ";" Then

@@ -58,8 +58,8 @@ Partial Friend Class BGW_Funktionen
 
         ' RunWorkerCompleted runs on the thread that called RunWorkerAsync, so form controls can
         ' be set here directly.
-        Dim Paul As New WUA
-        Paul.AufbereitungInfoDatei()
+        Dim WUA_Instanz As New WUA
+        WUA_Instanz.AufbereitungInfoDatei()
 
         'Ausführung des Hintergrundprozesses
         Dim WorkerScannen As New BackgroundWorker
@@ -271,8 +271,8 @@ Partial Friend Class BGW_Funktionen
         RemoveHandler worker.DoWork, AddressOf bgw_Download_Updates
         RemoveHandler worker.RunWorkerCompleted, AddressOf bgw_Download_Ende
 
-        Dim Paul As New WUA
-        Paul.AufbereitungInfoDatei()
+        Dim WUA_Instanz As New WUA
+        WUA_Instanz.AufbereitungInfoDatei()
 
         TaskbarAnzeige("wua", "ende", 0, 0)
 
@@ -311,8 +311,8 @@ Partial Friend Class BGW_Funktionen
 
         'Vorbereitung der Informationsanzeige
         If GWC.AktionVorher <> "express_modus" Then
-            Dim Paul As New WUA
-            Paul.AufbereitungInfoDatei()
+            Dim WUA_Instanz As New WUA
+            WUA_Instanz.AufbereitungInfoDatei()
 
             Tool.ProgressbarAuswählen("continuous", False, 0, 0)
             TaskbarAnzeige("wua", "ende", 0, 0)
@@ -512,12 +512,12 @@ Partial Friend Class BGW_Funktionen
                 Tool.ProgressbarAuswählen("marquee", True, 0, 0)
 
                 'Updatetabelle auffrischen
-                Dim Smudo As New BGW_Funktionen
+                Dim BGW As New BGW_Funktionen
                 ' The hybrid mode decides which refresh variant runs.
                 If GWC.HybridModus Then
-                    Smudo.UpdateInfos_AuffrischenHybrid(My.Computer.Name.ToString, False, False)
+                    BGW.UpdateInfos_AuffrischenHybrid(My.Computer.Name.ToString, False, False)
                 Else
-                    Smudo.UpdateInfos_Auffrischen(My.Computer.Name.ToString, False, False)
+                    BGW.UpdateInfos_Auffrischen(My.Computer.Name.ToString, False, False)
                 End If
                 Exit Sub
             End Try

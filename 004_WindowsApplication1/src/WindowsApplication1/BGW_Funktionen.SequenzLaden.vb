@@ -253,14 +253,14 @@ Partial Class BGW_Funktionen
 
             ' The current GUI language value is handed to the new instance through LangUpdate.txt
             ' next to the executable.
-            Dim Tester As New StreamWriter(My.Application.Info.DirectoryPath + "\LangUpdate.txt", False, System.Text.Encoding.UTF8)
+            Dim GuiSchreiber As New StreamWriter(My.Application.Info.DirectoryPath + "\LangUpdate.txt", False, System.Text.Encoding.UTF8)
 
             GuiValue = Tool.RegLesen("Software\Solvaren\GWC.NET\", "GUI")
 
-            Tester.WriteLine(GuiValue)
-            Tester.Flush()
-            Tester.Dispose()
-            Tester.Close()
+            GuiSchreiber.WriteLine(GuiValue)
+            GuiSchreiber.Flush()
+            GuiSchreiber.Dispose()
+            GuiSchreiber.Close()
 
             Bat.Append(My.Application.Info.DirectoryPath)
             Bat.Append("\")

@@ -249,7 +249,7 @@ Partial Class BGW_Funktionen
     ''' machine's, plus all sequence entries.
     ''' </summary>
     Private Sub bgw_Auflisten(ByVal sender_auflisten As Object, ByVal e As DoWorkEventArgs)
-        Dim sender_blaBla = DirectCast(sender_auflisten, BackgroundWorker)
+        Dim worker = DirectCast(sender_auflisten, BackgroundWorker)
 
         Dim MbClass As New OS_Erkennung
 
@@ -311,7 +311,7 @@ Partial Class BGW_Funktionen
                         System.Threading.Thread.Sleep(10)
                         ' The value passed is ignored. The handler reads the shared counters,
                         ' which may already have moved on.
-                        sender_blaBla.ReportProgress(1)
+                        worker.ReportProgress(1)
 
                         ' Column 0 is the file name, 2 the product abbreviation and 3 the
                         ' language. A line with fewer than four fields throws here and is dropped
@@ -371,15 +371,15 @@ Partial Class BGW_Funktionen
 
     Private Sub bgw_Auflisten_Ende(ByVal sender_auflisten As Object, ByVal e As RunWorkerCompletedEventArgs)
 
-        Dim sender_blaBla = DirectCast(sender_auflisten, BackgroundWorker)
+        Dim worker = DirectCast(sender_auflisten, BackgroundWorker)
 
         Dim i As Integer
         Dim Dateien() As String
         Dim VorhandenOderNicht As Boolean
 
-        RemoveHandler sender_blaBla.DoWork, AddressOf bgw_Auflisten
-        RemoveHandler sender_blaBla.ProgressChanged, AddressOf bgw_Auflisten_ProzessFortschritt
-        RemoveHandler sender_blaBla.RunWorkerCompleted, AddressOf bgw_Auflisten_Ende
+        RemoveHandler worker.DoWork, AddressOf bgw_Auflisten
+        RemoveHandler worker.ProgressChanged, AddressOf bgw_Auflisten_ProzessFortschritt
+        RemoveHandler worker.RunWorkerCompleted, AddressOf bgw_Auflisten_Ende
 
         Dateien = Split(Austausch_Modulübergreifend.Sonstiges.ToString, vbCr)
 

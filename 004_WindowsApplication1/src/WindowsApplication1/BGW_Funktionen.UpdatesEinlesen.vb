@@ -460,7 +460,7 @@ Partial Class BGW_Funktionen
                         Dim IsOfficeFile As Boolean = False
 
                         ' TempVariablen
-                        Dim TempWaslike As String
+                        Dim Schwestersystem As String
                         Dim TempInstParameter As String
                         Dim TempDatum_Updt As String
                         Dim TempKB As String
@@ -489,7 +489,7 @@ Partial Class BGW_Funktionen
 
                         NichtAnzuzeigendeDateien = WUA.NichtAnzuzeigendeDateien(UpdateDateiName)
                         ErfassteDateien = WUA.ErfassteDateien(UpdateDateiName)
-                        TempWaslike = OsErkennung.SchwesterSystem(Produkt)
+                        Schwestersystem = OsErkennung.SchwesterSystem(Produkt)
 
                         ' Files already recorded, and files marked as not to be shown, add no
                         ' records to UpdatesCSV. They were still added to lbGefunden and
@@ -572,9 +572,9 @@ Partial Class BGW_Funktionen
                                     Dim FeldWerteHilfssystem As New System.Text.StringBuilder("", 0, 0, 0)
                                     FeldWerteHilfssystem.Append(UpdateDateiName)
                                     FeldWerteHilfssystem.Append(";")
-                                    FeldWerteHilfssystem.Append(TempWaslike)
+                                    FeldWerteHilfssystem.Append(Schwestersystem)
                                     FeldWerteHilfssystem.Append(";")
-                                    FeldWerteHilfssystem.Append(TempWaslike)
+                                    FeldWerteHilfssystem.Append(Schwestersystem)
                                     FeldWerteHilfssystem.Append(";")
                                     FeldWerteHilfssystem.Append(TempDatum_Updt)
                                     FeldWerteHilfssystem.Append(";")

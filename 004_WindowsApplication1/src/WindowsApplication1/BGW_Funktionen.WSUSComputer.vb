@@ -18,15 +18,15 @@ Partial Class BGW_Funktionen
 
             Dim computertargetcoll As Microsoft.UpdateServices.Administration.ComputerTargetCollection
             computertargetcoll = HauptServer.GetComputerTargets()
-            Dim victCT As Microsoft.UpdateServices.Administration.IComputerTarget
+            Dim ComputerTarget As Microsoft.UpdateServices.Administration.IComputerTarget
             Dim CompSP As String
-            For Each victCT In computertargetcoll
-                CompSP = victCT.OSInfo.Version.ServicePackMajor
+            For Each ComputerTarget In computertargetcoll
+                CompSP = ComputerTarget.OSInfo.Version.ServicePackMajor
                 ' An empty service pack value is written as "0", so field 4 is never blank.
                 If CompSP = "" Then CompSP = "0"
                 ' Each record is a ";"-separated line. Field 0, the lower-cased full domain name,
                 ' is the only field the completion handler reads back.
-                SWTemp.WriteLine(victCT.FullDomainName.ToLower + ";" + victCT.IPAddress.ToString + ";" + victCT.OSDescription.ToString + ";" + victCT.OSInfo.Version.Major.ToString + "." + victCT.OSInfo.Version.Minor.ToString + "." + victCT.OSInfo.Version.Build.ToString + ";" + CompSP + ";" + victCT.OSArchitecture.ToString + ";" + victCT.ClientVersion.ToString + ";" + victCT.Model.ToString)
+                SWTemp.WriteLine(ComputerTarget.FullDomainName.ToLower + ";" + ComputerTarget.IPAddress.ToString + ";" + ComputerTarget.OSDescription.ToString + ";" + ComputerTarget.OSInfo.Version.Major.ToString + "." + ComputerTarget.OSInfo.Version.Minor.ToString + "." + ComputerTarget.OSInfo.Version.Build.ToString + ";" + CompSP + ";" + ComputerTarget.OSArchitecture.ToString + ";" + ComputerTarget.ClientVersion.ToString + ";" + ComputerTarget.Model.ToString)
             Next
             SWTemp.Close()
         Catch EX As Exception
@@ -97,16 +97,16 @@ Partial Class BGW_Funktionen
 
         Dim computertargetcoll As Microsoft.UpdateServices.Administration.ComputerTargetCollection
         computertargetcoll = HauptServer.GetComputerTargets()
-        Dim victCT As Microsoft.UpdateServices.Administration.IComputerTarget
-        Dim raiics As Microsoft.UpdateServices.Administration.UpdateInstallationInfoCollection
-        For Each victCT In computertargetcoll
-            If victCT.FullDomainName = strComputer Then
-                raiics = victCT.GetUpdateInstallationInfoPerUpdate
-                Dim raii As Microsoft.UpdateServices.Administration.IUpdateInstallationInfo
-                For Each raii In raiics
+        Dim ComputerTarget As Microsoft.UpdateServices.Administration.IComputerTarget
+        Dim Installationsinfos As Microsoft.UpdateServices.Administration.UpdateInstallationInfoCollection
+        For Each ComputerTarget In computertargetcoll
+            If ComputerTarget.FullDomainName = strComputer Then
+                Installationsinfos = ComputerTarget.GetUpdateInstallationInfoPerUpdate
+                Dim Installationsinfo As Microsoft.UpdateServices.Administration.IUpdateInstallationInfo
+                For Each Installationsinfo In Installationsinfos
                     ' Every update whose state is anything other than NotApplicable is passed on
                     ' by its update id. The state is compared by its enum name.
-                    If raii.UpdateInstallationState.ToString <> "NotApplicable" Then WSUSDB.DateienErmitteln(raii.GetUpdate.Id.UpdateId.ToString)
+                    If Installationsinfo.UpdateInstallationState.ToString <> "NotApplicable" Then WSUSDB.DateienErmitteln(Installationsinfo.GetUpdate.Id.UpdateId.ToString)
                 Next
             End If
         Next

@@ -124,14 +124,14 @@ Partial Friend Class BGW_Funktionen
 
             Dim Datei As String
             Dim Dateiname As String
-            Dim otto As Integer
+            Dim Gesamtzahl As Integer
             Dim currentRow() As String
 
             ' Durchlauf
             Austausch.Sonstiges = "gültigkeit"
 
             ' Gesamtzahl
-            otto = 0
+            Gesamtzahl = 0
             ' This first read only counts rows so the progress bar has a total. The second read
             ' below does the actual check.
             Using parser As New TextFieldParser(GWC.InfosTXT)
@@ -139,13 +139,13 @@ Partial Friend Class BGW_Funktionen
                 parser.SetDelimiters(";")
                 While parser.EndOfData = False
                     currentRow = parser.ReadFields()
-                    otto += 1
+                    Gesamtzahl += 1
                 End While
             End Using
 
             Austausch.GesamtAnzahl = 0
             Austausch.Anzahl = 0
-            Austausch.GesamtAnzahl = otto
+            Austausch.GesamtAnzahl = Gesamtzahl
 
             ' A row with fewer than 22 fields, such as the one-field placeholder row, throws at
             ' currentRow(21), and this Catch ends the whole check pass without a message.
