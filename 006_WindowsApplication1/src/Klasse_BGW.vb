@@ -24,13 +24,13 @@ Public Class Klasse_BGW
 
         If Austausch_Modulübergreifend.VerwendungProxy = "1" Then
             If Austausch_Modulübergreifend.Proxy.ToString = "" Then
-                Dim a As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 86), MsgBoxStyle.Information, "Information")
+                MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 86), MsgBoxStyle.Information, "Information")
                 frmSchritt4.Show()
                 Exit Sub
             End If
 
             If Austausch_Modulübergreifend.Proxy.ToString = "" Then
-                Dim a As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 86), MsgBoxStyle.Information, "Information")
+                MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 86), MsgBoxStyle.Information, "Information")
                 Exit Sub
             End If
 
@@ -476,7 +476,7 @@ Public Class Klasse_BGW
 
         If frmSchritt8.lblZiel.Text <> "" Then
             If IO.File.Exists(frmSchritt8.lblZiel.Text & "Updates.csv") Then
-                Dim aa As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 90) & System.IO.Path.GetDirectoryName(frmSchritt8.lblZiel.Text) & SpracheGUI.GetText(SpracheDiesesSystem, 91), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+                MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 90) & System.IO.Path.GetDirectoryName(frmSchritt8.lblZiel.Text) & SpracheGUI.GetText(SpracheDiesesSystem, 91), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             End If
         End If
 
@@ -673,7 +673,7 @@ Public Class Klasse_BGW
         End Using
 
         If Neustart = True Then
-            Dim a As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 784), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 784), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             ComputerNeustart()
 
         End If

@@ -148,18 +148,18 @@ Public Class frmSchritt7
                 If X = 0 Then
                     Produktname = Produktname & OS_Erkennung.ProduktZuKürzel(Arr(X).ToString)
                 End If
-                Schwester_Produktname = OS_Erkennung.SchwesterSystem(OS_Erkennung.ProduktZuKürzel(CStr(Arr(X).ToString)))
+                Schwester_Produktname = OS_Erkennung.SchwesterSystem(OS_Erkennung.ProduktZuKürzel(Arr(X).ToString))
                 If X >= 1 Then
                     If Schwester_Produktname = SpracheGUI.GetText(SpracheDiesesSystem, 0) Then
-                        Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(CStr(Arr(X).ToString))
+                        Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(Arr(X).ToString)
                     End If
                     If Not Schwester_Produktname = SpracheGUI.GetText(SpracheDiesesSystem, 0) Then
                         ' The sibling is appended only when its name is not already a
                         ' case-insensitive substring of the list.
                         If InStr(Produktname.ToString, Schwester_Produktname.ToString, CompareMethod.Text) <= 0 Then
-                            Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(CStr(Arr(X).ToString)) & ";" & Schwester_Produktname
+                            Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(Arr(X).ToString) & ";" & Schwester_Produktname
                         Else
-                            Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(CStr(Arr(X).ToString))
+                            Produktname = Produktname & ";" & OS_Erkennung.ProduktZuKürzel(Arr(X).ToString)
                         End If
                     End If
                 End If

@@ -105,7 +105,7 @@ Partial Class BGW_Funktionen
             frmWillkommen2.rtbBeschreibung.Text = ""
             frmWillkommen2.lbKopierenNeu.Items.Clear()
             frmWillkommen2.txtSuchKopierenNeu.Text = SpracheGuiArray(245)
-            frmWillkommen2.Label62.Text = CStr(0)
+            frmWillkommen2.Label62.Text = "0"
             frmWillkommen2.Label61.Text = ""
         End If
         Austausch.Anzahl = 0
@@ -350,7 +350,7 @@ Partial Class BGW_Funktionen
     ''' percentage, so values above 100 are fine.
     ''' </summary>
     Private Sub bgw_Kopieren_Fehlend_Fortschritt(ByVal sender As Object, ByVal e As ProgressChangedEventArgs)
-        TaskbarAnzeige("wua", "fortschritt", CInt(Austausch.Anzahl), CInt(Austausch.GesamtAnzahl))
+        TaskbarAnzeige("wua", "fortschritt", Austausch.Anzahl, Austausch.GesamtAnzahl)
     End Sub
     ''' <summary>
     ''' Only a remote installation moves on to the network installation page. A local run stays on

@@ -22,7 +22,7 @@ Partial Class BGW_Funktionen
         End Try
         frmWillkommen2.lblText.Text = SpracheGuiArray(166)
         If Austausch_Modulübergreifend.Art = "treiber" And Austausch_Modulübergreifend.AnzahlTreiber = 0 Then
-            Dim msg As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 608), MsgBoxStyle.SystemModal + MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Information")
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 608), MsgBoxStyle.SystemModal + MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Information")
             Austausch_Modulübergreifend.Art = ""
             frmWillkommen2.txtTreiberNetzwerkcomputer.Text = ""
             frmWillkommen2.Text = "Get WSUS Content .NET"

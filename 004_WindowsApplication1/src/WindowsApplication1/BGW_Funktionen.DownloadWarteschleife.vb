@@ -72,7 +72,7 @@ Partial Friend Class BGW_Funktionen
         Tool.SperreStartmenüAufheben()
 
         TaskbarAnzeige("wua", "ende", 0, 0)
-        Dim antwort As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 710), vbInformation + vbSystemModal, "Information")
+        MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 710), vbInformation + vbSystemModal, "Information")
 
         Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 711))
     End Sub

@@ -435,7 +435,7 @@ Partial Friend Class BGW_Funktionen
 
             Tool.SperreStartmenüAufheben()
             ' The answer is not used. SystemModal keeps the message in front of other windows.
-            Dim gefunden As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 600), CType(MsgBoxStyle.SystemModal + MsgBoxStyle.Information, MsgBoxStyle), "Information")
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 600), CType(MsgBoxStyle.SystemModal + MsgBoxStyle.Information, MsgBoxStyle), "Information")
 
             frmWillkommen2.btnZurück.Enabled = True
             frmWillkommen2.btnWeiter.Enabled = True
@@ -448,7 +448,7 @@ Partial Friend Class BGW_Funktionen
             frmWillkommen2.Text = "Get WSUS Content .NET"
             Tool.SperreStartmenüAufheben()
             TaskbarAnzeige("wua", "ende", 0, 0)
-            Dim gefunden As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 600), CType(MsgBoxStyle.SystemModal + MsgBoxStyle.Information, MsgBoxStyle), "Information")
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 600), CType(MsgBoxStyle.SystemModal + MsgBoxStyle.Information, MsgBoxStyle), "Information")
         End If
 
         ' Checked after the blocks above, so it can apply on top of either of them.

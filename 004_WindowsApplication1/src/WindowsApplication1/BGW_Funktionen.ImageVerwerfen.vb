@@ -155,7 +155,7 @@ Partial Class BGW_Funktionen
         If Austausch_Modulübergreifend.Sonstiges = "Image_offen" Then
             Tool.ProgressbarAuswählen("continuous", False, 0, 0)
             frmWillkommen2.Text = "Get WSUS Content .NET"
-            Dim Rückmeldung As String = CStr(MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 605), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information"))
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 605), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             Tool.SperreStartmenüAufheben()
             TaskbarAnzeige("wua", "ende", 0, 0)
             frmWillkommen2.btnZurück.Enabled = True
@@ -164,7 +164,7 @@ Partial Class BGW_Funktionen
         If Austausch_Modulübergreifend.Sonstiges <> "Image_offen" Then
             Tool.ProgressbarAuswählen("continuous", False, 0, 0)
             frmWillkommen2.Text = "Get WSUS Content .NET"
-            Dim Rückmeldung As String = CStr(MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 605), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information"))
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 605), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             Tool.SperreStartmenüAufheben()
             TaskbarAnzeige("wua", "ende", 0, 0)
         End If
@@ -287,12 +287,11 @@ Partial Class BGW_Funktionen
         RemoveHandler worker_Probleme.DoWork, AddressOf Me.bgw_Probleme
         RemoveHandler worker_Probleme.RunWorkerCompleted, AddressOf Me.bgw_Probleme_Ende
         ' Resets the status label to "0" before the progress bar returns to continuous mode.
-        frmWillkommen2.lblStatus.Text = CStr(0)
+        frmWillkommen2.lblStatus.Text = "0"
         Tool.ProgressbarAuswählen("continuous", False, 0, 0)
         frmWillkommen2.Text = "Get WSUS Content .NET"
-        Dim Rückmeldung As String
         Tool.SperreStartmenüAufheben()
-        Rückmeldung = CStr(MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 605), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information"))
+        MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 605), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         TaskbarAnzeige("wua", "ende", 0, 0)
     End Sub
 #End Region
@@ -439,7 +438,7 @@ Partial Class BGW_Funktionen
         Tool.SperreStartmenüAufheben()
         ' The path shown here is built from the parent of UpdateverzeichnisMitBackShlash, not from
         ' the registry Ziel value. For example, D:\WSUS\ gives D:\WSUS\DVD.iso.
-        Dim Rückmeldung As String = CStr(MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 607) & Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & "\DVD.iso " & SpracheGUI.GetText(SpracheDiesesSystem, 851), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information"))
+        MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 607) & Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & "\DVD.iso " & SpracheGUI.GetText(SpracheDiesesSystem, 851), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 607) & Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & "\DVD.iso " & SpracheGUI.GetText(SpracheDiesesSystem, 851))
         TaskbarAnzeige("wua", "ende", 0, 0)
     End Sub

@@ -257,7 +257,7 @@ Namespace WindowsApplication1
                             End If
                             If CFC_verwenden = True Then
                                 Dim DownloadVerzeichnis As System.IO.DirectoryInfo
-                                DownloadVerzeichnis = New System.IO.DirectoryInfo(strUpdVerz & "CopyFromCache" & "\" & CStr(KBArtikelnummer))
+                                DownloadVerzeichnis = New System.IO.DirectoryInfo(strUpdVerz & "CopyFromCache" & "\" & KBArtikelnummer)
                                 If DownloadVerzeichnis.Exists = False Then DownloadVerzeichnis.Create()
 
                                 Try

@@ -145,7 +145,7 @@ Partial Friend Class BGW_Funktionen
         i = Nothing
 
         'Scheiben löschen
-        Dim usb As String = DirectCast(Replace(test.PrüfungDisknummerWMI(intUSBs), """", ""), String)
+        Dim usb As String = Replace(test.PrüfungDisknummerWMI(intUSBs), """", "")
 
         Dim diese_plattform As Boolean
         ' The script is written and run only if the letter reported for disk intUSBs, with quotes

@@ -244,7 +244,7 @@ Partial Class BGW_Funktionen
             frmWillkommen2.btnZurück.Enabled = True
             frmWillkommen2.btnEnde.Enabled = True
 
-            Dim msgBoxAllg4 As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1329), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1329), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         End If
     End Sub
     ''' <summary>
@@ -405,7 +405,7 @@ Partial Class BGW_Funktionen
         TaskbarAnzeige("dvd", "ende", 0, 0)
 
         ' Under the trailing-separator assumption, this is the same path as OSCDIMGoutput.
-        Dim msgBooleanBereinigung467 As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 607) & System.IO.Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & "\Office.iso " & SpracheGUI.GetText(SpracheDiesesSystem, 683), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+        MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 607) & System.IO.Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & "\Office.iso " & SpracheGUI.GetText(SpracheDiesesSystem, 683), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
 
         Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 607) & System.IO.Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & "\Office.iso " & SpracheGUI.GetText(SpracheDiesesSystem, 683))
 

@@ -145,8 +145,8 @@ Partial Friend Class BGW_Funktionen
                 For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
                     Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
@@ -165,8 +165,8 @@ Partial Friend Class BGW_Funktionen
                 For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
                     Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
@@ -185,8 +185,8 @@ Partial Friend Class BGW_Funktionen
                 For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
                     Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
@@ -229,8 +229,8 @@ Partial Friend Class BGW_Funktionen
                 For Each kleineDatei In (From file In (New DirectoryInfo(VerzeichnisMountSearch)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
                     Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
@@ -246,8 +246,8 @@ Partial Friend Class BGW_Funktionen
                 For Each kleineDatei In (From file In (New DirectoryInfo(VerzeichnisMountSearch)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
                     Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
@@ -265,8 +265,8 @@ Partial Friend Class BGW_Funktionen
                 For Each kleineDatei In (From file In (New DirectoryInfo(VerzeichnisMountSearch)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
                     Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then
@@ -285,8 +285,8 @@ Partial Friend Class BGW_Funktionen
                 For Each kleineDatei In (From file In (New DirectoryInfo(VerzeichnisMountSearch)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x86"), CompareMethod.Text) > 0 Then Sprache = "(x86)"
-                    If InStr(1, LCase(kleineDatei.FullName.ToString), CStr("-x64"), CompareMethod.Text) > 0 Then Sprache = "(x64)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
+                    If InStr(1, LCase(kleineDatei.FullName.ToString), "-x64", CompareMethod.Text) > 0 Then Sprache = "(x64)"
 
                     Dim IstKBAusgeschlossen As Boolean = Tool.KBAusgeschlossen(kleineDatei.FullName.ToLower)
                     If IstKBAusgeschlossen = False Then

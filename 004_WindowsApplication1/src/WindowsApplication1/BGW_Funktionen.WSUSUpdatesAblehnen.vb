@@ -239,7 +239,7 @@ Partial Class BGW_Funktionen
                             ' anywhere in the title. A title is added once per pattern hit and
                             ' once per chosen family that matches, so "Preview" and "Feature" both
                             ' hitting one title add it twice.
-                            If InStr(LCase(CStr(iupdate.Title)), s.ToString, CompareMethod.Text) > 0 Then
+                            If InStr(LCase(iupdate.Title), s.ToString, CompareMethod.Text) > 0 Then
                                 For Each q In Module1.ProdukteFürAblehnung
                                     If LCase(q.ToString) = LCase(iupdate.ProductFamilyTitles(0)) Then
                                         If gefunden = False Then

@@ -76,7 +76,7 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.rtbBeschreibungDownload.Text = ""
                     frmWillkommen2.lblGröße.Text = ""
                     frmWillkommen2.lblVeröffentlicht.Text = ""
-                    frmWillkommen2.lblVol.Text = CStr(0)
+                    frmWillkommen2.lblVol.Text = "0"
                     frmWillkommen2.lblComputer.Text = ""
                     frmWillkommen2.lblZiel.Text = ""
                     frmWillkommen2.txtSuchKopieren.Text = ""
@@ -883,7 +883,7 @@ Partial Public Class Startmenue_Instanz
                     'txt feld füllen
                     frmWillkommen2.txtSuchKopierenWSUS.Text = SpracheGuiArray(245)
                     'lable füllen
-                    frmWillkommen2.lblVolumen.Text = CStr(0)
+                    frmWillkommen2.lblVolumen.Text = "0"
                     frmWillkommen2.Label134.Text = ""
                     frmWillkommen2.Label135.Text = ""
                     frmWillkommen2.lblWSUSServer.Text = ""
@@ -978,7 +978,7 @@ Partial Public Class Startmenue_Instanz
                     'txt feld füllen
                     frmWillkommen2.txtSuchKopierenWSUS.Text = SpracheGuiArray(245)
                     'lable füllen
-                    frmWillkommen2.lblVolumen.Text = CStr(0)
+                    frmWillkommen2.lblVolumen.Text = "0"
                     frmWillkommen2.Label134.Text = ""
                     frmWillkommen2.Label135.Text = ""
                     frmWillkommen2.lblWSUSServer.Text = ""
@@ -1080,7 +1080,7 @@ Partial Public Class Startmenue_Instanz
                     'txt feld füllen
                     frmWillkommen2.txtSuchKopierenWSUS.Text = SpracheGuiArray(245)
                     'lable füllen
-                    frmWillkommen2.lblVolumen.Text = CStr(0)
+                    frmWillkommen2.lblVolumen.Text = "0"
                     frmWillkommen2.Label134.Text = ""
                     frmWillkommen2.Label135.Text = ""
                     frmWillkommen2.lblWSUSServer.Text = ""
@@ -1177,7 +1177,7 @@ Partial Public Class Startmenue_Instanz
                     'txt feld füllen
                     frmWillkommen2.txtSuchKopierenWSUS.Text = SpracheGuiArray(245)
                     'lable füllen
-                    frmWillkommen2.lblVolumen.Text = CStr(0)
+                    frmWillkommen2.lblVolumen.Text = "0"
                     frmWillkommen2.Label134.Text = ""
                     frmWillkommen2.Label135.Text = ""
                     frmWillkommen2.lblWSUSServer.Text = ""

@@ -35,12 +35,12 @@ Public Class frmComputer_WSUS
                 currentRow = MyReader.ReadFields()
                 ' Names compare case-insensitively; the loop never exits early, so the last
                 ' matching row wins, and with no match the labels keep their previous values.
-                If LCase(CStr(currentRow(0))) = LCase(CStr(cmdComputer.Text.ToString)) Then
-                    lblOS.Text = CStr(currentRow(2))
-                    lblOSVersion.Text = CStr(currentRow(3))
-                    lblSP.Text = CStr(currentRow(4))
-                    lblArchitektur.Text = CStr(currentRow(5))
-                    lblIP.Text = CStr(currentRow(1))
+                If LCase(currentRow(0)) = LCase(cmdComputer.Text) Then
+                    lblOS.Text = currentRow(2)
+                    lblOSVersion.Text = currentRow(3)
+                    lblSP.Text = currentRow(4)
+                    lblArchitektur.Text = currentRow(5)
+                    lblIP.Text = currentRow(1)
 
                 End If
             Loop

@@ -464,7 +464,7 @@ Partial Public Class frmWillkommen2
 				' The label text is converted to a number and the file size in MB is added to it.
 				' Example: files of 1,048,576 and 3,145,728 bytes give 4, which the N format shows
 				' as "4.00" with culture-dependent separators.
-				lblVolumen.Text += CDbl((fi_.Length) / 1024 / 1024)
+				lblVolumen.Text += fi_.Length / 1024 / 1024
 			Next
 			lblVolumen.Text = String.Format("{0:N}", CDbl(lblVolumen.Text))
 			Label135.Text = lbKopierenWSUS.Items.Count
@@ -496,7 +496,7 @@ Partial Public Class frmWillkommen2
 
 						lbKopierenWSUS.Items.Add((lbGefundenWSUS.Items(i)))
 
-						lblVolumen.Text += CDbl((fi_WSUS.Length) / 1024 / 1024)
+						lblVolumen.Text += fi_WSUS.Length / 1024 / 1024
 					End If
 				Next
 				lblVolumen.Text = String.Format("{0:N}", CDbl(lblVolumen.Text))
