@@ -16,11 +16,11 @@ Public Class AusgelagerteFunktionen
         If Not System.IO.File.Exists(GWC.UpdatesCSV) Then
             If Not System.IO.File.Exists(GWC.PortableTXT) Then
                 Select Case MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 809) & System.IO.Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & SpracheGUI.GetText(SpracheDiesesSystem, 810), MsgBoxStyle.YesNo + MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
-                    ' MsgBox returns 7 for No: the function leaves here, skips
-                    ' InstallationAufräumen and returns False. 6 is Yes and creates the folder.
-                    Case 7
+                    ' No leaves the function here, skips InstallationAufräumen and returns False.
+                    ' Yes creates the folder.
+                    Case vbNo
                         Exit Function
-                    Case 6
+                    Case vbYes
                         Tool.UpdateverzeichnisStillAnlegen()
                 End Select
             End If

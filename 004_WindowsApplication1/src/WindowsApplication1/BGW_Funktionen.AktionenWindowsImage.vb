@@ -337,9 +337,8 @@ Partial Class BGW_Funktionen
 
             If frmWillkommen2.chkNTFS.Checked = True Then
                 Dim tmp As String = CStr(MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 832), MsgBoxStyle.YesNo Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information"))
-                ' 7 is MsgBoxResult.No. Declining the NTFS warning aborts before any setting for
-                ' the stick is stored.
-                If tmp = 7 Then
+                ' Declining the NTFS warning aborts before any setting for the stick is stored.
+                If tmp = vbNo Then
                     GWC.IsRunnningTask = False
                     frmWillkommen2.btnZurück.Enabled = True
                     frmWillkommen2.btnWeiter.Enabled = True

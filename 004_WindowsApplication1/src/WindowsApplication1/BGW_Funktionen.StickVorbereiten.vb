@@ -179,14 +179,13 @@ Partial Friend Class BGW_Funktionen
           sw_text.Close()
 
           Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 692) & UCase(e.Argument) & SpracheGUI.GetText(SpracheDiesesSystem, 693) & intUSBs & SpracheGUI.GetText(SpracheDiesesSystem, 694) & intZaehler)
-          ' The dialog is shown from the worker thread, so it is system modal to stay in front. 6
-          ' is Yes and 7 is No.
+          ' The dialog is shown from the worker thread, so it is system modal to stay in front.
           Dim intAntwort As String = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 695) & UCase(e.Argument) & SpracheGUI.GetText(SpracheDiesesSystem, 696) & intUSBs & "." & Chr(13) & Chr(13) & SpracheGUI.GetText(SpracheDiesesSystem, 697) & " " & SpracheGUI.GetText(SpracheDiesesSystem, 1343), MsgBoxStyle.YesNo Or MsgBoxStyle.SystemModal, "Information")
-          If intAntwort = 7 Then 'nein
+          If intAntwort = vbNo Then
             ' "ende" makes the completion handler stop instead of starting the copy.
             Austausch.Sonstiges = "ende"
             Exit Sub
-          ElseIf intAntwort = 6 Then   'ja
+          ElseIf intAntwort = vbYes Then
             Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 699))
             Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\diskpart.exe", "/s """ & My.Application.Info.DirectoryPath & "\Partition.txt" & """")
             Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 700))
