@@ -58,17 +58,17 @@ namespace GWC.Views.Pages
 				// Any other value runs no scan and leaves every result field unchanged.
 				if (_scanart == "online")
 				{
-					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
+					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
 					// The online scan passes false as the fourth argument, where the offline scans
 					// pass true. The catalogue path is passed even though no catalogue is
 					// downloaded on this path.
-					_retvalonline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, false, wm._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, wm._sprachediesessystem, _einausblenden, wm.wg._ausblenden, wm.wg._einblenden);
+					_retvalonline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, false, Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, Aufrufer._sprachediesessystem, _einausblenden, Aufrufer.Seite._ausblenden, Aufrufer.Seite._einblenden);
 					_retvaldownload = _retvalonline;
-					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
+					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
 				}
 				if (_scanart == "offline")
 				{
-					_progress_datei.Report(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1567));
+					_progress_datei.Report(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1567));
 					try
 					{
 						// The old catalogue is deleted before the download. If the download then
@@ -87,14 +87,14 @@ namespace GWC.Views.Pages
 						new ToastContentBuilder()
 							.AddArgument("action", "viewConversation")
 							.AddArgument("conversationId", 9813)
-							.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
+							.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
 							.AddText(ex.Message)
 							.Show();
 					}
 					// _debug "0" downloads the catalogue and "1" reads its path from the registry.
 					// Any other value does neither, so no file is present after the delete and the
 					// offline scan does not run.
-					if (wm.wg._debug == "0")
+					if (Aufrufer.Seite._debug == "0")
 					{
 						try
 						{
@@ -108,14 +108,14 @@ namespace GWC.Views.Pages
 							new ToastContentBuilder()
 								.AddArgument("action", "viewConversation")
 								.AddArgument("conversationId", 9813)
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
 								.AddText(ex.Message)
 								.Show();
 						}
 					}
-					_progress_datei.Report(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1568));
-					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
-					if (wm.wg._debug == "1")
+					_progress_datei.Report(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1568));
+					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
+					if (Aufrufer.Seite._debug == "1")
 					{
 						try
 						{
@@ -128,8 +128,8 @@ namespace GWC.Views.Pages
 								new ToastContentBuilder()
 									.AddArgument("action", "viewConversation")
 									.AddArgument("conversationId", 9813)
-									.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
-									.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1572))
+									.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
+									.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1572))
 									.Show();
 							}
 							// This toast is shown whether or not the registry value was found, so
@@ -137,8 +137,8 @@ namespace GWC.Views.Pages
 							new ToastContentBuilder()
 								.AddArgument("action", "viewConversation")
 								.AddArgument("conversationId", 9813)
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1441))
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1571))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1441))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1571))
 								.AddText(_wsusscn2)
 								.Show();
 						}
@@ -148,7 +148,7 @@ namespace GWC.Views.Pages
 							new ToastContentBuilder()
 								.AddArgument("action", "viewConversation")
 								.AddArgument("conversationId", 9813)
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
 								.AddText(ex.Message)
 								.Show();
 						}
@@ -160,20 +160,20 @@ namespace GWC.Views.Pages
 					{
 						if (File.Exists(_wsusscn2))
 						{
-							_retvaloffline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, true, wm._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, wm._sprachediesessystem, _einausblenden, wm.wg._ausblenden, wm.wg._einblenden);
+							_retvaloffline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, true, Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, Aufrufer._sprachediesessystem, _einausblenden, Aufrufer.Seite._ausblenden, Aufrufer.Seite._einblenden);
 							_retvaldownload = _retvaloffline;
 						}
 					}
-					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
+					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
 				}
 				if (_scanart == "hybrid")
 				{
-					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
-					_progress_datei.Report(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1573));
+					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
+					_progress_datei.Report(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1573));
 					// The online scan runs before the catalogue is deleted and downloaded, so its
 					// result does not depend on the offline steps.
-					_retvalonline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, false, wm._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, wm._sprachediesessystem, _einausblenden, wm.wg._ausblenden, wm.wg._einblenden);
-					_progress_datei.Report(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1567));
+					_retvalonline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, false, Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, Aufrufer._sprachediesessystem, _einausblenden, Aufrufer.Seite._ausblenden, Aufrufer.Seite._einblenden);
+					_progress_datei.Report(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1567));
 					try
 					{
 						if (File.Exists(_wsusscn2))
@@ -187,11 +187,11 @@ namespace GWC.Views.Pages
 						new ToastContentBuilder()
 							.AddArgument("action", "viewConversation")
 							.AddArgument("conversationId", 9813)
-							.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
+							.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
 							.AddText(ex.Message)
 							.Show();
 					}
-					if (wm.wg._debug == "0")
+					if (Aufrufer.Seite._debug == "0")
 					{
 						try
 						{
@@ -205,14 +205,14 @@ namespace GWC.Views.Pages
 							new ToastContentBuilder()
 								.AddArgument("action", "viewConversation")
 								.AddArgument("conversationId", 9813)
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
 								.AddText(ex.Message)
 								.Show();
 						}
 					}
-					_progress_datei.Report(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1574));
-					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
-					if (wm.wg._debug == "1")
+					_progress_datei.Report(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1574));
+					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
+					if (Aufrufer.Seite._debug == "1")
 					{
 						try
 						{
@@ -222,15 +222,15 @@ namespace GWC.Views.Pages
 								new ToastContentBuilder()
 									.AddArgument("action", "viewConversation")
 									.AddArgument("conversationId", 9813)
-									.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
-									.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1572))
+									.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
+									.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1572))
 									.Show();
 							}
 							new ToastContentBuilder()
 								.AddArgument("action", "viewConversation")
 								.AddArgument("conversationId", 9813)
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1441))
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1571))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1441))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1571))
 								.AddText(_wsusscn2)
 								.Show();
 						}
@@ -240,7 +240,7 @@ namespace GWC.Views.Pages
 							new ToastContentBuilder()
 								.AddArgument("action", "viewConversation")
 								.AddArgument("conversationId", 9813)
-								.AddText(LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 97))
+								.AddText(LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
 								.AddText(ex.Message)
 								.Show();
 						}
@@ -252,7 +252,7 @@ namespace GWC.Views.Pages
 					{
 						if (File.Exists(_wsusscn2))
 						{
-							_retvaloffline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, true, wm._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, wm._sprachediesessystem, _einausblenden, wm.wg._ausblenden, wm.wg._einblenden);
+							_retvaloffline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, true, Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, Aufrufer._sprachediesessystem, _einausblenden, Aufrufer.Seite._ausblenden, Aufrufer.Seite._einblenden);
 							// Online entries are appended first and offline entries after them, so
 							// the combined list keeps that order. Entries are added to whatever
 							// _retvalhybrid already holds.
@@ -281,7 +281,7 @@ namespace GWC.Views.Pages
 							}
 						}
 					}
-					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(wm._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
+					EventLog.WriteEntry("Get WSUS Content .NET", LangNET6.TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
 				}
 			}
 		}

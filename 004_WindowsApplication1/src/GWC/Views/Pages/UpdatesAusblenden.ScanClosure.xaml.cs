@@ -27,7 +27,7 @@ namespace GWC.Views.Pages
     /// </summary>
     public partial class UpdatesAusblenden : Page, Wpf.Ui.Controls.INavigableView<Updates_ausblenden>
     {
-        private sealed partial class bu
+        private sealed partial class ScanAufgabe
         {
             /// <summary>
             /// Runs the scan chosen by _scanart: "online" asks the Windows Update service,
@@ -35,24 +35,24 @@ namespace GWC.Views.Pages
             /// both and merges the two lists. Any other value runs no scan and leaves
             /// _retvaldownload as it was.
             /// </summary>
-            internal void wd()
+            internal void Scannen()
             {
                 bool flag = _scanart == "online";
                 if (flag)
                 {
-                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(wb._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
+                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
                     // The fourth argument is false here, which selects the online scan. The
                     // catalog path is still passed but is not read in this mode.
-                    _retvalonline = ScanSoftware(Environment.MachineName, false, this._updatescsv, false, this.wb._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.wb._sprachediesessystem, this._einausblenden, this.wb.vy._ausblenden, this.wb.vy._einblenden);
+                    _retvalonline = ScanSoftware(Environment.MachineName, false, this._updatescsv, false, this.Aufrufer._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.Aufrufer._sprachediesessystem, this._einausblenden, this.Aufrufer.Seite._ausblenden, this.Aufrufer.Seite._einblenden);
                     // In online mode the download list is exactly the online result, with no
                     // merging.
                     _retvaldownload = _retvalonline;
-                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(wb._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString());
+                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(Aufrufer._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString());
                 }
                 flag = _scanart == "offline";
                 if (flag)
                 {
-                    _progress_datei.Report(GetText(wb._sprachediesessystem, 1567));
+                    _progress_datei.Report(GetText(Aufrufer._sprachediesessystem, 1567));
                     try
                     {
                         // The old catalog is deleted first so a failed download cannot leave a
@@ -66,11 +66,11 @@ namespace GWC.Views.Pages
                     catch (Exception ex)
                     {
                         EventLog.WriteEntry("Get WSUS Content .NET", ex.Message);
-                        new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(ex.Message).Show();
+                        new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(ex.Message).Show();
                     }
                     // The catalog is downloaded only when debug is "0". With any other value,
                     // including "1", no download happens.
-                    flag = (wb.vy._debug == "0");
+                    flag = (Aufrufer.Seite._debug == "0");
                     if (flag)
                     {
                         try
@@ -84,12 +84,12 @@ namespace GWC.Views.Pages
                         }
                         catch (Exception ex)
                         {
-                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(ex.Message).Show();
+                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(ex.Message).Show();
                         }
                     }
-                    _progress_datei.Report(GetText(wb._sprachediesessystem, 1568));
-                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(wb._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
-                    flag = (wb.vy._debug == "1");
+                    _progress_datei.Report(GetText(Aufrufer._sprachediesessystem, 1568));
+                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
+                    flag = (Aufrufer.Seite._debug == "1");
                     if (flag)
                     {
                         try
@@ -104,14 +104,14 @@ namespace GWC.Views.Pages
                             // skips the scan.
                             if (flag2)
                             {
-                                new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 1572)).Show();
+                                new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1572)).Show();
                             }
-                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 1441)).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 1571)).AddText(_wsusscn2).Show();
+                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1441)).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1571)).AddText(_wsusscn2).Show();
                         }
                         catch (Exception ex)
                         {
                             EventLog.WriteEntry("Get WSUS Content .NET", ex.Message);
-                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(ex.Message).Show();
+                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(ex.Message).Show();
                         }
                     }
                     // The offline scan runs only when a path is set and the file exists. Otherwise
@@ -124,22 +124,22 @@ namespace GWC.Views.Pages
                         {
                             // The fourth argument is true here, which selects the offline scan
                             // against the catalog at _wsusscn2.
-                            _retvaloffline = ScanSoftware(Environment.MachineName, false, this._updatescsv, true, this.wb._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.wb._sprachediesessystem, _einausblenden, this.wb.vy._ausblenden, this.wb.vy._einblenden);
+                            _retvaloffline = ScanSoftware(Environment.MachineName, false, this._updatescsv, true, this.Aufrufer._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.Aufrufer._sprachediesessystem, _einausblenden, this.Aufrufer.Seite._ausblenden, this.Aufrufer.Seite._einblenden);
                             _retvaldownload = _retvaloffline;
                         }
                     }
-                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(wb._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString());
+                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(Aufrufer._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString());
                 }
                 flag = _scanart == "hybrid";
                 if (flag)
                 {
-                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(wb._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
-                    _progress_datei.Report(GetText(wb._sprachediesessystem, 1573));
+                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
+                    _progress_datei.Report(GetText(Aufrufer._sprachediesessystem, 1573));
                     // Hybrid mode runs the online scan first. This happens before the catalog is
                     // deleted and downloaded again, so the online result is kept even if the
                     // offline step fails.
-                    _retvalonline = ScanSoftware(Environment.MachineName, false, this._updatescsv, false, this.wb._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.wb._sprachediesessystem, this._einausblenden, this.wb.vy._ausblenden, this.wb.vy._einblenden);
-                    _progress_datei.Report(GetText(wb._sprachediesessystem, 1567));
+                    _retvalonline = ScanSoftware(Environment.MachineName, false, this._updatescsv, false, this.Aufrufer._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.Aufrufer._sprachediesessystem, this._einausblenden, this.Aufrufer.Seite._ausblenden, this.Aufrufer.Seite._einblenden);
+                    _progress_datei.Report(GetText(Aufrufer._sprachediesessystem, 1567));
                     try
                     {
                         bool flag2 = File.Exists(this._wsusscn2);
@@ -151,9 +151,9 @@ namespace GWC.Views.Pages
                     catch (Exception ex)
                     {
                         EventLog.WriteEntry("Get WSUS Content .NET", ex.Message);
-                        new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(ex.Message).Show();
+                        new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(ex.Message).Show();
                     }
-                    flag = (wb.vy._debug == "0");
+                    flag = (Aufrufer.Seite._debug == "0");
                     if (flag)
                     {
                         try
@@ -165,12 +165,12 @@ namespace GWC.Views.Pages
                         }
                         catch (Exception ex)
                         {
-                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(ex.Message).Show();
+                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(ex.Message).Show();
                         }
                     }
-                    _progress_datei.Report(GetText(wb._sprachediesessystem, 1574));
-                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(wb._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
-                    flag = (wb.vy._debug == "1");
+                    _progress_datei.Report(GetText(Aufrufer._sprachediesessystem, 1574));
+                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString());
+                    flag = (Aufrufer.Seite._debug == "1");
                     if (flag)
                     {
                         try
@@ -179,14 +179,14 @@ namespace GWC.Views.Pages
                             bool flag2 = _wsusscn2 == null;
                             if (flag2)
                             {
-                                new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 1572)).Show();
+                                new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1572)).Show();
                             }
-                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 1441)).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 1571)).AddText(_wsusscn2).Show();
+                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1441)).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1571)).AddText(_wsusscn2).Show();
                         }
                         catch (Exception ex)
                         {
                             EventLog.WriteEntry("Get WSUS Content .NET", ex.Message);
-                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(wb._sprachediesessystem, 97)).AddText(ex.Message).Show();
+                            new ToastContentBuilder().AddArgument("action", "viewConversation").AddArgument("conversationId", 9813).AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97)).AddText(ex.Message).Show();
                         }
                     }
                     // If the catalog is missing, nothing is merged and _retvaldownload is not set
@@ -197,7 +197,7 @@ namespace GWC.Views.Pages
                         bool flag2 = File.Exists(this._wsusscn2);
                         if (flag2)
                         {
-                            _retvaloffline = ScanSoftware(Environment.MachineName, false, this._updatescsv, true, this.wb._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.wb._sprachediesessystem, _einausblenden, this.wb.vy._ausblenden, this.wb.vy._einblenden);
+                            _retvaloffline = ScanSoftware(Environment.MachineName, false, this._updatescsv, true, this.Aufrufer._sprachediesessystem, this._wsusscn2, "WindowsUpdate", false, true, this.Aufrufer._sprachediesessystem, _einausblenden, this.Aufrufer.Seite._ausblenden, this.Aufrufer.Seite._einblenden);
                             // Online entries are added first and offline entries after them, so
                             // that order is kept when both lists are merged. _retvalhybrid has to
                             // be non-null before this point. Because it is appended to rather than
@@ -225,11 +225,11 @@ namespace GWC.Views.Pages
                             }
                         }
                     }
-                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(wb._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString());
+                    EventLog.WriteEntry("Get WSUS Content .NET", GetText(Aufrufer._sprachediesessystem, 1018) + " " + DateAndTime.Now.ToLongTimeString());
                 }
             }
         }
-        private sealed partial class bv
+        private sealed partial class ScanAufgabe
         {
             /// <summary>
             /// Only the exact lower-case values "online", "offline" and "hybrid" trigger a scan.
@@ -252,7 +252,7 @@ namespace GWC.Views.Pages
             public List<string> _retvaloffline;
             /// <summary>
             /// Both scan results are appended to this list in hybrid mode, so it has to be created
-            /// before wd runs.
+            /// before Scannen runs.
             /// </summary>
             public List<string> _retvalhybrid;
             public bool _downloaddoppelteeinträge;

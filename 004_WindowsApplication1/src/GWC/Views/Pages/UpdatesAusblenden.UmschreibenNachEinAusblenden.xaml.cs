@@ -49,10 +49,10 @@ namespace GWC.Views.Pages
             string _updatescsv = null;
             string _wsusscn2 = null;
             // Always true because the variable was just set to null; the catalog path always
-            // starts as wsusscn2.cab inside vy._verzeichniswsussc2n.
+            // starts as wsusscn2.cab inside Seite._verzeichniswsussc2n.
             if (_wsusscn2 == null)
             {
-                _wsusscn2 = vy._verzeichniswsussc2n + @"\wsusscn2.cab";
+                _wsusscn2 = Seite._verzeichniswsussc2n + @"\wsusscn2.cab";
             }
             // Progress<T> captures the current synchronization context at creation, so reports
             // sent from inside Task.Run update the label on the UI thread. It must be created
@@ -68,7 +68,7 @@ namespace GWC.Views.Pages
                     // Event reinschreiben
                     EventLog.WriteEntry("Get WSUS Content .NET", TranslationNET6.GetText(_sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
                     // Online Scann
-                    _retvalonline = ScanSoftware(Environment.MachineName, false, _updatescsv, false, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, vy._ausblenden, vy._einblenden);
+                    _retvalonline = ScanSoftware(Environment.MachineName, false, _updatescsv, false, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, Seite._ausblenden, Seite._einblenden);
                     // In online mode the download list is the online result itself, the same list
                     // object.
                     _retvaldownload = _retvalonline;
@@ -101,12 +101,12 @@ namespace GWC.Views.Pages
                          .Show();
                     }
                     // Alle Debugs ignorieren
-                    if (vy._debug == "0")
+                    if (Seite._debug == "0")
                     {
                         // Download WSUSSCN2.cab
                         try
                         {
-                            // The download only runs when vy._debug is exactly "0". With any other
+                            // The download only runs when Seite._debug is exactly "0". With any other
                             // value, including "1", the file just deleted is not fetched again.
                             using (WebClient webclient = new WebClient())
                             {
@@ -133,7 +133,7 @@ namespace GWC.Views.Pages
                     // Event reinschreiben
                     EventLog.WriteEntry("Get WSUS Content .NET", TranslationNET6.GetText(_sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
                     // Debug
-                    if (vy._debug == "1")
+                    if (Seite._debug == "1")
                     {
                         try
                         {
@@ -180,7 +180,7 @@ namespace GWC.Views.Pages
                         // Offline Scann
                         if (File.Exists(_wsusscn2))
                         {
-                            _retvaloffline = ScanSoftware(Environment.MachineName, false, _updatescsv, true, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, vy._ausblenden, vy._einblenden);
+                            _retvaloffline = ScanSoftware(Environment.MachineName, false, _updatescsv, true, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, Seite._ausblenden, Seite._einblenden);
                             // If the catalog is missing, _retvaloffline and _retvaldownload stay
                             // null.
                             _retvaldownload = _retvaloffline;
@@ -198,7 +198,7 @@ namespace GWC.Views.Pages
                     EventLog.WriteEntry("Get WSUS Content .NET", TranslationNET6.GetText(_sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
                     _progress_datei.Report(TranslationNET6.GetText(_sprachediesessystem, 1573));
                     // Online
-                    _retvalonline = ScanSoftware(Environment.MachineName, false, _updatescsv, false, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, vy._ausblenden, vy._einblenden);
+                    _retvalonline = ScanSoftware(Environment.MachineName, false, _updatescsv, false, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, Seite._ausblenden, Seite._einblenden);
                     _progress_datei.Report(TranslationNET6.GetText(_sprachediesessystem, 1567));
                     // Altdatei löschen
                     try
@@ -219,7 +219,7 @@ namespace GWC.Views.Pages
                          .Show();
                     }
                     // Alle Debugs ignorieren
-                    if (vy._debug == "0")
+                    if (Seite._debug == "0")
                     {
                         // Download WSUSSCN2.cab
                         try
@@ -243,7 +243,7 @@ namespace GWC.Views.Pages
                     // Event reinschreiben
                     EventLog.WriteEntry("Get WSUS Content .NET", TranslationNET6.GetText(_sprachediesessystem, 1017) + " " + DateAndTime.Now.ToLongTimeString(), EventLogEntryType.Information);
                     // Debug
-                    if (vy._debug == "1")
+                    if (Seite._debug == "1")
                     {
                         try
                         {
@@ -284,7 +284,7 @@ namespace GWC.Views.Pages
                             // The online and offline results are merged only when the offline scan
                             // actually ran. Without a catalog file, _retvalhybrid stays empty and
                             // _retvaldownload stays null, even though the online scan succeeded.
-                            _retvaloffline = ScanSoftware(Environment.MachineName, false, _updatescsv, true, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, vy._ausblenden, vy._einblenden);
+                            _retvaloffline = ScanSoftware(Environment.MachineName, false, _updatescsv, true, _sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true, _sprachediesessystem, _einausblenden, Seite._ausblenden, Seite._einblenden);
                             // Hybrid
                             foreach (var item in _retvalonline)
                             {

@@ -21,41 +21,41 @@ namespace GWC.Views.Pages
 {
     public partial class UpdatesAusblenden : Page, INavigableView<Updates_ausblenden>
     {
-        private sealed partial class bx
+        private sealed partial class ScanAufgabe
         {
             /// <summary>
             /// Runs the scan selected by _scanart ("online", "offline" or "hybrid") and leaves the
             /// list to download in _retvaldownload. Any other value runs no scan and leaves
             /// _retvaldownload as it was.
             /// </summary>
-            internal void wk()
+            internal void Scannen()
             {
                 if (this._scanart == "online")
                 {
                     // The start and end of every mode are written to the Windows event log with
                     // the time of day, so long scans can be traced there.
                     EventLog.WriteEntry("Get WSUS Content .NET",
-                        TranslationNET6.GetText(wj._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
+                        TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
                         EventLogEntryType.Information);
 
                     // The fourth argument false selects the online scan; _wsusscn2 is passed along
                     // but the catalog is not fetched in this branch.
                     _retvalonline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, false,
-                        this.wj._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
-                        wj._sprachediesessystem, _einausblenden,
+                        this.Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
+                        Aufrufer._sprachediesessystem, _einausblenden,
                         _liste_ausblenden, _liste_einblenden);
 
                     // The online result becomes the download list directly; no duplicate removal
                     // happens in this mode.
                     _retvaldownload = _retvalonline;
                     EventLog.WriteEntry("Get WSUS Content .NET",
-                        TranslationNET6.GetText(wj._sprachediesessystem, 1018) + " " +
+                        TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1018) + " " +
                         DateTime.Now.ToLongTimeString(), EventLogEntryType.Information);
                 }
 
                 if (this._scanart == "offline")
                 {
-                    _progress_datei.Report(TranslationNET6.GetText(wj._sprachediesessystem, 1567));
+                    _progress_datei.Report(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1567));
                     
                     try
                     {
@@ -71,7 +71,7 @@ namespace GWC.Views.Pages
                         new ToastContentBuilder()
                             .AddArgument("action", "viewConversation")
                             .AddArgument("conversationId", 9813)
-                            .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
+                            .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
                             .AddText(ex.Message)
                             .Show();
                     }
@@ -79,7 +79,7 @@ namespace GWC.Views.Pages
                     // With the debug flag "0" the catalog is fetched from the public download
                     // link. Any other value skips the download, and the file is then expected from
                     // the registry when the flag is "1".
-                    if (wj.wg._debug == "0")
+                    if (Aufrufer.Seite._debug == "0")
                     {
                         try
                         {
@@ -91,20 +91,20 @@ namespace GWC.Views.Pages
                             new ToastContentBuilder()
                                 .AddArgument("action", "viewConversation")
                                 .AddArgument("conversationId", 9813)
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
                                 .AddText(ex.Message)
                                 .Show();
                         }
                     }
 
-                    _progress_datei.Report(TranslationNET6.GetText(wj._sprachediesessystem, 1568));
+                    _progress_datei.Report(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1568));
                     EventLog.WriteEntry("Get WSUS Content .NET",
-                        TranslationNET6.GetText(wj._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
+                        TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
                         EventLogEntryType.Information);
 
                     // In debug mode the catalog path comes from the registry value DebugWsussc2n
                     // and replaces _wsusscn2 for later runs as well.
-                    if (wj.wg._debug == "1")
+                    if (Aufrufer.Seite._debug == "1")
                     {
                         try
                         {
@@ -118,15 +118,15 @@ namespace GWC.Views.Pages
                                 new ToastContentBuilder()
                                     .AddArgument("action", "viewConversation")
                                     .AddArgument("conversationId", 9813)
-                                    .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
-                                    .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 1572))
+                                    .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
+                                    .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1572))
                                     .Show();
 
                             new ToastContentBuilder()
                                 .AddArgument("action", "viewConversation")
                                 .AddArgument("conversationId", 9813)
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 1441))
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 1571))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1441))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1571))
                                 .AddText(_wsusscn2)
                                 .Show();
                         }
@@ -137,7 +137,7 @@ namespace GWC.Views.Pages
                             new ToastContentBuilder()
                                 .AddArgument("action", "viewConversation")
                                 .AddArgument("conversationId", 9813)
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
                                 .AddText(ex.Message)
                                 .Show();
                         }
@@ -149,8 +149,8 @@ namespace GWC.Views.Pages
                     if (_wsusscn2 != null && File.Exists(_wsusscn2))
                     {
                         _retvaloffline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, true,
-                            this.wj._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
-                            wj._sprachediesessystem, _einausblenden,
+                            this.Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
+                            Aufrufer._sprachediesessystem, _einausblenden,
                             _liste_ausblenden, _liste_einblenden);
                         // The offline result replaces the download list; only the hybrid branch
                         // merges results or removes duplicates.
@@ -158,27 +158,27 @@ namespace GWC.Views.Pages
                     }
 
                     EventLog.WriteEntry("Get WSUS Content .NET",
-                        TranslationNET6.GetText(wj._sprachediesessystem, 1018) + " " +
+                        TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1018) + " " +
                         DateTime.Now.ToLongTimeString(), EventLogEntryType.Information);
                 }
 
                 if (this._scanart == "hybrid")
                 {
                     EventLog.WriteEntry("Get WSUS Content .NET",
-                        TranslationNET6.GetText(wj._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
+                        TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
                         EventLogEntryType.Information);
-                    _progress_datei.Report(TranslationNET6.GetText(wj._sprachediesessystem, 1573));
+                    _progress_datei.Report(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1573));
 
                     // The online scan comes first, so its result is ready before the catalog file
                     // is deleted and fetched again below.
                     _retvalonline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, false,
-                        this.wj._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
-                        wj._sprachediesessystem, _einausblenden,
+                        this.Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
+                        Aufrufer._sprachediesessystem, _einausblenden,
                         _liste_ausblenden, _liste_einblenden);
                     // The stale catalog is deleted before downloading so that a failed download
                     // leaves no old file behind, and the File.Exists check below then skips the
                     // offline scan.
-                    _progress_datei.Report(TranslationNET6.GetText(wj._sprachediesessystem, 1567));
+                    _progress_datei.Report(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1567));
 
                     try
                     {
@@ -192,14 +192,14 @@ namespace GWC.Views.Pages
                         new ToastContentBuilder()
                             .AddArgument("action", "viewConversation")
                             .AddArgument("conversationId", 9813)
-                            .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
+                            .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
                             .AddText(ex.Message)
                             .Show();
                     }
 
                     // The catalog is downloaded only when the debug flag is "0"; in debug mode "1"
                     // the path is read from the registry instead.
-                    if (wj.wg._debug == "0")
+                    if (Aufrufer.Seite._debug == "0")
                     {
                         try
                         {
@@ -211,21 +211,21 @@ namespace GWC.Views.Pages
                             new ToastContentBuilder()
                                 .AddArgument("action", "viewConversation")
                                 .AddArgument("conversationId", 9813)
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
                                 .AddText(ex.Message)
                                 .Show();
                         }
                     }
 
-                    _progress_datei.Report(TranslationNET6.GetText(wj._sprachediesessystem, 1574));
+                    _progress_datei.Report(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1574));
                     EventLog.WriteEntry("Get WSUS Content .NET",
-                        TranslationNET6.GetText(wj._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
+                        TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1017) + " " + DateTime.Now.ToLongTimeString(),
                         EventLogEntryType.Information);
 
                     // In debug mode _wsusscn2 is replaced with a path from the registry, and this
                     // replacement stays in the field. A null result raises an error toast, but the
                     // info toast that follows still runs, and the null check below skips the scan.
-                    if (wj.wg._debug == "1")
+                    if (Aufrufer.Seite._debug == "1")
                     {
                         try
                         {
@@ -237,15 +237,15 @@ namespace GWC.Views.Pages
                                 new ToastContentBuilder()
                                     .AddArgument("action", "viewConversation")
                                     .AddArgument("conversationId", 9813)
-                                    .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
-                                    .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 1572))
+                                    .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
+                                    .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1572))
                                     .Show();
 
                             new ToastContentBuilder()
                                 .AddArgument("action", "viewConversation")
                                 .AddArgument("conversationId", 9813)
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 1441))
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 1571))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1441))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1571))
                                 .AddText(_wsusscn2)
                                 .Show();
                         }
@@ -256,7 +256,7 @@ namespace GWC.Views.Pages
                             new ToastContentBuilder()
                                 .AddArgument("action", "viewConversation")
                                 .AddArgument("conversationId", 9813)
-                                .AddText(TranslationNET6.GetText(wj._sprachediesessystem, 97))
+                                .AddText(TranslationNET6.GetText(Aufrufer._sprachediesessystem, 97))
                                 .AddText(ex.Message)
                                 .Show();
                         }
@@ -272,8 +272,8 @@ namespace GWC.Views.Pages
                         // _liste_einblenden, so both halves of a hybrid result follow the same
                         // lists.
                         _retvaloffline = GWC_Functions.GWC_Functions.ScanSoftware(Environment.MachineName, false, _updatescsv, true,
-                            this.wj._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
-                            wj._sprachediesessystem, _einausblenden,
+                            this.Aufrufer._sprachediesessystem, _wsusscn2, "WindowsUpdate", false, true,
+                            Aufrufer._sprachediesessystem, _einausblenden,
                             _liste_ausblenden, _liste_einblenden);
 
                         // Online hits go in first, then offline hits, so with duplicates kept the
@@ -301,7 +301,7 @@ namespace GWC.Views.Pages
                     }
 
                     EventLog.WriteEntry("Get WSUS Content .NET",
-                        TranslationNET6.GetText(wj._sprachediesessystem, 1018) + " " +
+                        TranslationNET6.GetText(Aufrufer._sprachediesessystem, 1018) + " " +
                         DateTime.Now.ToLongTimeString(), EventLogEntryType.Information);
                 }
             }
