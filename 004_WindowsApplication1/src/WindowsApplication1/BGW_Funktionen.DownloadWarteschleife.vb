@@ -81,7 +81,7 @@ Partial Friend Class BGW_Funktionen
         Dim teiler As String = Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash)
 
         Dim Antwort As String
-        If CDbl(frmWillkommen2.lbKopieren.Items.Count.ToString) = 0 Then
+        If frmWillkommen2.lbKopieren.Items.Count = 0 Then
             Antwort = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 712), vbInformation, "Information")
             Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 713))
 
@@ -107,7 +107,7 @@ Partial Friend Class BGW_Funktionen
 
                 Austausch_Modulübergreifend.Downloadeintrag = ""
 
-                For i = 0 To CDbl(frmWillkommen2.lbKopieren.Items.Count.ToString) - 1
+                For i = 0 To frmWillkommen2.lbKopieren.Items.Count - 1
                     Downloadeinträge(i) = CType(frmWillkommen2.lbKopieren.Items(i), String)
                     anzahlEinträge += 1
                 Next

@@ -134,7 +134,7 @@ Partial Class BGW_Funktionen
                 RemoteComputer = Austausch.Computer
             End If
 
-            string_LoggingWSUS.Remove(CInt(CDbl(string_LoggingWSUS.Length.ToString) - 2), 2)
+            string_LoggingWSUS.Remove(string_LoggingWSUS.Length - 2, 2)
             Tool.EventLog(string_LoggingWSUS.ToString)
 
         End If

@@ -371,7 +371,7 @@ Partial Class BGW_Funktionen
 
             ' This cuts the last two characters of text 573 before it goes to the event log. That
             ' text must be at least two characters long, or Remove throws.
-            sbText.Remove(CInt((sbText.Length.ToString) - 2), 2)
+            sbText.Remove(sbText.Length - 2, 2)
             Tool.EventLog(sbText.ToString)
         End If
 

@@ -94,7 +94,7 @@ Public Class frmKopieren
 
         'Dateien kopieren
         Austausch_Modulübergreifend.Einlesen = ""
-        For i As Integer = 0 To CInt(lbKopieren.Items.Count.ToString - 1) Step 1
+        For i As Integer = 0 To lbKopieren.Items.Count - 1 Step 1
             ' This check must stay before the one below; swapped, the first entry would be set and
             ' then appended a second time. Entries are joined with vbCr, e.g. "a.exe", "b.msu"
             ' become "a.exe" & vbCr & "b.msu".
@@ -136,9 +136,9 @@ Public Class frmKopieren
     Private Sub lbGefunden_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lbGefunden.SelectedIndexChanged
         ' With MultiExtended, SelectedIndex is the first selected entry, or -1 when nothing is
         ' selected.
-        If CDbl(lbGefunden.SelectedIndex.ToString) > -1 Then
+        If lbGefunden.SelectedIndex > -1 Then
             Try
-                Dim Inf_file As New IO.FileInfo(Path.Combine(Updateverzeichnis, lbGefunden.Items.Item(CInt(lbGefunden.SelectedIndex.ToString))))
+                Dim Inf_file As New IO.FileInfo(Path.Combine(Updateverzeichnis, lbGefunden.Items.Item(lbGefunden.SelectedIndex)))
                 lblErstellt.Text = Inf_file.LastWriteTime.ToString
                 ' Bytes to MiB with two decimals, e.g. 5242880 bytes gives 5.
                 lblGröße.Text = Math.Round(Inf_file.Length / 1024 / 1024, 2)
@@ -155,7 +155,7 @@ Public Class frmKopieren
                     Dim currentRow As String()
                     While Not MyReader.EndOfData
                         currentRow = MyReader.ReadFields
-                        If Path.GetFileName(currentRow(0)) = lbGefunden.Items.Item(CInt(lbGefunden.SelectedIndex.ToString)).ToString Then
+                        If Path.GetFileName(currentRow(0)) = lbGefunden.Items.Item(lbGefunden.SelectedIndex).ToString Then
                             rtbBeschreibung.Text = currentRow(5)
                             Exit While
                         ElseIf rtbBeschreibung.Text = "" Then
@@ -299,7 +299,7 @@ Public Class frmKopieren
         ' A file that cannot be read ends the loop at that entry, and the entries copied before it
         ' stay in the list.
         Try
-            For n As Integer = 0 To CDbl(lbGefunden.Items.Count.ToString) - 1
+            For n As Integer = 0 To lbGefunden.Items.Count - 1
                 Dim Inf As New IO.FileInfo(Path.Combine(Updateverzeichnis, lbGefunden.Items.Item(n)))
                 lbKopieren.Items.Insert(n, lbGefunden.Items.Item(n))
                 Label14.Text = lbKopieren.Items.Count.ToString
@@ -319,7 +319,7 @@ Public Class frmKopieren
 
         'Einträge übernehmen
         If lbKopieren.Items.Count > 0 Then
-            Dim GewählteIndex As Integer = CInt(lbGefunden.SelectedIndex.ToString)
+            Dim GewählteIndex As Integer = lbGefunden.SelectedIndex
             If GewählteIndex = -1 Then Exit Sub
             For i As Integer = 0 To lbKopieren.Items.Count - 1
                 If lbKopieren.Items.Item(i).ToString = lbGefunden.Items.Item(GewählteIndex).ToString Then Exit Sub

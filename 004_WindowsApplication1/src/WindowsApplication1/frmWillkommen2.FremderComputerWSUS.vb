@@ -257,7 +257,7 @@ Partial Public Class frmWillkommen2
 
 	Private Sub EinträgeZurücknehmen_Einzeln_Datei_Sequenz()
 		' Only the item at SelectedIndex, the first selected one, is removed.
-		If lbReihenfolge.SelectedIndex > -1 Then lbReihenfolge.Items.RemoveAt(CInt(lbReihenfolge.SelectedIndex.ToString))
+		If lbReihenfolge.SelectedIndex > -1 Then lbReihenfolge.Items.RemoveAt(lbReihenfolge.SelectedIndex)
 	End Sub
 
 	Private Sub Button28_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button28.Click
@@ -382,7 +382,7 @@ Partial Public Class frmWillkommen2
 
 
 	Private Sub lbUpdatesGefundenTitel_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbUpdatesGefundenTitel.SelectedIndexChanged
-		If CDbl(lbUpdatesGefundenTitel.SelectedIndex.ToString) > -1 Then
+		If lbUpdatesGefundenTitel.SelectedIndex > -1 Then
 			Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
 				MyReader.TextFieldType = FileIO.FieldType.Delimited
 				MyReader.SetDelimiters(";")
@@ -393,7 +393,7 @@ Partial Public Class frmWillkommen2
 					' The first row whose field 3 equals the title wins. The file is re-read on
 					' every selection change, and no match leaves the previous description in
 					' place.
-					If lbUpdatesGefundenTitel.Items(CInt(lbUpdatesGefundenTitel.SelectedIndex.ToString)).ToString = fields(3) Then
+					If lbUpdatesGefundenTitel.Items(lbUpdatesGefundenTitel.SelectedIndex).ToString = fields(3) Then
 						rtbBeschreibungAusschluss.Text = fields(4)
 						Exit While
 					End If
@@ -427,20 +427,20 @@ Partial Public Class frmWillkommen2
 
 
 	Private Sub lbGefundenWSUS_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbGefundenWSUS.SelectedIndexChanged
-		If CDbl(lbGefundenWSUS.SelectedIndex.ToString) > -1 Then
+		If lbGefundenWSUS.SelectedIndex > -1 Then
 			Try
 				Dim L As List(Of String) = New List(Of String)
 
 				' lbVerstecktKopierenWSUS holds the full file path at the same index as the title
 				' in lbGefundenWSUS, so both lists must be filled and cleared together. A shorter
 				' hidden list makes this lookup throw, and the empty Catch hides that.
-				Dim fi_WSUS As FileInfo = New FileInfo(CStr(lbVerstecktKopierenWSUS.Items(CInt(lbGefundenWSUS.SelectedIndex.ToString))))
+				Dim fi_WSUS As FileInfo = New FileInfo(CStr(lbVerstecktKopierenWSUS.Items(lbGefundenWSUS.SelectedIndex)))
 				lblErs.Text = fi_WSUS.LastWriteTime.ToString
 				' Bytes are converted to MB with two decimals: 5,767,168 bytes gives 5.5.
 				lblGr.Text = Math.Round((CDbl(fi_WSUS.Length) / 1024 / 1024), 2)
 
-				lblUrspr.Text = Path.GetFileName(CStr(lbVerstecktKopierenWSUS.Items(CInt(lbGefundenWSUS.SelectedIndex.ToString))))
-				lblPFad.Text = Path.GetDirectoryName(CStr(lbVerstecktKopierenWSUS.Items(CInt(lbGefundenWSUS.SelectedIndex.ToString))))
+				lblUrspr.Text = Path.GetFileName(CStr(lbVerstecktKopierenWSUS.Items(lbGefundenWSUS.SelectedIndex)))
+				lblPFad.Text = Path.GetDirectoryName(CStr(lbVerstecktKopierenWSUS.Items(lbGefundenWSUS.SelectedIndex)))
 			Catch ex As Exception
 
 			End Try
@@ -458,7 +458,7 @@ Partial Public Class frmWillkommen2
 		Dim FilePath_ As String
 		Try
 			Dim i As Integer
-			For i = 0 To CDbl(lbGefundenWSUS.Items.Count.ToString) - 1
+			For i = 0 To lbGefundenWSUS.Items.Count - 1
 				Dim fi_ As FileInfo = New FileInfo(CStr(lbVerstecktKopierenWSUS.Items(i)))
 				lbKopierenWSUS.Items.Add((lbGefundenWSUS.Items(i)))
 				' The label text is converted to a number and the file size in MB is added to it.
@@ -479,7 +479,7 @@ Partial Public Class frmWillkommen2
 			Dim i As Integer
 			' Only the item at SelectedIndex is checked against lbKopierenWSUS. If it is already
 			' there, the whole add is cancelled.
-			Dim ii As Integer = CInt(lbGefundenWSUS.SelectedIndex.ToString)
+			Dim ii As Integer = lbGefundenWSUS.SelectedIndex
 			If ii = (-1) Then Exit Sub
 			For i = 0 To lbKopierenWSUS.Items.Count - 1
 				If lbKopierenWSUS.Items(i).ToString = lbGefundenWSUS.Items(ii).ToString Then Exit Sub
@@ -517,14 +517,14 @@ Partial Public Class frmWillkommen2
 		If lbKopierenWSUS.SelectedIndex > -1 Then
 			Dim i As Integer
 			For i = 0 To lbGefundenWSUS.Items.Count - 1
-				If lbGefundenWSUS.Items(i).ToString = lbKopierenWSUS.Items(CInt(lbKopierenWSUS.SelectedIndex.ToString)) Then
+				If lbGefundenWSUS.Items(i).ToString = lbKopierenWSUS.Items(lbKopierenWSUS.SelectedIndex) Then
 					Dim fi_WSUS As FileInfo = New FileInfo(CStr(lbVerstecktKopierenWSUS.Items(i)))
 					' The file size is found through the matching title in lbGefundenWSUS. The
 					' clamp to 0 absorbs the rounding of the two-decimal total. If no title
 					' matches, nothing is removed.
 					lblVolumen.Text = lblVolumen.Text - (fi_WSUS.Length) / 1024 / 1024
 					If lblVolumen.Text <= 0 Then lblVolumen.Text = 0
-					lbKopierenWSUS.Items.RemoveAt(CInt(lbKopierenWSUS.SelectedIndex.ToString))
+					lbKopierenWSUS.Items.RemoveAt(lbKopierenWSUS.SelectedIndex)
 					Exit For
 				End If
 			Next
@@ -586,7 +586,7 @@ Partial Public Class frmWillkommen2
 	End Sub
 
 	Private Sub lbUpdatesZumAusblenden_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbUpdatesZumEinUndAusblenden.SelectedIndexChanged
-		If CDbl(lbUpdatesZumEinUndAusblenden.SelectedIndex.ToString) > -1 Then
+		If lbUpdatesZumEinUndAusblenden.SelectedIndex > -1 Then
 			Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
 				MyReader.TextFieldType = FileIO.FieldType.Delimited
 				MyReader.SetDelimiters(";")
@@ -596,7 +596,7 @@ Partial Public Class frmWillkommen2
 
 					' Same lookup as the exclusion list: first row with an equal field 3, re-read
 					' on every change.
-					If lbUpdatesZumEinUndAusblenden.Items(CInt(lbUpdatesZumEinUndAusblenden.SelectedIndex.ToString)).ToString = fields(3) Then
+					If lbUpdatesZumEinUndAusblenden.Items(lbUpdatesZumEinUndAusblenden.SelectedIndex).ToString = fields(3) Then
 						rtbBeschreibungAusschlussAusblenden.Text = fields(4)
 						Exit While
 					End If

@@ -496,7 +496,7 @@ Partial Public Class frmWillkommen2
         If lbAuswahlBereinigung.SelectedIndex > -1 Then
             ' SelectedIndex is the lowest selected index, so only one entry is removed per click
             ' even when several are selected.
-            lbAuswahlBereinigung.Items.RemoveAt(CInt(lbAuswahlBereinigung.SelectedIndex.ToString))
+            lbAuswahlBereinigung.Items.RemoveAt(lbAuswahlBereinigung.SelectedIndex)
         End If
     End Sub
 
@@ -694,7 +694,7 @@ Partial Public Class frmWillkommen2
                 Dim DatenÜbernehmenaus As String()
                 While Not SuchenWsusInCSV.EndOfData
                     DatenÜbernehmenaus = SuchenWsusInCSV.ReadFields()
-                    If lbUpdatesGefundenTitel.Items.Item(CInt(lbUpdatesGefundenTitel.SelectedIndex.ToString)).ToString = DatenÜbernehmenaus(3) Then
+                    If lbUpdatesGefundenTitel.Items.Item(lbUpdatesGefundenTitel.SelectedIndex).ToString = DatenÜbernehmenaus(3) Then
                         rtbBeschreibungAusschluss.Text = DatenÜbernehmenaus(4)
                         Exit Sub
                     End If
@@ -754,7 +754,7 @@ Partial Public Class frmWillkommen2
         'Einzelnen Eintrag zurücknehmen (Löschen)
         If lbAusschluss.SelectedIndex > -1 Then
             ' As in the cleanup list, only the lowest selected entry is removed per click.
-            lbAusschluss.Items.RemoveAt(CInt(lbAusschluss.SelectedIndex.ToString))
+            lbAusschluss.Items.RemoveAt(lbAusschluss.SelectedIndex)
         End If
     End Sub
 
