@@ -162,7 +162,7 @@ Partial Friend Class BGW_Funktionen
         Dim ScanErgebnis As String()
         Dim Zeile As String()
         Dim i As Integer = 0
-        Dim Nix As Integer = 0
+        Dim Gelesen As Integer = 0
         Dim j As Integer = 0
         Dim Zeilen As Integer
 
@@ -200,9 +200,9 @@ Partial Friend Class BGW_Funktionen
 
                 End Try
 
-                ' i is the array slot and Nix counts the processed lines. Both rise once per line.
+                ' i is the array slot and Gelesen counts the processed lines. Both rise once per line.
                 i = i + 1
-                Nix = Nix + 1
+                Gelesen = Gelesen + 1
 
             Next j
 
@@ -224,7 +224,7 @@ Partial Friend Class BGW_Funktionen
         ' With no lines the arrays are empty and the result is 0.
         AnzEinträge = Downloads.GetUpperBound(0) + 1
 
-        If Nix <> 0 Then
+        If Gelesen <> 0 Then
 
             i = 0
             For i = 0 To Downloads.GetUpperBound(0)

@@ -109,8 +109,8 @@ Partial Friend Class BGW_Funktionen
             Austausch.Anzahl = 0
 
             For Each currentFile In alleCabs
-                Dim novaCab = New CabInfo(currentFile.DirectoryName.ToString & "\" & currentFile.Name)
-                novaCab.Unpack(currentFile.DirectoryName.ToString & "\" & SpracheGUI.GetText(SpracheDiesesSystem, 829))
+                Dim Archiv = New CabInfo(currentFile.DirectoryName.ToString & "\" & currentFile.Name)
+                Archiv.Unpack(currentFile.DirectoryName.ToString & "\" & SpracheGUI.GetText(SpracheDiesesSystem, 829))
                 ' Each cab adds at least 3 seconds, so 20 cabs take at least a minute. The
                 ' argument passed to ReportProgress is not read; the handler uses
                 ' Austausch.Anzahl.
