@@ -15,7 +15,6 @@ Public Class EinstellungTests
 
     <Fact>
     Public Sub Sprachen_KommenUndGehenMitIhrenVerwandten()
-        Laufordner()
         Dim Form As New frmEinstellung
         Dim Verfügbar = Element(Of ListBox)(Form, "lbSprachen"), Ausgewählt = Element(Of ListBox)(Form, "lbSprachenAusgewählt")
         Verfügbar.Items.AddRange({Name("de-DE"), Name("de-AT"), Name("en-GB")})

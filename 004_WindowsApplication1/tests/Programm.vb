@@ -20,9 +20,20 @@ Public Module Programm
     Public ReadOnly WindowsProgramme As String = Path.GetFullPath(Path.Combine(Programmordner, "../../../../../stubs/windir"))
 
     ''' <summary>
+    ''' Names the registry of the run before the process first opens the registry (Mono keeps the
+    ''' store it finds then, while the stand-ins, e.g. regedit.exe, use this variable); every test
+    ''' reaches this module first.
+    ''' </summary>
+    Sub New()
+        If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then
+            Dim Ordner = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "AppTests", "registry")).FullName
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Ordner)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' A fresh folder of the run that "temp" (and "programfiles", which the preset setup option
-    ''' reads when the main window is made) names, with the program's event log; the registry of the
-    ''' run lies beside it.
+    ''' reads when the main window is made) names, with the program's event log.
     ''' </summary>
     Public Function Laufordner() As String
         Dim Basis = Path.Combine(Path.GetTempPath(), "AppTests")
@@ -31,10 +42,6 @@ Public Module Programm
         Environment.SetEnvironmentVariable("temp", Ordner)
         Environment.SetEnvironmentVariable("programfiles", Ordner)
         Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:" & Path.Combine(Ordner, "eventlog"))
-        If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then
-            Directory.CreateDirectory(Path.Combine(Basis, "registry"))
-            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Basis, "registry"))
-        End If
         Return Ordner
     End Function
 

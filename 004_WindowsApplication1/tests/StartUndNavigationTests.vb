@@ -65,11 +65,9 @@ Public Class StartUndNavigationTests
 
     <Fact>
     Public Sub Aufgabe_FavoritenSchreibtWeiterDieAuswahlInDenBaum()
-        ' The run's folder comes first: it names the registry of the run before the first access.
-        Dim Ordner = Laufordner()
         Tool.RegSchreiben(Schlüssel, "FavoritenTextIndex", "")
         Tool.RegSchreiben(Schlüssel, "FavoritenTagIndex", "")
-        Dim Fenster = Hauptfenster(Ordner)
+        Dim Fenster = Hauptfenster(Laufordner())
         Dim Baum = Element(Of TreeView)(Fenster, "TreeView1")
         Aufgabe(Fenster, "Favoriten")
         Assert.Equal(48, Seite(Fenster))
