@@ -223,6 +223,7 @@ Public Class frmWillkommen
             Try
                 dirInfo.Delete(True)
             Catch ex As Exception
+                Throw
 
             End Try
 
