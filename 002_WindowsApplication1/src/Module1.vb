@@ -39,6 +39,8 @@ Public Class Tools
         ' administrator rights.
         Dim RegSchlüssel As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.CreateSubKey(RegistryPfad)
         RegSchlüssel.SetValue(Zeichenfolge, Wert)
+        RegSchlüssel.Close()
+        Return True
     End Function
 
     Public Function CreateShortcut( _
@@ -121,15 +123,19 @@ Public Class WMIQuery
 
 
             ' Only the first result is read. Further objects are ignored.
-            For Each objItem In objWMIService.Get
+            Using Ergebnisse As System.Management.ManagementObjectCollection = objWMIService.Get
+            For Each objItem In Ergebnisse
 
                 Gefunden = objItem.Item(Info).ToString()
                 Exit For
 
 
             Next
+            End Using
 
         Catch exp As Exception
+        Finally
+            If objWMIService IsNot Nothing Then objWMIService.Dispose()
 
         End Try
 
