@@ -4,10 +4,10 @@ Public Class APICodePack
 
     Public Function EinfachenDialogAnzeigen(Caption As String, InstructionText As String, Text As String, FooterText As String) As String
         Try
-            ' Compares the first three characters of the OS version as text, so the dialog is
-            ' shown only when they do not sort below "6.1".
-            If Not (Left(My.Computer.Info.OSVersion.ToString, 3) < "6.1") Then
-                Dim UpdaeDialog As New TaskDialog
+            ' Compares the OS version numerically, so the dialog is
+            ' shown only when it is not below 6.1.
+            If Not (New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 1)) Then
+                Using UpdaeDialog As New TaskDialog
                 Dim TaskDialogResult As TaskDialogResult
 
                 UpdaeDialog.Caption = Caption
@@ -22,6 +22,7 @@ Public Class APICodePack
 
                 ' Returns the button's enum value as numeric text, not its name.
                 Return CStr(CInt(TaskDialogResult))
+                End Using
             End If
         Catch ex As Exception
         End Try
