@@ -39,7 +39,7 @@ Public Class AusgelagerteFunktionen
             ' mode.
             If IsPortable = True Then
                 Freigabe = True
-                If Not System.IO.File.Exists(Pfad) Then
+                If Not System.IO.Directory.Exists(Replace(Pfad, " ", "_")) Then
                     If InStr(1, Temp, " ", CompareMethod.Text) > 0 Then
                         MsgBox(Temp & vbCr & vbCr & SpracheGUI.GetText(SpracheDiesesSystem, 846), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
                         Freigabe = False
@@ -73,14 +73,13 @@ Public Class AusgelagerteFunktionen
                         InParams("Type") = 0
 
                         Dim OutParams As ManagementBaseObject = Method.InvokeMethod("Create", InParams, Nothing)
-                        ' Both outcomes show the same text with the UNC path, for example
+                        ' Success shows the text with the UNC path, for example
                         ' \\PC01\GWC, built from the upper-cased computer name.
                         If Convert.ToUInt32(OutParams.Properties("ReturnValue").Value) = 0 Then
                             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 811) & vbCrLf _
                                         & vbCrLf & "\\" & My.Computer.Name.ToUpper & "\" & Name, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
                         Else
-                            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 811) & vbCrLf _
-                                        & vbCrLf & "\\" & My.Computer.Name.ToUpper & "\" & Name, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+                            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 788), MsgBoxStyle.Exclamation + MsgBoxStyle.SystemModal, "Information")
                         End If
                     End If
                     ' This also runs for a folder that already existed. The share name is always
@@ -370,7 +369,7 @@ Public Class AusgelagerteFunktionen
                     ' Unlike in frmWillkommen_Aufräumen, sharing here does not depend on portable
                     ' mode.
                     Freigabe = True
-                    If Not System.IO.File.Exists(TempSring) Then
+                    If Not System.IO.Directory.Exists(TempSring) Then
                         If InStr(1, Temp, " ", CompareMethod.Text) > 0 Then
                             MsgBox(Temp & vbCr & vbCr & SpracheGUI.GetText(SpracheDiesesSystem, 846), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
                             Freigabe = False
@@ -417,22 +416,23 @@ Public Class AusgelagerteFunktionen
                                     InParams("Type") = 0
 
                                     Dim OutParams As ManagementBaseObject = Method.InvokeMethod("Create", InParams, Nothing)
-                                    ' Both results set FreigabeErstellt. A non-zero ReturnValue
-                                    ' also writes text 788 to the event log.
+                                    ' Only a ReturnValue of 0 sets FreigabeErstellt. A non-zero ReturnValue
+                                    ' writes text 788 to the event log.
                                     If Convert.ToUInt32(OutParams.Properties("ReturnValue").Value) <> 0 Then
-                                        FreigabeErstellt = True
+                                        FreigabeErstellt = False
                                         Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 788))
                                     Else
                                         FreigabeErstellt = True
                                     End If
 
                                 Catch ex As Exception
+                                    MessageBox.Show(ex.Message)
 
                                 End Try
 
                             End If
-                            ' The message appears whenever the folder was created and the share
-                            ' call raised no error.
+                            ' The message appears only when the folder was created and the share
+                            ' call succeeded.
                             If FreigabeErstellt Then MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 811) & vbCrLf _
                                         & vbCrLf & "\\" & My.Computer.Name.ToUpper & "\" & Name, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
 
