@@ -132,7 +132,7 @@ Partial Class BGW_Funktionen
         Dim bgw_ScanPro As BackgroundWorker
         bgw_ScanPro = CType(sender, BackgroundWorker)
         RemoveHandler bgw_ScanPro.DoWork, AddressOf bgw_ScanSoftware
-        RemoveHandler bgw_ScanPro.RunWorkerCompleted, AddressOf bgw_ScanSoftware_Ende
+        RemoveHandler bgw_ScanPro.RunWorkerCompleted, AddressOf bgw_Scan_UpdateInfos_Auffrischen_Ende
 
         Tool.SperreStartmenüAufheben()
         Tool.ProgressbarAuswählen("marquee", False, 0, 0)
@@ -269,6 +269,8 @@ Partial Class BGW_Funktionen
         TaskbarAnzeige("wua", "ende", 0, 0)
 
         ' Dateien filtern und der ListView hinzufügen
+        If Not e.Error Is Nothing Then MsgBox(e.Error.Message.ToString)
+        If File.Exists(Environment.GetEnvironmentVariable("temp").ToString & "\Auflistung_WSUS.txt") Then
         Using MyReader As New FileIO.TextFieldParser(Environment.GetEnvironmentVariable("temp").ToString & "\Auflistung_WSUS.txt")
             Dim currentRow As String()
             MyReader.TextFieldType = FileIO.FieldType.Delimited
@@ -282,6 +284,7 @@ Partial Class BGW_Funktionen
 
             End While
         End Using
+        End If
 
 #Region "Wichtige Dinge vorbereiten und setzen"
         frmWillkommen2.Text = SpracheGuiArray(231) 'WSUS Dateien kopieren
