@@ -120,10 +120,12 @@ Partial Class BGW_Funktionen
                 Austausch.GesamtAnzahl = 0
 
 
+                If Directory.Exists(Austausch_Modulübergreifend.VerzeichnisFürSuchbegriff) Then
                 Dim count = Aggregate d In New DirectoryInfo(Austausch_Modulübergreifend.VerzeichnisFürSuchbegriff).EnumerateFiles(suchbegriff, SearchOption.TopDirectoryOnly)
                 Select d
                 Into Anzahl = Count()
                 Austausch.GesamtAnzahl = count
+                End If
 
 
             End If
@@ -157,13 +159,14 @@ Partial Class BGW_Funktionen
 
             Austausch.GesamtAnzahl = 0
 
-            ' DirectoryInfo and EnumerateFiles throw on an empty path or a folder that does not
-            ' exist, and nothing in this method catches that. TopDirectoryOnly leaves files in
-            ' subfolders out of the count.
+            ' An empty path or a folder that does not exist is not counted, so GesamtAnzahl stays
+            ' 0. TopDirectoryOnly leaves files in subfolders out of the count.
+            If Directory.Exists(Austausch_Modulübergreifend.VerzeichnisFürSuchbegriff) Then
             Dim count = Aggregate d In New DirectoryInfo(Austausch_Modulübergreifend.VerzeichnisFürSuchbegriff).EnumerateFiles(suchbegriff, SearchOption.TopDirectoryOnly)
             Select d
             Into Anzahl = Count()
             Austausch.GesamtAnzahl = count
+            End If
             IF_abbruch = True
         End If
         '========================================================================================
@@ -174,7 +177,7 @@ Partial Class BGW_Funktionen
         If Not IF_abbruch Then
 
             If Austausch_Modulübergreifend.WAIKVersion = "Windows 11 / Server 2022" Then
-                suchbegriff = "*windows10*.cab"
+                suchbegriff = "*windows11*.cab"
                 Austausch_Modulübergreifend.VerzeichnisFürSuchbegriff = GWC.UpdateverzeichnisMitBackShlash
             End If
 
