@@ -62,8 +62,9 @@ Partial Friend Class BGW_Funktionen
 
         ' In search term mode, the search term folder replaces the update folder for the WAIK/ADK
         ' branch. The flag is cleared at the end of this method, so it only applies to this run.
+        Dim UpdatesVerzeichnis As String = Austausch_Modulübergreifend.Updates
         If GWC.IsSuchbegriffVerwenden = True Then
-            Austausch_Modulübergreifend.Updates = Austausch_Modulübergreifend.VerzeichnisFürSuchbegriff
+            UpdatesVerzeichnis = Austausch_Modulübergreifend.VerzeichnisFürSuchbegriff
         End If
 
 
@@ -75,7 +76,7 @@ Partial Friend Class BGW_Funktionen
 
                 ' Only the top folder is scanned. If the folder does not exist, EnumerateFiles
                 ' throws, and the worker ends with that error in RunWorkerCompleted.
-                For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
+                For Each kleineDatei In (From file In (New DirectoryInfo(UpdatesVerzeichnis)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     ' The count goes up before the exclusion check, so skipped packages also move
                     ' the progress on.
                     Austausch.Anzahl = Austausch.Anzahl + 1
@@ -104,7 +105,7 @@ Partial Friend Class BGW_Funktionen
 
             If Austausch_Modulübergreifend.WAIKVersion = "Windows 7 / Server 2008 R2" Then
 
-                For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
+                For Each kleineDatei In (From file In (New DirectoryInfo(UpdatesVerzeichnis)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
@@ -123,7 +124,7 @@ Partial Friend Class BGW_Funktionen
 
             If Austausch_Modulübergreifend.WAIKVersion = "Windows 8 / Server 2012" Then
 
-                For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
+                For Each kleineDatei In (From file In (New DirectoryInfo(UpdatesVerzeichnis)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
@@ -142,7 +143,7 @@ Partial Friend Class BGW_Funktionen
 
             If Austausch_Modulübergreifend.WAIKVersion = "Windows 8.1 / Server 2012 R2" Then
 
-                For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
+                For Each kleineDatei In (From file In (New DirectoryInfo(UpdatesVerzeichnis)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
@@ -162,7 +163,7 @@ Partial Friend Class BGW_Funktionen
 
             If Austausch_Modulübergreifend.WAIKVersion = "Windows 10 / Server 2016" Then
 
-                For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
+                For Each kleineDatei In (From file In (New DirectoryInfo(UpdatesVerzeichnis)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
@@ -182,7 +183,7 @@ Partial Friend Class BGW_Funktionen
 
             If Austausch_Modulübergreifend.WAIKVersion = "Windows 11 / Server 2022" Then
 
-                For Each kleineDatei In (From file In (New DirectoryInfo(Austausch_Modulübergreifend.Updates)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
+                For Each kleineDatei In (From file In (New DirectoryInfo(UpdatesVerzeichnis)).EnumerateFiles(e.Argument, SearchOption.TopDirectoryOnly) Select file)
                     Austausch.Anzahl = Austausch.Anzahl + 1
                     bw.ReportProgress(Austausch.Anzahl)
                     If InStr(1, LCase(kleineDatei.FullName.ToString), "-x86", CompareMethod.Text) > 0 Then Sprache = "(x86)"
@@ -316,9 +317,9 @@ Partial Friend Class BGW_Funktionen
         ' pushd makes the selected DISM folder the current directory. cmd then resolves "dism.exe"
         ' there before searching PATH, so the listing uses the same tool that added the packages.
         DISMsw.WriteLine("pushd " & Path.GetDirectoryName(Dism))
-        DISMsw.WriteLine("dism.exe /image:" & ZielMount & " /get-packages /format:table >>" & System.Environment.GetEnvironmentVariable("temp").ToString & "\Integration.txt")
+        DISMsw.WriteLine("dism.exe /image:" & ZielMount & " /get-packages /format:table >>" & Chr(34) & System.Environment.GetEnvironmentVariable("temp").ToString & "\Integration.txt" & Chr(34))
         ' start opens the listing in the program associated with .txt files.
-        DISMsw.WriteLine("start " & System.Environment.GetEnvironmentVariable("temp").ToString & "\Integration.txt")
+        DISMsw.WriteLine("start " & Chr(34) & Chr(34) & " " & Chr(34) & System.Environment.GetEnvironmentVariable("temp").ToString & "\Integration.txt" & Chr(34))
         ' The writer must be closed before the batch runs, or its content may still be buffered
         ' and the file may still be locked.
         DISMsw.Close()
