@@ -187,7 +187,7 @@ Partial Friend Class BGW_Funktionen
 
             If KBausgeschlossen = False Then
                 ' Each package gets its own DISM call. Excluded packages are only logged.
-                Tool.ProgrammAusführen(PathDism, DismOption + aryFis(i).FullName.ToString)
+                Tool.ProgrammAusführen(PathDism, DismOption + """" + aryFis(i).FullName.ToString + """")
                 Tool.EventLog(aryFis(i).FullName.ToString + SpracheGUI.GetText(SpracheDiesesSystem, 598))
             Else
                 Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1142) + " " & aryFis(i).FullName.ToString)
@@ -212,9 +212,9 @@ Partial Friend Class BGW_Funktionen
         ' pushd makes the DISM folder current, so the bare "dism.exe" on the next line starts that
         ' copy and not some other one on the path.
         sw.WriteLine("pushd " + System.IO.Path.GetDirectoryName(PathDism))
-        sw.WriteLine("dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt")
+        sw.WriteLine("dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """")
         ' Opens the finished listing with the program associated with .txt files.
-        sw.WriteLine("start " + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt")
+        sw.WriteLine("start """" """ + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """")
 
         sw.Close()
         sw = Nothing
@@ -515,37 +515,37 @@ Partial Friend Class BGW_Funktionen
             PathDism = IO.Path.Combine(System.Environment.GetEnvironmentVariable("windir").ToString, "system32\dism.exe")
             ' Unlike in bgw_WeitereDateien, DismOption here is a whole batch line. The bare
             ' "dism.exe" depends on the pushd written before it.
-            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt"
+            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 11 / Server 2022" Then
             PathDism = Austausch_Modulübergreifend.PfadWaik + "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt"
+            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 10 / Server 2016" Then
             PathDism = Austausch_Modulübergreifend.PfadWaik + "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt"
+            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 8.1 / Server 2012 R2" Then
             PathDism = Austausch_Modulübergreifend.PfadWaik + "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt"
+            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 8 / Server 2012" Then
             PathDism = Austausch_Modulübergreifend.PfadWaik + "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt"
+            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 7 / Server 2008 R2" Then
             PathDism = Austausch_Modulübergreifend.PfadWaik + "\Tools\Servicing\Dism.exe"
-            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt"
+            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows Vista / Server 2008" Then
             PathDism = Austausch_Modulübergreifend.PfadWaik + "\Tools\Servicing\Dism.exe"
-            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt"
+            DismOption = "dism.exe /image:" + VerzeichnisMount + " /get-packages /format:table" + " " + ">>" + """" + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """"
         End If
 
         If System.IO.File.Exists(System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.bat") = True Then
@@ -566,7 +566,7 @@ Partial Friend Class BGW_Funktionen
 
         sw.WriteLine("pushd " + System.IO.Path.GetDirectoryName(PathDism))
         sw.WriteLine(DismOption)
-        sw.WriteLine("start " + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt")
+        sw.WriteLine("start """" """ + System.Environment.GetEnvironmentVariable("temp").ToString + "\Integration.txt" + """")
 
         sw.Close()
         sw = Nothing
