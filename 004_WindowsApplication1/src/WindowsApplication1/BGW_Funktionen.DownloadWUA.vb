@@ -174,9 +174,9 @@ Partial Class BGW_Funktionen
                     ' Setting the value, then one less, then the value again makes the bar redraw
                     ' at once instead of animating toward it.
                     frmWillkommen2.pgrAktulleDatei.Value = e.ProgressPercentage
-                    frmWillkommen2.pgrAktulleDatei.Value = e.ProgressPercentage - 1
+                    frmWillkommen2.pgrAktulleDatei.Value = Math.Max(frmWillkommen2.pgrAktulleDatei.Minimum, e.ProgressPercentage - 1)
                     frmWillkommen2.pgrAktulleDatei.Value = e.ProgressPercentage
-                    If Austausch.Anzahl = Austausch.GesamtAnzahl - 1 Then
+                    If Austausch.Anzahl = Austausch.GesamtAnzahl Then
                         frmWillkommen2.pgrAlleDateien.Value = Austausch.GesamtAnzahl
                     End If
                     ' Anzahl is one-based, so this holds while the last file is loading. Both bars
@@ -186,7 +186,7 @@ Partial Class BGW_Funktionen
                         frmWillkommen2.pgrAlleDateien.Value = Austausch.GesamtAnzahl
                         frmWillkommen2.pgrAktulleDatei.Maximum = 100
                         frmWillkommen2.pgrAktulleDatei.Value = e.ProgressPercentage
-                        frmWillkommen2.pgrAktulleDatei.Value = e.ProgressPercentage - 1
+                        frmWillkommen2.pgrAktulleDatei.Value = Math.Max(frmWillkommen2.pgrAktulleDatei.Minimum, e.ProgressPercentage - 1)
                         frmWillkommen2.pgrAktulleDatei.Value = e.ProgressPercentage
                     End If
                     If Austausch.GesamtAnzahl = 1 Then
