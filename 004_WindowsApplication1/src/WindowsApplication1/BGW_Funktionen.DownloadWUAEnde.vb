@@ -288,9 +288,8 @@ Partial Friend Class BGW_Funktionen
     ''' </summary>
     Private Shared Sub ClientWUA_Fortschritt(sender As Object, e As DownloadProgressChangedEventArgs)
         Dim BGW As New BGW_Funktionen
-        ' Byte counts are Int64. Convert.ToInt32 throws OverflowException above 2,147,483,647
-        ' bytes (about 2 GiB), so very large files fail here.
-        BGW.TaskbarAnzeige("download", "fortschritt", Convert.ToInt32(e.BytesReceived), Convert.ToInt32(e.TotalBytesToReceive))
+        ' Byte counts are Int64, so the percentage is passed to stay within the Integer range.
+        BGW.TaskbarAnzeige("download", "fortschritt", e.ProgressPercentage, 100)
 
     End Sub
 
@@ -412,10 +411,11 @@ Partial Friend Class BGW_Funktionen
         Dim BGW As BackgroundWorker = DirectCast(sender_Berichtsdaten, BackgroundWorker)
 
         Dim Status As String
+        Dim objWriter As System.IO.StreamWriter = Nothing
         Try
             Dim Updateverzeichnis = GWC.UpdateverzeichnisMitBackShlash
             ' Datei im angegeben Verzeichnis öffnen oder neu erstellen
-            Dim objWriter As New System.IO.StreamWriter(System.Environment.GetEnvironmentVariable("temp").ToString() + "\Bericht_Export.csv", False, System.Text.Encoding.UTF8)
+            objWriter = New System.IO.StreamWriter(System.Environment.GetEnvironmentVariable("temp").ToString() + "\Bericht_Export.csv", False, System.Text.Encoding.UTF8)
 
             objWriter.WriteLine("Get WSUS Content .NET " & My.Application.Info.Version.ToString)
             objWriter.WriteLine(SpracheGUI.GetText(SpracheDiesesSystem, 620) + Austausch_Modulübergreifend.Computer.ToLower)
@@ -451,7 +451,7 @@ Partial Friend Class BGW_Funktionen
 
 
                     ' Each record needs at least 8 fields (index 7). A shorter line throws, which
-                    ' ends the export in the empty Catch below.
+                    ' ends the export in the Catch below.
                     objWriter.WriteLine(Inhalt(1) & ";" & Inhalt(3) & ";" & Inhalt(6) & ";" _
                                         & System.IO.Path.GetFileName(Inhalt(5)) _
                                         & ";" & Status & ";" & Inhalt(5) & ";" _
@@ -468,7 +468,7 @@ Partial Friend Class BGW_Funktionen
 
 
         Catch Err As Exception
-
+            If objWriter IsNot Nothing Then objWriter.Dispose()
         End Try
 
         ' Opens the CSV with its associated application. This also runs when the export above
