@@ -31,7 +31,7 @@ Partial Class BGW_Funktionen
                         ' WimInfo.txt is appended to with ">>". It is deleted further down before
                         ' the batch runs, so output from earlier runs does not pile up in the
                         ' file.
-                        WimInfoBAT.WriteLine(Chr(34) & e.Argument.ToString & Chr(34) & " /get-wiminfo /wimfile:" & DVD.ToString & ":\sources\Install.wim" & ">>" & Environment.GetEnvironmentVariable("temp").ToString & "\WimInfo.txt")
+                        WimInfoBAT.WriteLine(Chr(34) & e.Argument.ToString & Chr(34) & " /get-wiminfo /wimfile:" & DVD.ToString & ":\sources\Install.wim" & ">>" & Chr(34) & Environment.GetEnvironmentVariable("temp").ToString & "\WimInfo.txt" & Chr(34))
                         WimInfoBAT.Close()
                         WimInfoBAT = Nothing
                         Exit For
@@ -47,13 +47,22 @@ Partial Class BGW_Funktionen
                 WimInfoBAT.WriteLine("@echo off")
                 WimInfoBAT.WriteLine("cls")
                 WimInfoBAT.WriteLine("pushd " & System.IO.Path.GetDirectoryName(WimInfoEXE))
-                WimInfoBAT.WriteLine(Chr(34) & e.Argument.ToString & Chr(34) & " /get-wiminfo /wimfile:" & Austausch.Image & ">>" & Environment.GetEnvironmentVariable("temp").ToString & "\WimInfo.txt")
+                WimInfoBAT.WriteLine(Chr(34) & e.Argument.ToString & Chr(34) & " /get-wiminfo /wimfile:" & Chr(34) & Austausch.Image & Chr(34) & ">>" & Chr(34) & Environment.GetEnvironmentVariable("temp").ToString & "\WimInfo.txt" & Chr(34))
                 WimInfoBAT.Close()
                 WimInfoBAT = Nothing
             Catch ex As Exception
                 MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             End Try
         End If
+
+        Try
+            If WimInfoBAT IsNot Nothing Then
+                WimInfoBAT.Close()
+                WimInfoBAT = Nothing
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+        End Try
 
         'Statutdatei prüfen
         Try
@@ -165,7 +174,7 @@ Partial Class BGW_Funktionen
 
                     ' Each line is written as "time;message". The reader splits at ";", so only
                     ' the text before a ";" in a message reaches the table.
-                    EreignisprotokollDatei.WriteLine(Ergebniss1.Entries.Item(iZaehler1).TimeGenerated & ";" & Ergebniss1.Entries.Item(iZaehler1).Message)
+                    EreignisprotokollDatei.WriteLine(Ergebniss1.Entries.Item(iZaehler1).TimeGenerated & ";" & Ergebniss1.Entries.Item(iZaehler1).Message.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " "))
                 End If
             Next
         Catch ex As Exception
@@ -253,7 +262,7 @@ Partial Class BGW_Funktionen
                     AktuelleZeile = EreignisprotokollDatei.ReadFields()
 
                 Catch ex As Exception
-
+                    Continue Do
                 End Try
                 'Verarbeitung der einzelnen Zeile.
                 Zaehler = Zaehler + 1
