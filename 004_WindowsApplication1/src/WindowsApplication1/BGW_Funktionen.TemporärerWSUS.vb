@@ -34,8 +34,8 @@ Partial Class BGW_Funktionen
 
 #Region "Registry auf anderem PC öffnen"
 
-        ' Any failure while reaching the remote computer ends the worker without a message.
-        ' RunWorkerCompleted still fires, so the completion message is shown anyway.
+        ' Any failure while reaching the remote computer ends the worker with that error.
+        ' RunWorkerCompleted then shows the error instead of the completion message.
         Try
             If localhost = False Then
 
@@ -60,13 +60,13 @@ Partial Class BGW_Funktionen
 
             End If
         Catch ex As Exception
-            Exit Sub
+            Throw
         End Try
 
 #End Region
 
-        ' This Try swallows every error. A failure part way leaves the values written so far in
-        ' place and may leave wuauserv stopped.
+        ' Any error here restarts wuauserv and ends the worker with that error. Values written
+        ' before the failure stay in place.
         Try
             Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 307) & Austausch_Modulübergreifend.WSUS_Server & ", " & SpracheGUI.GetText(SpracheDiesesSystem, 308) & " " & Austausch_Modulübergreifend.WSUS_Statusserver & "," & SpracheGUI.GetText(SpracheDiesesSystem, 650) & Austausch_Modulübergreifend.WSUS_Computergruppe)
 
@@ -101,14 +101,16 @@ Partial Class BGW_Funktionen
 
 #Region "Update-Einstellungen"
 
+            regServer1.Close() : regServer2.Close()
             If localhost = True Then
                 regServer1 = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate\AU")
                 regServer2 = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\WindowsUpdate\AU")
             End If
 
-            ' The remote base key is opened again for the AU subkeys. Only this second handle is
-            ' closed at the end.
+            ' The remote base key is opened again for the AU subkeys, after the first handle is
+            ' closed. The Finally below closes the second handle and its subkeys.
             If localhost = False Then
+                regServer.Close()
                 regServer = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch_Modulübergreifend.WSUS_Computer)
                 regServer1 = regServer.CreateSubKey("SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate\AU")
                 regServer2 = regServer.CreateSubKey("SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\WindowsUpdate\AU")
@@ -183,6 +185,13 @@ Partial Class BGW_Funktionen
             End If
 
         Catch ex As Exception
+            If localhost = True Then Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start wuauserv")
+            If localhost = False Then Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d " & "\\" & Austausch_Modulübergreifend.WSUS_Computer & " net.exe start wuauserv")
+            Throw
+        Finally
+            If regServer1 IsNot Nothing Then regServer1.Close()
+            If regServer2 IsNot Nothing Then regServer2.Close()
+            If regServer IsNot Nothing Then regServer.Close()
         End Try
 
     End Sub
@@ -211,6 +220,11 @@ Partial Class BGW_Funktionen
 
         Tool.SperreStartmenüAufheben()
         TaskbarAnzeige("wua", "ende", 0, 0)
+
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.SystemModal, "Information")
+            Exit Sub
+        End If
 
         MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1065).ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
 
@@ -262,6 +276,7 @@ Partial Class BGW_Funktionen
 
         Dim regServer12 As Microsoft.Win32.RegistryKey
         Dim regServer22 As Microsoft.Win32.RegistryKey
+        Dim regBasis As Microsoft.Win32.RegistryKey
 
 #Region "Registry auf anderem PC öffnen"
         If localhost = False Then
@@ -274,13 +289,15 @@ Partial Class BGW_Funktionen
             Try
                 Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d " & "\\" & Austausch_Modulübergreifend.WSUS_Computer & " net.exe start remoteregistry")
 
-                ' Each line opens its own remote base key. Only the returned subkeys are kept and
+                ' One remote base key is opened. It and the returned subkeys are kept and
                 ' closed later.
-                regServer12 = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch_Modulübergreifend.WSUS_Computer).CreateSubKey("SOFTWARE\Policies\Microsoft\Windows\")
-                regServer22 = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch_Modulübergreifend.WSUS_Computer).CreateSubKey("SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\")
+                regBasis = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch_Modulübergreifend.WSUS_Computer)
+                regServer12 = regBasis.CreateSubKey("SOFTWARE\Policies\Microsoft\Windows\")
+                regServer22 = regBasis.CreateSubKey("SOFTWARE\Wow6432Node\Policies\Microsoft\Windows\")
 
             Catch ex As Exception
-                Exit Sub
+                If regBasis IsNot Nothing Then regBasis.Close()
+                Throw
             End Try
         End If
 #End Region
@@ -340,7 +357,7 @@ Partial Class BGW_Funktionen
                 ' Closing has its own Try so that a failure here does not rerun the restart
                 ' sequence in the outer Catch.
                 Try
-                    regServer12.Close() : regServer22.Close()
+                    regServer12.Close() : regServer22.Close() : regBasis.Close()
                 Catch ex As Exception
                     Exit Sub
                 End Try
@@ -366,7 +383,7 @@ Partial Class BGW_Funktionen
 
             If localhost = False Then
                 Try
-                    regServer12.Close() : regServer22.Close()
+                    regServer12.Close() : regServer22.Close() : regBasis.Close()
                 Catch ex2 As Exception
                     Exit Sub
                 End Try
@@ -402,6 +419,11 @@ Partial Class BGW_Funktionen
 
         If Austausch_Modulübergreifend.WSUS_Computer <> My.Computer.Name.ToLower Then
             localhost = False
+        End If
+
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.SystemModal, "Information")
+            Exit Sub
         End If
 
         MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 682).ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
