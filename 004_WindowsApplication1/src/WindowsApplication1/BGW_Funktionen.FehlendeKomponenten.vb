@@ -223,6 +223,8 @@ Partial Class BGW_Funktionen
         RemoveHandler bgw_background.ProgressChanged, AddressOf bgw_FehlendeKomponenten_Herunterladen_Fortschritt
         RemoveHandler bgw_background.RunWorkerCompleted, AddressOf bgw_FehlendeKomponenten_Herunterladen_Ende
 
+        If e.Error IsNot Nothing Then Tool.EventLog(e.Error.Message)
+
         Tool.ProgressbarAuswählen("continuous", False, 0, 0)
 
         frmWillkommen2.Text = "Get WSUS Content .NET"
@@ -267,12 +269,11 @@ Partial Class BGW_Funktionen
 
                     ' The value is written as a string (REG_SZ), not as a DWORD.
                     Dim RegValue As String = "365"
-                    Dim remoteHKLM As Microsoft.Win32.RegistryKey
-                    remoteHKLM = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Computer)
-                    Dim remoteKey2 As Microsoft.Win32.RegistryKey
-
-                    remoteKey2 = remoteHKLM.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
-                    remoteKey2.SetValue("DeferFeatureUpdatesPeriodInDays", RegValue, Microsoft.Win32.RegistryValueKind.String)
+                    Using remoteHKLM As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Computer)
+                        Using remoteKey2 As Microsoft.Win32.RegistryKey = remoteHKLM.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
+                            remoteKey2.SetValue("DeferFeatureUpdatesPeriodInDays", RegValue, Microsoft.Win32.RegistryValueKind.String)
+                        End Using
+                    End Using
                 End If
             Catch ex As Exception
                 Tool.EventLog(ex.Message.ToString)
