@@ -115,8 +115,10 @@ Partial Class BGW_Funktionen
                     update.AcceptEula()
                     TempColl.add(update)
                 Next
-                Downloader.Updates = TempColl
-                Downloader.Download()
+                If TempColl.Count > 0 Then
+                    Downloader.Updates = TempColl
+                    Downloader.Download()
+                End If
 
 
                 ' This resets to the top-level updates so that index a matches
@@ -132,10 +134,11 @@ Partial Class BGW_Funktionen
                     If verzdwn.Exists = False Then
                         verzdwn.Create()
                     End If
+                    Dim DateiVorhanden As Boolean = System.IO.File.Exists(Verzeichnis + "\" + installresult.Updates.Item(a).Identity.UpdateID.ToString + "\" + Path.GetFileName(content.DownloadUrl.ToString))
                     If CFC_verwenden = True Then
                         Try
-                            ' Copy errors are ignored. The file existence check below decides
-                            ' whether the file counts as present. False leaves CAB files
+                            ' Copy errors are ignored. Whether the file counts as present was
+                            ' checked above, before the copy. False leaves CAB files
                             ' unextracted.
                             downloadresults(a).CopyFromCache(verzdwn.ToString, False)
                         Catch ex As Exception
@@ -147,7 +150,7 @@ Partial Class BGW_Funktionen
 
                     ' A file already in the folder is skipped, together with its counter,
                     ' description and log entry.
-                    If System.IO.File.Exists(Verzeichnis + "\" + installresult.Updates.Item(a).Identity.UpdateID.ToString + "\" + Path.GetFileName(content.DownloadUrl.ToString)) = False Then
+                    If DateiVorhanden = False Then
                         If CFC_verwenden = False Then
                             Tool.DownloadFormatieren(content.DownloadUrl.ToString, Verzeichnis + "\" + installresult.Updates.Item(a).Identity.UpdateID.ToString, "Keine Angabe", installresult.Updates.Item(a).title.ToString, CStr(installresult.Updates.Item(a).description), CStr(installresult.Updates.Item(a).LastDeploymentChangeTime.ToShortDateString), installresult.Updates.Item(a).Identity.UpdateID.ToString, "Keine Angabe")
                         End If
