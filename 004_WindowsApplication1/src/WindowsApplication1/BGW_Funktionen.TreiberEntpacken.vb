@@ -31,11 +31,11 @@ Partial Friend Class BGW_Funktionen
             Try
                 If Austausch.Updateserver = "Default" Or Austausch.Updateserver = "WindowsUpdate" Then
                     Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d \\" & Austausch.Computer & " net.exe start remoteregistry")
-                    Dim regInstance As RegistryKey
-                    Dim regInstance2 As RegistryKey
-                    regInstance = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch.Computer)
-                    regInstance2 = regInstance.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
-                    regInstance2.SetValue("DeferFeatureUpdatesPeriodInDays", "0", RegistryValueKind.String)
+                    Using regInstance As RegistryKey = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch.Computer)
+                        Using regInstance2 As RegistryKey = regInstance.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
+                            regInstance2.SetValue("DeferFeatureUpdatesPeriodInDays", "0", RegistryValueKind.String)
+                        End Using
+                    End Using
                 End If
             Catch ex As Exception
                 Tool.EventLog(ex.Message.ToString)
@@ -126,6 +126,8 @@ Partial Friend Class BGW_Funktionen
         Catch ex As Exception
             directoryInfo = Nothing
             alleCabs = Nothing
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information, "Information")
+            Tool.EventLog(ex.Message.ToString)
         End Try
 
 
@@ -279,7 +281,8 @@ Partial Friend Class BGW_Funktionen
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information, "Information")
+            Tool.EventLog(ex.Message.ToString)
         End Try
 
 
