@@ -132,10 +132,12 @@ Namespace WindowsApplication1
                     Catch ex As Exception
                         Try  'DIRTY
                             Austausch_Modulübergreifend.WSUS_Computer = Computer
-                            Dim Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Computer)
-                            Dim test32_64 As Microsoft.Win32.RegistryKey = Key.OpenSubKey("software\Wow6432Node")
-                            Dim anzahl_name_wow6464node As Byte = CByte(test32_64.SubKeyCount)
-                            BSBitVersion = 64
+                            Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Computer)
+                                Using test32_64 As Microsoft.Win32.RegistryKey = Key.OpenSubKey("software\Wow6432Node")
+                                    Dim anzahl_name_wow6464node As Byte = CByte(test32_64.SubKeyCount)
+                                    BSBitVersion = 64
+                                End Using
+                            End Using
                         Catch
                             BSBitVersion = 32
                         End Try
@@ -296,7 +298,7 @@ Namespace WindowsApplication1
                                 Dim HidingSplitArray() As String = Split(GWC.Sonstiges.ToString, ";")
 
                                 For z = 0 To HidingSplitArray.GetUpperBound(0)
-                                    If Found_Update.KBArticleIDs(0) = HidingSplitArray(z) Then
+                                    If Found_Update.KBArticleIDs.Count > 0 AndAlso Found_Update.KBArticleIDs(0) = HidingSplitArray(z) Then
                                         If GWC.HideUpdates = True Then Found_Update.IsHidden = True
                                         If GWC.UnhideUpdates = True Then Found_Update.IsHidden = False
                                     End If
@@ -423,12 +425,12 @@ Namespace WindowsApplication1
                             End Try
 
                             Try   'MsrcSecurity
-                                oTextWriter.Append(Found_Update.MsrcSeverity.ToString)
-                                oTextWriter.Append(";")
                                 If Found_Update.MsrcSeverity = "" Then
                                     oTextWriter.Append(SpracheGUI.GetText(SpracheDiesesSystem, 0))
-                                    oTextWriter.Append(";")
+                                Else
+                                    oTextWriter.Append(Found_Update.MsrcSeverity.ToString)
                                 End If
+                                oTextWriter.Append(";")
                             Catch
                                 oTextWriter.Append(SpracheGUI.GetText(SpracheDiesesSystem, 0))
                                 oTextWriter.Append(";")
@@ -442,10 +444,15 @@ Namespace WindowsApplication1
                                 ' "windows" in any case, after writing that name. Each category
                                 ' before it is written as a field of its own, so the number of
                                 ' fields here depends on how many categories precede it.
+                                strProdukte = ""
                                 For Ane = 0 To UpdateCategories.Count - 1
                                     If Left(LCase(UpdateCategories(Ane).Name), 7) = "windows" Then
                                         oTextWriter.Append(UpdateCategories(Ane).Name)
                                         oTextWriter.Append(";")
+                                        Produkte.Add(UpdateCategories(Ane).Name & " (" & BSBitVersion & "-Bit)")
+                                        If InStr(1, UpdateCategories(Ane).Name, "Defender", CompareMethod.Text) = 0 Then
+                                            strProduktBetriebSystem = UpdateCategories(Ane).Name & " (" & BSBitVersion & "-Bit)"
+                                        End If
                                         Exit For
                                     End If
 
@@ -484,13 +491,16 @@ Namespace WindowsApplication1
                             End Try
 
                             Try  'HandlerID, element 11
-                                If Found_Update.BundledUpdates(0).HandlerID <> "" Then
-                                    oTextWriter.Append(Found_Update.BundledUpdates(0).HandlerID)
-                                    oTextWriter.Append(";")
-                                    HID = Found_Update.BundledUpdates(0).HandlerID
+                                HID = Found_Update.BundledUpdates(0).HandlerID
+                                If HID <> "" Then
+                                    oTextWriter.Append(HID)
+                                Else
+                                    oTextWriter.Append(SpracheGUI.GetText(SpracheDiesesSystem, 0))
                                 End If
+                                oTextWriter.Append(";")
                             Catch
                                 oTextWriter.Append(SpracheGUI.GetText(SpracheDiesesSystem, 0))
+                                oTextWriter.Append(";")
                                 HID = SpracheGUI.GetText(SpracheDiesesSystem, 0)
                             End Try
 
@@ -525,7 +535,7 @@ Namespace WindowsApplication1
                             End If
 
                             Try  'Supersede, element 16
-                                Dim Count As Byte = 1
+                                Dim Count As Integer = 1
                                 ' A comma follows every ID except the last, since Count reaches
                                 ' the number of IDs only on the last one: three IDs give "a,b,c".
                                 ' No IDs give text 0.
@@ -559,11 +569,10 @@ Namespace WindowsApplication1
                             oTextWriter.Append(";")
 
 
-                            ' On the first line of a scan strBetriebSystem still holds the text
-                            ' 819 placeholder. From the second line on it holds OS block field 0,
-                            ' because the assignment below is kept across iterations.
+                            ' strBetriebSystem holds OS block field 0 on every line.
                             ' strBetriebSystemRev and strBetriebSystemLang stay at text 819 for
                             ' every line.
+                            strBetriebSystem = strOSBlockArray(0)
                             oTextWriter.Append(strBetriebSystem)
                             oTextWriter.Append(";")
                             oTextWriter.Append(strBetriebSystemRev)
@@ -598,12 +607,12 @@ Namespace WindowsApplication1
                             oTextWriter.Append(InstParameter)   'Parameterbalock
                             oTextWriter.Append(";")
                             oTextWriter.Append(strDownloadprio)
-                            InfoSW.WriteLine(oTextWriter.ToString)
+                            If InfoSW IsNot Nothing Then InfoSW.WriteLine(oTextWriter.ToString)
 
-                            ' Lines are joined with vbCr, and none is added when Zaehler is the
-                            ' last index.
-                            If Zaehler < (objResults.Updates.Count - 1) Then GWC.UpdateDaten = GWC.UpdateDaten & oTextWriter.ToString & vbCr
-                            If Zaehler = (objResults.Updates.Count - 1) Then GWC.UpdateDaten = GWC.UpdateDaten & oTextWriter.ToString
+                            ' Lines are joined with vbCr, with none before the first line or
+                            ' after the last.
+                            If GWC.UpdateDaten <> "" Then GWC.UpdateDaten = GWC.UpdateDaten & vbCr
+                            GWC.UpdateDaten = GWC.UpdateDaten & oTextWriter.ToString
 
                             'schreiben für updatecsv pfad
                             'updates.csv, Without Headerline, with separator
@@ -769,9 +778,11 @@ Namespace WindowsApplication1
             Finally
                 ' The info file is closed here, before the copies below read it, whether the scan
                 ' succeeded or not.
-                InfoSW.Flush()
-                InfoSW.Dispose()
-                InfoSW.Close()
+                If InfoSW IsNot Nothing Then
+                    InfoSW.Flush()
+                    InfoSW.Dispose()
+                    InfoSW.Close()
+                End If
 
                 Dim TimeStamp_2 As DateTime = DateTime.Now
                 Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1018) & TimeStamp_2.ToLongTimeString())
