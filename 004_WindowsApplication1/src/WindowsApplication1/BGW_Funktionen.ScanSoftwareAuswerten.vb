@@ -257,6 +257,9 @@ Partial Friend Class BGW_Funktionen
         Try
             ClientWUA.DownloadFile(New Uri("https://download.sysinternals.com/files/SysinternalsSuite.zip"), IO.Path.Combine(DIR_INFO.ToString, "SysinternalsSuite.zip"))
         Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+            Tool.EventLog(ex.Message.ToString)
+            Exit Sub
         End Try
 
         'entpackt die ZIP Datei in Temp-Verzeichnis
@@ -398,8 +401,7 @@ Partial Friend Class BGW_Funktionen
                         If File.Exists(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Teile(0))) Then
                             w.WriteLine(Zeile)
                             Debug.WriteLine(Zeile)
-                        End If
-                        If GWC.IsSetupPhase = True Then
+                        ElseIf GWC.IsSetupPhase = True Then
                             w.WriteLine(Zeile)
                         End If
                     End If
