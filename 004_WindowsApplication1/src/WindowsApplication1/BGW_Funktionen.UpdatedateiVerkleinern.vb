@@ -17,8 +17,8 @@ Partial Class BGW_Funktionen
         Try
 
             ' The old list has to be moved away first, because File.Move throws when the target
-            ' already exists. If this move succeeds and the next one fails, no file is left under
-            ' UpdatesCSV.
+            ' already exists. If this move succeeds and the next one fails, the old list is moved
+            ' back to UpdatesCSV.
             System.IO.File.Move(GWC.UpdatesCSV, System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "Updates_Backup_" & Rndm & ".csv"))
 
         Catch ex As Exception
@@ -43,6 +43,10 @@ Partial Class BGW_Funktionen
             System.IO.File.Move(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "Updates_neu.csv"), GWC.UpdatesCSV)
         Catch ex As Exception
             'Datei existiert nicht
+            Tool.EventLog(ex.Message)
+            If Not System.IO.File.Exists(GWC.UpdatesCSV) AndAlso System.IO.File.Exists(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "Updates_Backup_" & Rndm & ".csv")) Then
+                System.IO.File.Move(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "Updates_Backup_" & Rndm & ".csv"), GWC.UpdatesCSV)
+            End If
         End Try
         Try
             ' The same backup name goes into a second list. An error opening or writing it is
@@ -126,13 +130,17 @@ Partial Class BGW_Funktionen
             ' values are not escaped.
             Dim nwriter As New System.IO.StreamWriter(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "Settings.txt"), False, System.Text.Encoding.UTF8)
 
-            For Each itemRegValue As String In regValueNames
-                nwriter.WriteLine(itemRegValue & "," & myKey.GetValue(itemRegValue))
-            Next
+            Try
+                For Each itemRegValue As String In regValueNames
+                    nwriter.WriteLine(itemRegValue & "," & myKey.GetValue(itemRegValue))
+                Next
 
-            nwriter.Flush()
-            nwriter.Dispose()
-            nwriter.Close()
+                nwriter.Flush()
+            Finally
+                nwriter.Dispose()
+                nwriter.Close()
+                myKey.Close()
+            End Try
             Try
                 Dim nwriter2 As New System.IO.StreamWriter(My.Application.Info.DirectoryPath & "\LangUpdate.txt", False, System.Text.Encoding.UTF8)
                 nwriter2.WriteLine(Tool.RegLesen("Software\Solvaren\GWC.NET\", "GUI"))
@@ -403,6 +411,12 @@ Partial Class BGW_Funktionen
         Tool.SperreStartmenüAufheben()
 
         TaskbarAnzeige("dvd", "ende", 0, 0)
+
+        If e.Error IsNot Nothing Then
+            Tool.EventLog(e.Error.Message)
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, "Error")
+            Exit Sub
+        End If
 
         ' Under the trailing-separator assumption, this is the same path as OSCDIMGoutput.
         MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 607) & System.IO.Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & "\Office.iso " & SpracheGUI.GetText(SpracheDiesesSystem, 683), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
