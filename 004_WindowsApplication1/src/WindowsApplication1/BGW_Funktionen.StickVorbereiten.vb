@@ -197,6 +197,7 @@ Partial Friend Class BGW_Funktionen
         ' 4096 is the system modal style.
         MsgBox(ex.Message.ToString, 4096, "Information")
         Tool.EventLog(ex.Message.ToString)
+        Austausch.Sonstiges = "ende"
       End Try
 
     End If
@@ -336,6 +337,7 @@ Partial Friend Class BGW_Funktionen
         My.Computer.FileSystem.CopyFile(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD", "bootmgr.efi"), file_efi.ToString, True)
         My.Computer.FileSystem.CopyFile(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD", "bootmgr"), file_boot.ToString, True)
       Catch ex As Exception
+        Throw
       End Try
 
       For Each datei As FileInfo In AnzahlDatei
@@ -367,15 +369,15 @@ Partial Friend Class BGW_Funktionen
       Next
 
       If Austausch_Modulübergreifend.Produktschlüssel <> "" Then
-        ' These files go to the partition with the chosen letter, and only when a key is set.
-        Dim sw_txt_PID As New StreamWriter(Path.Combine(Austausch.LaufwerkStick & ":\", "sources", "PID.txt"), False, System.Text.Encoding.ASCII)
+        ' These files go to the data partition, and only when a key is set.
+        Dim sw_txt_PID As New StreamWriter(Path.Combine(laufwerkDatenUsteuerungkopieren, "sources", "PID.txt"), False, System.Text.Encoding.ASCII)
         sw_txt_PID.WriteLine("[PID]")
         sw_txt_PID.WriteLine("Value=" + Austausch_Modulübergreifend.Produktschlüssel)
         sw_txt_PID.Flush()
         sw_txt_PID.Dispose()
         sw_txt_PID.Close()
 
-        Dim sw_txt_ei As New StreamWriter(Path.Combine(Austausch.LaufwerkStick & ":\", "sources", "ei.cfg"), False, System.Text.Encoding.ASCII)
+        Dim sw_txt_ei As New StreamWriter(Path.Combine(laufwerkDatenUsteuerungkopieren, "sources", "ei.cfg"), False, System.Text.Encoding.ASCII)
         sw_txt_ei.WriteLine("[EditionID]")
         sw_txt_ei.WriteLine("")
         sw_txt_ei.WriteLine("[Channel]")
