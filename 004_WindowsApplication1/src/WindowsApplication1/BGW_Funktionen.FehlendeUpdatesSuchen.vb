@@ -62,9 +62,9 @@ Partial Class BGW_Funktionen
         Tool.SperreStartmenüAufheben()
         TaskbarAnzeige("wua", "ende", 0, 0)
         Try
-            ' Items.Item(0) throws when no KB was loaded. The Catch then also skips the subtitle
-            ' and computer-name lines below.
-            frmWillkommen2.cmbKB.Text = frmWillkommen2.cmbKB.Items.Item(0).ToString
+            ' Items.Item(0) is read only when a KB was loaded, so the subtitle and computer-name
+            ' lines below still run.
+            If frmWillkommen2.cmbKB.Items.Count > 0 Then frmWillkommen2.cmbKB.Text = frmWillkommen2.cmbKB.Items.Item(0).ToString
             Dim fi As New FileInfo(GWC.InfosTXT)
             frmWillkommen2.lblUntertitel.Text = GWC.UntertitelNachher & SpracheGUI.GetText(SpracheDiesesSystem, 329) & " " & fi.LastWriteTime.ToString
             frmWillkommen2.txtComputer.Text = LCase(My.Computer.Name)
@@ -86,9 +86,9 @@ Partial Class BGW_Funktionen
         Dim sw As StreamWriter
         Dim bgw As BackgroundWorker = CType(sender_WSUS_UpdateInfos, BackgroundWorker)
         Try
-            ' The CSV is overwritten on each run. Fields are written unquoted and read back by
-            ' position in bgw_WSUS_Ende, so a ';' or line break inside a title or description
-            ' shifts or splits the columns.
+            ' The CSV is overwritten on each run. Fields are read back by position in
+            ' bgw_WSUS_Ende; title and description are quoted so that a ';' or line break inside
+            ' them stays in its column.
             sw = New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Updateinformationen" & ".csv", False, System.Text.Encoding.UTF8)
             Dim ap As New AdminProxy()
             Dim usServer As IUpdateServer = AdminProxy.GetUpdateServer()
@@ -109,20 +109,27 @@ Partial Class BGW_Funktionen
                 Feld_Updates_Summary = u.GetSummaryPerComputerTargetGroup
                 ' The column order here (title, classification, first product, approved, declined,
                 ' description, update ID) is the order bgw_WSUS_Ende reads. An update with no
-                ' product titles throws here; the Catch then ends the loop, and the CSV keeps only
-                ' the rows written before it.
-                sw.WriteLine(u.Title & ";" & u.UpdateClassificationTitle.ToString & ";" & u.ProductTitles(0).ToString & ";" & u.IsApproved & ";" & u.IsDeclined & ";" & u.Description.ToString & ";" & u.Id.UpdateId.ToString)
+                ' product titles throws here; the Catch passes the error on to bgw_WSUS_Ende, which
+                ' shows it instead of the list.
+                sw.WriteLine(CsvFeld(u.Title) & ";" & u.UpdateClassificationTitle.ToString & ";" & u.ProductTitles(0).ToString & ";" & u.IsApproved & ";" & u.IsDeclined & ";" & CsvFeld(u.Description.ToString) & ";" & u.Id.UpdateId.ToString)
             Next
 
         Catch
             'Error WSUS Daten lesen
+            Throw
         Finally
-            sw.Dispose()
-            sw.Close()
+            If sw IsNot Nothing Then
+                sw.Dispose()
+                sw.Close()
+            End If
         End Try
         Auswahl = Nothing
         Feld_Updates_Summary = Nothing
     End Sub
+
+    Private Shared Function CsvFeld(ByVal Wert As String) As String
+        Return """" & If(Wert, "").Replace("""", """""") & """"
+    End Function
 
     Private Sub bgw_UpdateInfos_WSUS_Fortschritt(ByVal sender_WSUS_UpdateInfos As Object,
                                                  ByVal e As System.ComponentModel.ProgressChangedEventArgs)
@@ -143,9 +150,10 @@ Partial Class BGW_Funktionen
         RemoveHandler bgw.RunWorkerCompleted, AddressOf bgw_WSUS_Ende
         Tool.ProgressbarAuswählen("continuous", False, 0, 0)
 
-        ' Unlike the two readers above, this one is not inside Try. A missing or locked CSV throws
-        ' here, and the steps below that clear IsRunnningTask and re-enable the buttons do not
-        ' run.
+        ' A worker error, or a missing or locked CSV, is shown in a message, and the steps below
+        ' that clear IsRunnningTask and re-enable the buttons still run.
+        Try
+            If e.Error IsNot Nothing Then Throw e.Error
         Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(Environment.GetEnvironmentVariable("temp").ToString & "\Updateinformationen" & ".csv")
             MyReader.TextFieldType = FileIO.FieldType.Delimited
             MyReader.SetDelimiters(";")
@@ -188,6 +196,9 @@ Partial Class BGW_Funktionen
                 End Try
             End While
         End Using
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
 
         Tool.SperreStartmenüAufheben()
