@@ -255,6 +255,9 @@ Partial Class BGW_Funktionen
                 ' integrate, package and driver cases, USB creation is refused.
                 If frmWillkommen2.lblStatus.Text = "1" Then
                     MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1089), MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
+                    GWC.IsRunnningTask = False
+                    frmWillkommen2.btnZurück.Enabled = True
+                    frmWillkommen2.btnWeiter.Enabled = True
                 Else
                     frmWillkommen2.lblUntertitel.Text = GWC.UntertitelVorher
                     Tool.USBStick_erstellen()
@@ -313,7 +316,7 @@ Partial Class BGW_Funktionen
             Exit Sub
         End If
 
-        If Left(My.Computer.Info.OSVersion.ToString, 3) < "6.0" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 0) Then
             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 435), MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
             GWC.IsRunnningTask = False
             frmWillkommen2.btnZurück.Enabled = True
@@ -321,7 +324,7 @@ Partial Class BGW_Funktionen
             Exit Sub
         End If
 
-        If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 0) Then
 
             Try
                 If System.IO.File.Exists(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")) Then
