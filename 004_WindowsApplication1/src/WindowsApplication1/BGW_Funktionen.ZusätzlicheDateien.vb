@@ -159,8 +159,10 @@ Partial Class BGW_Funktionen
         Tool.ProgressbarAuswählen("continuous", Nothing, Nothing, Nothing)
         ' Points the wizard at the new Install.wim and switches the action to the second entry of
         ' cmbAktion.
-        frmWillkommen2.txtImage.Text = IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")
-        frmWillkommen2.cmbAktion.Text = frmWillkommen2.cmbAktion.Items(1).ToString
+        If System.IO.File.Exists(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")) Then
+            frmWillkommen2.txtImage.Text = IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")
+            frmWillkommen2.cmbAktion.Text = frmWillkommen2.cmbAktion.Items(1).ToString
+        End If
         TaskbarAnzeige("wua", "ende", 0, 0)
         Tool.SperreStartmenüAufheben()
         frmWillkommen2.Text = "Get WSUS Content .NET"
@@ -467,7 +469,7 @@ Partial Class BGW_Funktionen
         Dim SplitZeilen = Split(Austausch_Modulübergreifend.Einlesen.ToString, vbCr)
 
         ' False overwrites any earlier sequence file instead of appending to it.
-        Dim SequenzTextDatei As New StreamWriter(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Austausch_Modulübergreifend.SequenzDatei), False)
+        Using SequenzTextDatei As New StreamWriter(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Austausch_Modulübergreifend.SequenzDatei), False)
 
         For Each inhalt_split In SplitZeilen
 
@@ -502,6 +504,7 @@ Partial Class BGW_Funktionen
         Next
 
         SequenzTextDatei.Close()
+        End Using
 
     End Sub
 
