@@ -155,6 +155,18 @@ Partial Friend Class BGW_Funktionen
                 End While
             End Using
 
+            If GWC.ProxyEinstellungenStandard = True Then
+                Try
+                    Tool.ProgrammAusführen("""" & My.Application.Info.DirectoryPath & "\download.exe""", "https://download.sysinternals.com/files/SysinternalsSuite.zip /proxy /output:""" & dirTemp.ToString & """")
+                Catch ex As Exception
+                End Try
+            Else
+                Try
+                    Tool.DownloadProxy(var_proxy_adresse_x86, var_proxy_port_x86, "https://download.sysinternals.com/files/SysinternalsSuite.zip", dirTemp.ToString(), var_proxy_username_x86, var_proxy_password_x86)
+                Catch ex As Exception
+                End Try
+            End If
+
             If GWC.IsZusätzlicheKomponentenSetup = True Then
                 ' Berücksichtigt alle Windows-Versionen
                 Tool.RegSchreiben("Software\Solvaren\GWC.NET", "AlteZielsysteme", "1")
@@ -185,19 +197,19 @@ Partial Friend Class BGW_Funktionen
                             If Path.GetFileName(fields(0)) = "WindowsInstaller-KB893803-v2-x86.exe" Then
 
                                 ' Problem der Umbenennung beim Kopieren aus dem vorhandenen Verzeichnis beheben
-                                File.Move(Path.Combine(GWC.ZusätzlicheKomponentenBereitsVorhandenPfad, "WindowsInstaller-KB893803-v2-x86.exe"), Path.Combine(dirTemp.ToString, "WinInstaller31.exe"))
+                                File.Move(Path.Combine(dirTemp.ToString, "WindowsInstaller-KB893803-v2-x86.exe"), Path.Combine(dirTemp.ToString, "WinInstaller31.exe"))
 
                             End If
                             If Path.GetFileName(fields(0)) = "dotnetfx.exe" Then
 
                                 ' Problem der Umbenennung beim Kopieren aus dem vorhandenen Verzeichnis beheben
-                                File.Move(Path.Combine(GWC.ZusätzlicheKomponentenBereitsVorhandenPfad, "dotnetfx.exe"), Path.Combine(dirTemp.ToString, "dotnet_x86.exe"))
+                                File.Move(Path.Combine(dirTemp.ToString, "dotnetfx.exe"), Path.Combine(dirTemp.ToString, "dotnet_x86.exe"))
 
                             End If
                             If Path.GetFileName(fields(0)) = "langpack.exe" Then
 
                                 ' Problem der Umbenennung beim Kopieren aus dem vorhandenen Verzeichnis beheben
-                                File.Move(Path.Combine(GWC.ZusätzlicheKomponentenBereitsVorhandenPfad, "langpack.exe"), Path.Combine(dirTemp.ToString, "langpack_x86.exe"))
+                                File.Move(Path.Combine(dirTemp.ToString, "langpack.exe"), Path.Combine(dirTemp.ToString, "langpack_x86.exe"))
 
                             End If
                         End While
@@ -265,6 +277,10 @@ Partial Friend Class BGW_Funktionen
         Try
             Tool.VerzeichnisinhaltKopieren(dirTemp.ToString, GWC.SetupProgrammverzeichnis)
         Catch ex As Exception
+            MsgBox(ex.Message.ToString, vbInformation + vbSystemModal, "Information")
+            Tool.EventLog(ex.Message.ToString)
+            e.Cancel = True
+            Exit Sub
         End Try
 
         Try
@@ -368,9 +384,9 @@ Partial Friend Class BGW_Funktionen
 
             Dim StreamWriter_GWC_CplAppletTasks2_xml As New System.IO.StreamWriter(Path.Combine(My.Application.Info.DirectoryPath, "GWC.CplAppletTasks2.xml"), False, System.Text.Encoding.UTF8)
             For Each var_xml_datei_bearbeitung As String In list_GWC_CplAppletTasks_xml_Speichern
-                If InStr(1, var_xml_datei_bearbeitung, "yy", CompareMethod.Text) > 0 Then StreamWriter_GWC_CplAppletTasks2_xml.WriteLine(Replace(var_xml_datei_bearbeitung, "xx", SpracheGUI.GetText(SpracheDiesesSystem, 837)))
+                If InStr(1, var_xml_datei_bearbeitung, "yy", CompareMethod.Text) > 0 Then StreamWriter_GWC_CplAppletTasks2_xml.WriteLine(Replace(var_xml_datei_bearbeitung, "yy", SpracheGUI.GetText(SpracheDiesesSystem, 837)))
                 If InStr(1, var_xml_datei_bearbeitung, "xx", CompareMethod.Text) > 0 Then StreamWriter_GWC_CplAppletTasks2_xml.WriteLine(Replace(var_xml_datei_bearbeitung, "xx", GWC.SetupProgrammverzeichnis & "\GWC.exe"))
-                If Not InStr(1, var_xml_datei_bearbeitung, "xx", CompareMethod.Text) > 0 Then StreamWriter_GWC_CplAppletTasks2_xml.WriteLine(var_xml_datei_bearbeitung)
+                If Not InStr(1, var_xml_datei_bearbeitung, "xx", CompareMethod.Text) > 0 AndAlso Not InStr(1, var_xml_datei_bearbeitung, "yy", CompareMethod.Text) > 0 Then StreamWriter_GWC_CplAppletTasks2_xml.WriteLine(var_xml_datei_bearbeitung)
             Next
             StreamWriter_GWC_CplAppletTasks2_xml.Flush()
             StreamWriter_GWC_CplAppletTasks2_xml.Dispose()
@@ -414,33 +430,40 @@ Partial Friend Class BGW_Funktionen
             rk.SetValue("System.Software.TasksFileUrl", GWC.SetupProgrammverzeichnis & "\GWC.CplAppletTasks.xml")
             rk.SetValue("InfoTip", SpracheGUI.GetText(SpracheDiesesSystem, 837))
 
+            rk.Close()
             strKeyPath = "CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\DefaultIcon"
             rk = My.Computer.Registry.ClassesRoot.CreateSubKey(strKeyPath)
             rk.SetValue("", GWC.SetupProgrammverzeichnis & "\GWC.exe")
 
+            rk.Close()
             strKeyPath = "CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\Shell\Open\Command"
             rk = My.Computer.Registry.ClassesRoot.CreateSubKey(strKeyPath)
             rk.SetValue("", GWC.SetupProgrammverzeichnis & "\GWC.exe")
 
             ' Für Alle Benutzer beschreiben - Registry-Schlüssel HKEY_LOCAL_Machine unter Software\Classes\CLSID
+            rk.Close()
             strKeyPath = "SOFTWARE\Classes\CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}"
             rk = My.Computer.Registry.LocalMachine.CreateSubKey(strKeyPath)
             rk.SetValue("System.Software.TasksFileUrl", GWC.SetupProgrammverzeichnis & "\GWC.CplAppletTasks.xml")
             rk.SetValue("InfoTip", SpracheGUI.GetText(SpracheDiesesSystem, 837))
 
+            rk.Close()
             strKeyPath = "SOFTWARE\Classes\CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\DefaultIcon"
             rk = My.Computer.Registry.LocalMachine.CreateSubKey(strKeyPath)
             rk.SetValue("", GWC.SetupProgrammverzeichnis & "\GWC.exe")
 
+            rk.Close()
             strKeyPath = "SOFTWARE\Classes\CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\Shell\Open\Command"
             rk = My.Computer.Registry.LocalMachine.CreateSubKey(strKeyPath)
             rk.SetValue("", GWC.SetupProgrammverzeichnis & "\GWC.exe")
 
             ' NameSpace-Erweiterung für die Systemsteuerung
             ' Für Alle Benutzer beschreiben
+            rk.Close()
             strKeyPath = "SOFTWARE\Microsoft\Windows\CurrentVersion\explorer\ControlPanel\NameSpace\{13cbb86c-1f3c-478f-9898-c378e011d954}"
             rk = My.Computer.Registry.LocalMachine.CreateSubKey(strKeyPath)
             rk.SetValue("", "Get WSUS Content .NET")
+            rk.Close()
         End If
 
         If GWC.IsPortableSetup = True Then

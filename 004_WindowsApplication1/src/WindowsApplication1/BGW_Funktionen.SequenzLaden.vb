@@ -40,6 +40,14 @@ Partial Class BGW_Funktionen
         Tool.ProgressbarAuswählen("continuous", False, 0, 0)
         TaskbarAnzeige("wua", "ende", 0, 0)
 
+        ' A failed copy of the components cancels the worker: the setup stays on its step.
+        If e.Cancelled Then
+            frmWillkommen2.btnWeiter.Enabled = True
+            frmWillkommen2.btnZurück.Enabled = True
+            frmWillkommen2.btnEnde.Enabled = True
+            Exit Sub
+        End If
+
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Setup", "0")
         Tool.RegSchreiben("Software\Solvaren\GWC.NET", "Verfahren", "WUA")
 
