@@ -214,9 +214,9 @@ Partial Class BGW_Funktionen
 
         Dim bgw As BackgroundWorker = sender_Sequenz_laden
 
-        RemoveHandler bgw.DoWork, AddressOf bgw_Sequenz_schreiben
-        RemoveHandler bgw.ProgressChanged, AddressOf bgw_Sequenz_schreiben_ProzessFortschritt
-        RemoveHandler bgw.RunWorkerCompleted, AddressOf bgw_Sequenz_schreiben_Ende
+        RemoveHandler bgw.DoWork, AddressOf bgw_sequenz_laden
+        RemoveHandler bgw.ProgressChanged, AddressOf bgw_Sequenz_laden_ProzessFortschritt
+        RemoveHandler bgw.RunWorkerCompleted, AddressOf bgw_Sequenz_laden_Ende
 
         Dim Zeile() As String 'Zeile in der CSV Datei
 
@@ -406,12 +406,12 @@ Partial Class BGW_Funktionen
 
         Dim bgw As BackgroundWorker = sender_esddateierstellen
 
-        RemoveHandler bgw.DoWork, AddressOf bgw_TreiberIntegrieren
-        RemoveHandler bgw.RunWorkerCompleted, AddressOf bgw_TreiberIntegrieren_Ende
+        RemoveHandler bgw.DoWork, AddressOf bgw_esdDatei_erstellen
+        RemoveHandler bgw.RunWorkerCompleted, AddressOf bgw_esdDatei_erstellen_Ende
 
         ' After the export only Install.esd should remain, so the source Install.wim is removed.
-        ' This happens whether or not the export succeeded.
-        If File.Exists(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")) = True Then
+        ' This happens only when the worker finished without error and Install.esd exists.
+        If e.Error Is Nothing AndAlso File.Exists(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.esd")) AndAlso File.Exists(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim")) = True Then
             System.IO.File.Delete(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, "DVD\sources\Install.wim"))
         End If
 
