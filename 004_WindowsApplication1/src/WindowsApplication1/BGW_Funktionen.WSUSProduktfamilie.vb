@@ -195,6 +195,7 @@ Partial Class BGW_Funktionen
                 End While
             End Using
         Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         End Try
 
         frmWillkommen2.Label134.Text = GWC.UpdateverzeichnisOhneBackshlash
@@ -241,7 +242,7 @@ Partial Class BGW_Funktionen
         Dim Updatedetails As New UpdateSummaryCollection
         Dim WSUS_Datenbankabfrage As New WSUSDatenbankAbfrage
         Dim AuflistungProdukte As New List(Of String)
-        Dim Zaehler As Byte
+        Dim Zaehler As Integer
 
         Try 'Programm 
             'WSUS-Konsole aufrufen
@@ -304,9 +305,9 @@ Partial Class BGW_Funktionen
     Private Sub bgw_WSUS_Produktfamilie_Produkt_ermitteln_Ende(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
         'Thread beenden
         Dim bw As BackgroundWorker = CType(sender, BackgroundWorker)
-        RemoveHandler bw.DoWork, AddressOf bgw_WSUS_Produkt_Produktfamilie_Dateien
-        RemoveHandler bw.ProgressChanged, AddressOf bgw_WSUS_Produkt_Produktfamilie_Dateien_Fortschritt
-        RemoveHandler bw.RunWorkerCompleted, AddressOf bgw_WSUS_Produkt_Produktfamilie_Dateien_Ende
+        RemoveHandler bw.DoWork, AddressOf bgw_WSUS_Produktfamilie_Produkt_ermitteln
+        RemoveHandler bw.ProgressChanged, AddressOf bgw_WSUS_Produktfamilie_Produkt_ermitteln_Fortschritt
+        RemoveHandler bw.RunWorkerCompleted, AddressOf bgw_WSUS_Produktfamilie_Produkt_ermitteln_Ende
 
         Dim Teil As String()
         ' Split always returns at least one element. An empty string gives one empty entry, which
