@@ -31,11 +31,13 @@ Partial Friend Class BGW_Funktionen
 
         ' Opened in append mode, so online lines are added after the offline rows. The online file
         ' is read with Encoding.Default but written as UTF-8.
-        Dim writer As New StreamWriter(GWC.InfosTXTOffline, True, Encoding.UTF8)
+        Dim writer As StreamWriter = Nothing
         Dim List As New List(Of String)
-        Dim sr1 As New StreamReader(GWC.InfosTXTOnline, System.Text.Encoding.Default)
+        Dim sr1 As StreamReader = Nothing
         Dim SonstigesSplit() As String = Split(Austausch.Sonstiges, ";")
         Try
+            writer = New StreamWriter(GWC.InfosTXTOffline, True, Encoding.UTF8)
+            sr1 = New StreamReader(GWC.InfosTXTOnline, System.Text.Encoding.Default)
             While Not sr1.EndOfStream
                 List.Add(sr1.ReadLine())
             End While
@@ -63,13 +65,16 @@ weiter:
             Next
 
         Catch ex As Exception
-
+            Tool.EventLog(ex.Message.ToString)
         Finally
             ' Flushing here makes sure the merged file is complete before it is copied over
             ' GWC.InfosTXT below.
-            writer.Flush()
-            writer.Dispose()
-            writer.Close()
+            If sr1 IsNot Nothing Then sr1.Dispose()
+            If writer IsNot Nothing Then
+                writer.Flush()
+                writer.Dispose()
+                writer.Close()
+            End If
         End Try
         ' The same list is reused for the duplicate pass, so it must be empty first.
         List.Clear()
@@ -88,6 +93,7 @@ weiter:
         ' Opened in append mode. If a previous run left this temp file behind, the new lines are
         ' added after its content.
         Dim writer1 As New StreamWriter(Environment.GetEnvironmentVariable("temp").ToString & "\Infos_no_duplicates.txt", True, Encoding.UTF8)
+        Dim DuplikatOK As Boolean = True
         Try
             While Not sr.EndOfStream
                 List.Add(sr.ReadLine())
@@ -99,14 +105,19 @@ weiter:
                 writer1.WriteLine(line)
             Next
         Catch ex As Exception
-
+            DuplikatOK = False
         Finally
+            sr.Dispose()
             writer1.Flush()
             writer1.Dispose()
             writer1.Close()
         End Try
         ' Overwrites GWC.InfosTXT with the deduplicated list.
-        My.Computer.FileSystem.MoveFile(Environment.GetEnvironmentVariable("temp").ToString & "\Infos_no_duplicates.txt", GWC.InfosTXT, True)
+        If DuplikatOK Then
+            My.Computer.FileSystem.MoveFile(Environment.GetEnvironmentVariable("temp").ToString & "\Infos_no_duplicates.txt", GWC.InfosTXT, True)
+        Else
+            File.Delete(Environment.GetEnvironmentVariable("temp").ToString & "\Infos_no_duplicates.txt")
+        End If
 
         AnzEinträge = 0
         Dim Pfad As String = GWC.UpdateverzeichnisMitBackShlash & "\"
