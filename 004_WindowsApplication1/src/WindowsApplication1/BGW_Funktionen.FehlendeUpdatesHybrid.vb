@@ -429,7 +429,7 @@ Label:
 
         Dim bgw_online_fehlend As BackgroundWorker = DirectCast(sender_online_fehlend, BackgroundWorker)
         RemoveHandler bgw_online_fehlend.DoWork, AddressOf bgw_ScanSoftware
-        RemoveHandler bgw_online_fehlend.RunWorkerCompleted, AddressOf bgw_Fehlende_Updates_Online_Ende
+        RemoveHandler bgw_online_fehlend.RunWorkerCompleted, AddressOf bgw_Fehlende_Updates_OfflineHybrid_Ende
 
         Tool.ProgressbarAuswählen("continuous", False, 0, 0)
         frmWillkommen2.Text = "Get WSUS Content .NET"
