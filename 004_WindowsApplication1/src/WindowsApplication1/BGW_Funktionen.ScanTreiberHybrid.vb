@@ -16,6 +16,8 @@ Imports System.ComponentModel
 Namespace WindowsApplication1
 Partial Class BGW_Funktionen
 
+    Private HybridTreiberComputer As String
+
     '###########################################################################################################################################################
     '###########################################################################################################################################################
     '###########################################################################################################################################################
@@ -159,6 +161,7 @@ Partial Class BGW_Funktionen
     '###########################################################################################################################################################
     '###########################################################################################################################################################
     Sub ScanTreiberHybrid(ByVal Computer As String, ByVal CopyFromCache As Boolean, ByVal Offline As Boolean)
+        HybridTreiberComputer = Computer
 
         ' Austausch carries the scan parameters to the worker. Counters are reset so progress
         ' starts at zero for this scan.
@@ -189,8 +192,10 @@ Partial Class BGW_Funktionen
                     Dim key_UpdatesVerzögert As RegistryKey = hklm_Remote.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
                     ' Feature updates on the remote PC are deferred by 365 days while the driver
                     ' scan runs, so the scan does not surface a feature upgrade. The value is
-                    ' written as a string, not a DWORD.
-                    key_UpdatesVerzögert.SetValue("DeferFeatureUpdatesPeriodInDays", UpdatesVerzögernNachWievielenTagen, Microsoft.Win32.RegistryValueKind.String)
+                    ' written as a DWORD.
+                    key_UpdatesVerzögert.SetValue("DeferFeatureUpdatesPeriodInDays", UpdatesVerzögernNachWievielenTagen, Microsoft.Win32.RegistryValueKind.DWord)
+                    key_UpdatesVerzögert.Close()
+                    hklm_Remote.Close()
 
                 End If
             Catch ex As Exception
@@ -248,7 +253,9 @@ Partial Class BGW_Funktionen
                     Dim UpdatesVerzögernNachWievielenTagen As String = "365"
                     Dim hklm_Remote As RegistryKey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + Computer)
                     Dim key_UpdatesVerzögert As RegistryKey = hklm_Remote.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
-                    key_UpdatesVerzögert.SetValue("DeferFeatureUpdatesPeriodInDays", UpdatesVerzögernNachWievielenTagen, Microsoft.Win32.RegistryValueKind.String)
+                    key_UpdatesVerzögert.SetValue("DeferFeatureUpdatesPeriodInDays", UpdatesVerzögernNachWievielenTagen, Microsoft.Win32.RegistryValueKind.DWord)
+                    key_UpdatesVerzögert.Close()
+                    hklm_Remote.Close()
 
                 End If
             Catch ex As Exception
@@ -277,16 +284,21 @@ Partial Class BGW_Funktionen
         RemoveHandler bgw_treiber_scannen.ProgressChanged, AddressOf bgw_TreiberEntpacken_Fortschritt
         RemoveHandler bgw_treiber_scannen.RunWorkerCompleted, AddressOf bgw_TreiberEntpacken_Ende
 
-        If LCase(Austausch.Computer) <> LCase(My.Computer.Name) Then
+        Dim ZielComputer As String = Austausch.Computer
+        If HybridTreiberComputer <> "" Then ZielComputer = HybridTreiberComputer
+        HybridTreiberComputer = ""
+        If LCase(ZielComputer) <> LCase(My.Computer.Name) Then
             Try
                 If Austausch.Updateserver = "Default" Or Austausch.Updateserver = "WindowsUpdate" Then
-                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s -d \\" + Austausch.Computer + " net.exe start remoteregistry")
-                    Dim hklm_Remote As RegistryKey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + Austausch.Computer)
+                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s -d \\" + ZielComputer + " net.exe start remoteregistry")
+                    Dim hklm_Remote As RegistryKey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + ZielComputer)
                     Dim key_UpdatesVerzögert As RegistryKey = hklm_Remote.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
                     ' Sets the deferral back to 0 days once the offline pass has finished. The
                     ' same guard on server and computer applies, so only machines that received
                     ' the 365-day value are reset.
-                    key_UpdatesVerzögert.SetValue("DeferFeatureUpdatesPeriodInDays", "0", Microsoft.Win32.RegistryValueKind.String)
+                    key_UpdatesVerzögert.SetValue("DeferFeatureUpdatesPeriodInDays", "0", Microsoft.Win32.RegistryValueKind.DWord)
+                    key_UpdatesVerzögert.Close()
+                    hklm_Remote.Close()
                 End If
             Catch ex As Exception
                 Tool.EventLog(ex.Message.ToString)
