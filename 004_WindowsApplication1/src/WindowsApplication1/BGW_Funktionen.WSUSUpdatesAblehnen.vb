@@ -346,6 +346,7 @@ Partial Class BGW_Funktionen
             ' An exception stops the loop, and updates declined before it stay declined.
             MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
             Tool.EventLog(ex.Message.ToString)
+            Throw
         Finally
 
         End Try
@@ -363,8 +364,10 @@ Partial Class BGW_Funktionen
         RemoveHandler rp.RunWorkerCompleted, AddressOf bgw_WSUS_Updates_ablehnen_Schritt_3_Ende
 
         ' Steps 1 and 2 add to this list, so it has to be created again before another run.
-        GefundeneElementeSuchmuster = Nothing
-        frmWillkommen2.lbAblehnungGefunden.Items.Clear()
+        If e.Error Is Nothing Then
+            GefundeneElementeSuchmuster = Nothing
+            frmWillkommen2.lbAblehnungGefunden.Items.Clear()
+        End If
 
         'Deklarationsspeicher löschen
         Ablehnung = Nothing
@@ -376,7 +379,9 @@ Partial Class BGW_Funktionen
         Tool.SperreStartmenüAufheben()
         TaskbarAnzeige("wua", "ende", 0, 0)
         Tool.SperreStartmenüAufheben()
-        MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1425), MsgBoxStyle.SystemModal, "Information")
+        If e.Error Is Nothing Then
+            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 1425), MsgBoxStyle.SystemModal, "Information")
+        End If
     End Sub
 #End Region
 End Class
