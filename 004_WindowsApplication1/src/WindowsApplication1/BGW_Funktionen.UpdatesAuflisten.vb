@@ -509,17 +509,16 @@ Partial Class BGW_Funktionen
             For Each t As IUpdate In s
                 updates = t.GetSummaryPerComputerTargetGroup
                 For Each summary As IUpdateSummary In updates
-                    ' Called once per target group summary, so the same update ID is passed
-                    ' several times.
+                    ' Called once for each update that has at least one target group summary.
                     DBAbfrage.DateienErmitteln(t.Id.UpdateId.ToString)
                     Zaehler += 1
+                    Exit For
                 Next
             Next
         Catch ex As System.Exception
-            ' End stops the whole process at once, so the completion handler never runs after an
-            ' error.
+            ' The error is shown to the user and the completion handler still runs afterwards.
             System.Console.WriteLine("An error occured:" & vbCrLf & "Error text: " & ex.Message & vbCrLf & "Stack trace: " & ex.StackTrace & vbCrLf)
-            End
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         Finally
         End Try
         s = Nothing
