@@ -163,11 +163,12 @@ Partial Friend Class BGW_Funktionen
 
     Private Sub bgw_DBAbfrage_UpdateID_Ende(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
-        RemoveHandler worker.DoWork, AddressOf bgw_DBAbfrage
-        RemoveHandler worker.RunWorkerCompleted, AddressOf bgw_DBAbfrage_Ende
+        RemoveHandler worker.DoWork, AddressOf bgw_DBAbfrage_UpdateID
+        RemoveHandler worker.RunWorkerCompleted, AddressOf bgw_DBAbfrage_UpdateID_Ende
 
         Tool.ProgressbarAuswählen("continuous", False, 0, 0)
 
+        If e.Error Is Nothing AndAlso System.IO.File.Exists(Environment.GetEnvironmentVariable("temp").ToString & "\Auflistung_WSUS.txt") Then
         Using MyReader As New Microsoft.VisualBasic.FileIO.  _
         TextFieldParser(Environment.GetEnvironmentVariable("temp").ToString & "\Auflistung_WSUS.txt")
 
@@ -186,6 +187,7 @@ Partial Friend Class BGW_Funktionen
                 End With
             Loop
         End Using
+        End If
 
         frmWillkommen2.Label134.Text = GWC.UpdateverzeichnisOhneBackshlash
         frmWillkommen2.lblWSUSServer.Text = GWC.WSUSServer
