@@ -75,14 +75,14 @@ Partial Class BGW_Funktionen
                     ' cannot be created while one exists.
                     objInputParameters("Type") = 0
                     objOutputParameters = objShares.InvokeMethod("Create", objInputParameters, Nothing)
-                    If Convert.ToUInt32(objOutputParameters.Properties("ReturnValue").Value) <> 0 Then
+                    If Convert.ToUInt32(objOutputParameters.Properties("ReturnValue").Value) = 0 Then
                         Austausch_Modulübergreifend.Freigabe = ""
                         Austausch_Modulübergreifend.Freigabe = "\\" & My.Computer.Name & "\" & NeueFreigabe
 
                         Austausch_Modulübergreifend.StatusHinweisZugriffsberechtigung = True
-                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 788))
-                    Else
                         Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 789))
+                    Else
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 788))
                     End If
                 End If
 
@@ -109,6 +109,7 @@ Partial Class BGW_Funktionen
             TempVerz = System.Environment.GetEnvironmentVariable("temp").ToString() & "\" & UniqueTempDirName
         ElseIf GWC.Installationsart = "2" Then
             TempVerz = System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786))
+            If GWC.IsRemoteInstallation = True Then TempVerz = sUNCsharePath
         End If
         ' TempVerz is only set for Installationsart "0", "1" or "2". Any other value gives a null
         ' path, and this constructor throws outside any Try.
