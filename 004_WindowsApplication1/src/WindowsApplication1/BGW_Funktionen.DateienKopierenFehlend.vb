@@ -155,9 +155,10 @@ Partial Class BGW_Funktionen
             Dim Pfad_freigeben As String = Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786))
             Dim Freigabebezeichnung As String = "GWC"
             Dim Beschreibung As String = SpracheGUI.GetText(SpracheDiesesSystem, 787)
-            ' Spaces are replaced only in the path that gets shared. Pfad, which is used for
-            ' copying, keeps the original name.
+            ' Spaces are replaced in the path that gets shared. Pfad, which is used for
+            ' copying, takes the same name.
             If InStr(1, Pfad_freigeben, " ", CompareMethod.Text) > 0 Then Pfad_freigeben = Replace(Pfad_freigeben, " ", "_", 1, -1, CompareMethod.Binary)
+            Pfad = Pfad_freigeben
             ' Kopierquelle als Netzfreigabe teilen für den Client
             Try
                 Dim MeinOrdner As New DirectoryInfo(Pfad_freigeben)
@@ -179,9 +180,9 @@ Partial Class BGW_Funktionen
                         Austausch_Modulübergreifend.Freigabe = ""
                         Austausch_Modulübergreifend.Freigabe = "\\" & My.Computer.Name & "\" & Freigabebezeichnung
                         Austausch_Modulübergreifend.StatusHinweisZugriffsberechtigung = True
-                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 788))
-                    Else
                         Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 789))
+                    Else
+                        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 788))
                     End If
                 End If
                 ' Deletes files in all subfolders but leaves the folders. Files that cannot be
@@ -303,8 +304,8 @@ Partial Class BGW_Funktionen
             End If
             Tool.DateienFürInstallationKopieren(My.Application.Info.DirectoryPath, MeinOrdnerPfad6.ToString)
             If File.Exists(My.Application.Info.DirectoryPath + "\Autologon.exe") = False Then
-                MsgReturn = MsgBox(Path.GetFileName(Datei) + SpracheGUI.GetText(SpracheDiesesSystem, 584), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
-                Tool.EventLog(Path.GetFileName(Datei) + SpracheGUI.GetText(SpracheDiesesSystem, 584))
+                MsgReturn = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 584), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+                Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 584))
             End If
             ' Mode "1" keeps the set in the temp folder. The registry records the folder and the
             ' desktop shortcut path.
@@ -438,8 +439,9 @@ Partial Class BGW_Funktionen
         ' The range is shifted instead of the value, and the filled share equals Anzahl /
         ' GesamtAnzahl. For example, with a total of 10 and a count of 3, the range is 7 to 17
         ' with a value of 10, which is 30 %.
-        frmWillkommen2.pgrHauptContinous.Maximum = Austausch.GesamtAnzahl + (Austausch.GesamtAnzahl - Austausch.Anzahl) 'Damit immer eine Veränderung stattfindet, wird er Text auch angepasst.
-        frmWillkommen2.pgrHauptContinous.Minimum = Austausch.GesamtAnzahl - Austausch.Anzahl
+        Dim iAnzahl As Integer = Math.Min(CInt(Austausch.Anzahl), CInt(Austausch.GesamtAnzahl))
+        frmWillkommen2.pgrHauptContinous.Maximum = Austausch.GesamtAnzahl + (Austausch.GesamtAnzahl - iAnzahl) 'Damit immer eine Veränderung stattfindet, wird er Text auch angepasst.
+        frmWillkommen2.pgrHauptContinous.Minimum = Austausch.GesamtAnzahl - iAnzahl
         frmWillkommen2.pgrHauptContinous.Value = Austausch.GesamtAnzahl
     End Sub
 End Class
