@@ -160,15 +160,19 @@ Partial Class BGW_Funktionen
                 End If
 
 
-                Dim remoteMachineNameRegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Austausch.Computer)
+                Using remoteMachineNameRegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Austausch.Computer)
 
-                ' CreateSubKey opens the key or creates it. Both deferral periods become "0" as
-                ' string values, so updates are offered without delay.
-                Dim remoteMachineSubRegKey As Microsoft.Win32.RegistryKey = remoteMachineNameRegKey.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
+                ' CreateSubKey opens the key or creates it. Both deferral periods become 0 as
+                ' DWORD values, so updates are offered without delay.
+                Using remoteMachineSubRegKey As Microsoft.Win32.RegistryKey = remoteMachineNameRegKey.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
 
-                remoteMachineSubRegKey.SetValue("DeferFeatureUpdatesPeriodInDays", "0", Microsoft.Win32.RegistryValueKind.String)
+                remoteMachineSubRegKey.SetValue("DeferFeatureUpdatesPeriodInDays", 0, Microsoft.Win32.RegistryValueKind.DWord)
 
-                remoteMachineSubRegKey.SetValue("DeferQualityUpdatesPeriodInDays", "0", Microsoft.Win32.RegistryValueKind.String)
+                remoteMachineSubRegKey.SetValue("DeferQualityUpdatesPeriodInDays", 0, Microsoft.Win32.RegistryValueKind.DWord)
+
+                End Using
+
+                End Using
 
             End If
 
@@ -261,6 +265,8 @@ Nein:
         '!!!!!!!!! Updates.csv erzeugen und ablegen !!!!!!!!!!!!!!!!!!!!!!
         If Austausch_Modulübergreifend.IsDeutschesOS = False Then
 
+            Dim SW As System.IO.StreamWriter = Nothing
+
             Try
 
                 '###################################################################################################################################
@@ -287,7 +293,7 @@ Nein:
 
                 ' The file is opened for appending, so earlier content of UpdatesCSV stays and new
                 ' lines go after it.
-                Dim SW As New System.IO.StreamWriter(GWC.UpdatesCSV, True, System.Text.Encoding.UTF8)
+                SW = New System.IO.StreamWriter(GWC.UpdatesCSV, True, System.Text.Encoding.UTF8)
 
                 Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(GWC.InfosTXT)
 
@@ -481,6 +487,8 @@ Nein2:
                 End If
 
             Catch ex As Exception
+
+                If SW IsNot Nothing Then SW.Dispose()
 
                 ' Any failure in the non-German branch shows the message and sets ErsterStart to
                 ' 1.
