@@ -68,6 +68,7 @@ Partial Friend Class BGW_Funktionen
             ' Meldung ausgeben, in folgendem Verzeichnis wurde nichts gefunden
             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 534) & Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & SpracheGUI.GetText(SpracheDiesesSystem, 535), MsgBoxStyle.SystemModal Or MsgBoxStyle.Information, "Information")
             Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 533) & Path.GetDirectoryName(GWC.UpdateverzeichnisMitBackShlash) & SpracheGUI.GetText(SpracheDiesesSystem, 535))
+            GWC.IsRunnningTask = False
             frmWillkommen2.Show()
         Else
             ' A new worker is created for each call. Its handlers are removed again when it
@@ -148,13 +149,14 @@ Partial Friend Class BGW_Funktionen
             Austausch.GesamtAnzahl = Gesamtzahl
 
             ' A row with fewer than 22 fields, such as the one-field placeholder row, throws at
-            ' currentRow(21), and this Catch ends the whole check pass without a message.
+            ' currentRow(21); the error is logged and the next row is checked.
             Try
                 Using parser As New TextFieldParser(GWC.InfosTXT)
                     parser.TextFieldType = FieldType.Delimited
                     parser.SetDelimiters(";")
                     While parser.EndOfData = False
                         currentRow = parser.ReadFields()
+                        Try
                         ' sort 0=update_ID;  1=nummer;  2='Beschreibung_US';  3=Beschreibung_DE;  4=Sprache;  5=Datei_Name;  6=Dateigröße;  7=Datum_Veröffentlichung;  8=Links_More_Info;  9=Links_Bestellmöglichkeit;  10=Links;  11=Bezugsquellenname;  12=Bezugsquellenverweis;  13=Freigabe:;  14=Virenscan;  15=Sprache_DE;  16=Freigabe_DE;  17=Update_Klasse;  18=Kategorien;  19=Produkte;  20=Superseded_Name;  21=SHA1;  22=SHA256;  23=Update_ID_Package;  24=Download_Link
                         Datei = currentRow(21)
                         Dateiname = Tool.SHA1(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.GetFileName(currentRow(5)))).ToLower
@@ -169,15 +171,18 @@ Partial Friend Class BGW_Funktionen
                                     Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 821) & Dateiname)
                                 End If
                                 If File.Exists(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.GetFileNameWithoutExtension(currentRow(5)))) & ".msi") = True Then
-                                    Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 816) & Path.GetFileNameWithoutExtension(currentRow(5) & ".msi"))
+                                    Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 816) & Path.GetFileNameWithoutExtension(currentRow(5)) & ".msi")
                                 End If
                                 If File.Exists(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.Combine(GWC.UpdateverzeichnisMitBackShlash, Path.GetFileNameWithoutExtension(currentRow(5)))) & ".msp") = True Then
-                                    Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 816) & Path.GetFileNameWithoutExtension(currentRow(5) & ".msp"))
+                                    Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 816) & Path.GetFileNameWithoutExtension(currentRow(5)) & ".msp")
                                 End If
                             Catch ex As Exception
                                 Tool.EventLog(ex.Message.ToString)
                             End Try
                         End If
+                        Catch ex As Exception
+                            Tool.EventLog(ex.Message.ToString)
+                        End Try
                         ' Forces at least 25 ms per recorded row, so 2000 rows take at least 50
                         ' seconds before the folder pass starts.
                         Thread.Sleep(25)
@@ -188,6 +193,7 @@ Partial Friend Class BGW_Funktionen
                     End While
                 End Using
             Catch ex As Exception
+                Tool.EventLog(ex.Message.ToString)
             End Try
 
 
@@ -231,6 +237,7 @@ Partial Friend Class BGW_Funktionen
                         ' its name, which marks it as handled.
                         Using swe = New StreamWriter(GWC.ExcludeTXT, True)
 
+                            Dim ExtraPack As DirectoryInfo = Nothing
                             Try
 
                                 Dim OutFile As StringBuilder = New StringBuilder("", 0, 0, 0)
@@ -238,8 +245,9 @@ Partial Friend Class BGW_Funktionen
 
                                 ' A fresh random folder per cab keeps extracted names from
                                 ' different cabs from colliding.
-                                Dim ExtraPack As New DirectoryInfo(Environment.GetEnvironmentVariable("temp").ToString & "\" & Path.GetRandomFileName())
+                                ExtraPack = New DirectoryInfo(Environment.GetEnvironmentVariable("temp").ToString & "\" & Path.GetRandomFileName())
                                 ExtraPack.Create()
+                                Dateiendung = ""
 
                                 Dim infile As New FileInfo(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, file.Name))
                                 My.Computer.FileSystem.CopyFile(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, file.Name), ExtraPack.ToString & "\" & Path.GetFileName(file.ToString), True)
@@ -302,6 +310,12 @@ Partial Friend Class BGW_Funktionen
                                 swe.Dispose()
                                 swe.Close()
                             Catch ex As Exception
+                                If ExtraPack IsNot Nothing Then
+                                    Try
+                                        ExtraPack.Delete(True)
+                                    Catch
+                                    End Try
+                                End If
                                 swe.Dispose()
                                 swe.Close()
                             End Try
@@ -425,6 +439,14 @@ Partial Friend Class BGW_Funktionen
         RemoveHandler bgw.DoWork, AddressOf bgw_VerzeichnisAufbereiten
         RemoveHandler bgw.ProgressChanged, AddressOf bgw_VerzeichnisAufbereiten_Fortschritt
         RemoveHandler bgw.RunWorkerCompleted, AddressOf bgw_VerzeichnisAufbereiten_Ende
+
+        If e.Error IsNot Nothing Then
+            Tool.EventLog(e.Error.Message.ToString)
+            frmWillkommen2.Text = "Get WSUS Content .NET"
+            TaskbarAnzeige("wua", "ende", 0, 0)
+            Tool.SperreStartmenüAufheben()
+            Exit Sub
+        End If
 
         If GWC.AktionVorher <> "express_modus" Then
             frmWillkommen2.Text = "Get WSUS Content .NET"
