@@ -61,6 +61,8 @@ Module Module1
         oShortcut = oWShell.CreateShortcut(sLinkFile)
 
         oShortcut.TargetPath = sTargetFile
+        oShortcut.Arguments = sArguments
+        oShortcut.Description = sDescription
         ' 1 opens the target in a normal window.
         oShortcut.WindowStyle = 1
         ' ",0" takes the first icon stored in the target file.
@@ -68,6 +70,7 @@ Module Module1
         oShortcut.WorkingDirectory = sWorkingDir
         ' Nothing is written to disk until Save runs.
         oShortcut.Save()
+        CreateShortcut = True
 
     End Function
 
