@@ -241,18 +241,18 @@ Partial Public Class Startmenue_Instanz
                                 TestLaufwerk = Buchstabe.ToString & ":"
                                 Dim ISO As New FileInfo(TestLaufwerk & "\sources\Install.wim")
 
-                                ' This compares last access times, not write times. A result of
-                                ' zero or less means the copy was accessed no later than the disc
+                                ' This compares last write times. A result of
+                                ' zero or less means the copy was written no later than the disc
                                 ' file, so the option is shown and stays selectable. A positive
                                 ' result means the copy is newer, so the option is forced on and
                                 ' locked, and the scan stops at that drive. For example, a copy
-                                ' accessed at 10:00 against a disc file accessed at 09:00 gives a
+                                ' written at 10:00 against a disc file written at 09:00 gives a
                                 ' positive result and the locked state.
-                                If Date.Compare(ISOModifiziert.LastAccessTime, ISO.LastAccessTime) <= 0 Then
+                                If Date.Compare(ISOModifiziert.LastWriteTime, ISO.LastWriteTime) <= 0 Then
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = True
                                 End If
-                                If Date.Compare(ISOModifiziert.LastAccessTime, ISO.LastAccessTime) > 0 Then
+                                If Date.Compare(ISOModifiziert.LastWriteTime, ISO.LastWriteTime) > 0 Then
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Checked = True
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = False
@@ -260,9 +260,11 @@ Partial Public Class Startmenue_Instanz
                                 End If
                             End If
                         Next
-                        frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
-                        frmWillkommen2.optProduktDVDbereitsKopiert.Checked = True
-                        frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = True
+                        If TestLaufwerk = "" Then
+                            frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
+                            frmWillkommen2.optProduktDVDbereitsKopiert.Checked = True
+                            frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = True
+                        End If
                     End If
 
                     ' This is the same check for an Install.esd image. When both image types
@@ -278,11 +280,11 @@ Partial Public Class Startmenue_Instanz
                                 TestLaufwerk = Buchstabe.ToString & ":"
                                 Dim ISO As New FileInfo(TestLaufwerk & "\sources\Install.esd")
 
-                                If Date.Compare(ISOModifiziert.LastAccessTime, ISO.LastAccessTime) <= 0 Then
+                                If Date.Compare(ISOModifiziert.LastWriteTime, ISO.LastWriteTime) <= 0 Then
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = True
                                 End If
-                                If Date.Compare(ISOModifiziert.LastAccessTime, ISO.LastAccessTime) > 0 Then
+                                If Date.Compare(ISOModifiziert.LastWriteTime, ISO.LastWriteTime) > 0 Then
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Checked = True
                                     frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = False
@@ -291,9 +293,11 @@ Partial Public Class Startmenue_Instanz
                             End If
 
                         Next
-                        frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
-                        frmWillkommen2.optProduktDVDbereitsKopiert.Checked = True
-                        frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = True
+                        If TestLaufwerk = "" Then
+                            frmWillkommen2.optProduktDVDbereitsKopiert.Visible = True
+                            frmWillkommen2.optProduktDVDbereitsKopiert.Checked = True
+                            frmWillkommen2.optProduktDVDbereitsKopiert.Enabled = True
+                        End If
                     End If
 
                     ' If the windir variable is unset, GetEnvironmentVariable returns Nothing and
@@ -1719,11 +1723,12 @@ Partial Public Class Startmenue_Instanz
                 Case "programmverzeichnis_öffnen"
 
                     ' The stored install path is read twice and its last character is dropped, so
-                    ' "D:\Tools\GWC\" becomes "D:\Tools\GWC". The read sits outside the Try. An
-                    ' empty value gives a length of -1, Left throws, and the outer Catch skips
-                    ' both Process.Start and SperreStartmenüAufheben.
-                    Dim RegInstallationspfad As String = Left(Tool.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad"), Len(Tool.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad")) - 1)
+                    ' "D:\Tools\GWC\" becomes "D:\Tools\GWC". The read sits inside the Try. An
+                    ' empty value gives a length of -1, Left throws, and the message is shown
+                    ' before SperreStartmenüAufheben runs.
+                    Dim RegInstallationspfad As String
                     Try
+                        RegInstallationspfad = Left(Tool.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad"), Len(Tool.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad")) - 1)
                         System.Diagnostics.Process.Start(RegInstallationspfad)
                     Catch ex As Exception
                         MsgBox(ex.Message.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
@@ -1873,6 +1878,9 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.Label74.Text = SpracheGuiArray(517)
                     frmWillkommen2.Label73.Text = SpracheGuiArray(518)
 
+                    frmWillkommen2.cmbSpracheSequenzdatei.Items.Clear()
+                    frmWillkommen2.cmbInstallationsphaseSequenzdatei.Items.Clear()
+
                     frmWillkommen2.cmbSpracheSequenzdatei.Items.Add(SpracheGUI.GetText(SpracheDiesesSystem, 533))
 
                     For Each myCultures In CultureInfo.GetCultures(CultureTypes.AllCultures)
@@ -1961,17 +1969,25 @@ Partial Public Class Startmenue_Instanz
 
                     ' Only DEU and ENU open a document. Any other system language opens nothing
                     ' but still reaches SperreStartmenüAufheben. A missing PDF throws, and the
-                    ' outer Catch then skips that call.
-                    If GWC.SpracheDiesesSystem = "DEU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "Handbuch.pdf"))
-                    If GWC.SpracheDiesesSystem = "ENU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "Readme.pdf"))
+                    ' message is shown before that call.
+                    Try
+                        If GWC.SpracheDiesesSystem = "DEU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "Handbuch.pdf"))
+                        If GWC.SpracheDiesesSystem = "ENU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "Readme.pdf"))
+                    Catch ex As Exception
+                        MsgBox(ex.Message.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
+                    End Try
                     Tool.SperreStartmenüAufheben()
 
                 Case "Kurzanleitung"
 
                     ' The quick guide follows the same rule as the manual, with only DEU or ENU
                     ' opening a file.
-                    If GWC.SpracheDiesesSystem = "DEU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "1031.pdf"))
-                    If GWC.SpracheDiesesSystem = "ENU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "1033.pdf"))
+                    Try
+                        If GWC.SpracheDiesesSystem = "DEU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "1031.pdf"))
+                        If GWC.SpracheDiesesSystem = "ENU" Then System.Diagnostics.Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "1033.pdf"))
+                    Catch ex As Exception
+                        MsgBox(ex.Message.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
+                    End Try
                     Tool.SperreStartmenüAufheben()
 
                 Case "Anderer_Benutzer"
