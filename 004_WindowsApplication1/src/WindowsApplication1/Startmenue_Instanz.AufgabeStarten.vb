@@ -80,10 +80,10 @@ Partial Public Class Startmenue_Instanz
                     frmWillkommen2.Label23.Text = SpracheGuiArray(706)
                     frmWillkommen2.Label24.Text = SpracheGuiArray(707)
                     frmWillkommen2.GroupBox7.Text = SpracheGuiArray(708)
-                    ' This compares strings, not numbers. OSVersion "6.2.9200..." gives "6.2",
-                    ' which is greater than "6.1", so the WADK texts are used. "6.1.7601..." gives
-                    ' "6.1", so the WAIK texts stay.
-                    If Not Left(My.Computer.Info.OSVersion.ToString, 3) > "6.1" Then
+                    ' This compares version numbers. OSVersion "6.2.9200..." or "10.0..." is 6.2
+                    ' or higher, so the WADK texts are used. "6.1.7601..." is below 6.2, so the
+                    ' WAIK texts stay.
+                    If New Version(My.Computer.Info.OSVersion).CompareTo(New Version(6, 2)) < 0 Then
                         frmWillkommen2.optLokalesDISM.Text = SpracheGuiArray(709)
                         frmWillkommen2.optWAIKnutzen.Text = SpracheGuiArray(710)
                         frmWillkommen2.Label39.Text = SpracheGuiArray(711)
@@ -95,7 +95,7 @@ Partial Public Class Startmenue_Instanz
                         frmWillkommen2.Label39.Text = Replace(SpracheGuiArray(711), "WAIK", "WADK")
                     End If
                     frmWillkommen2.Label15.Text = SpracheGuiArray(712)
-                    If Not Left(My.Computer.Info.OSVersion.ToString, 3) > "6.1" Then
+                    If New Version(My.Computer.Info.OSVersion).CompareTo(New Version(6, 2)) < 0 Then
                         frmWillkommen2.LinkLabel4.Text = SpracheGuiArray(713)
                     Else
                         frmWillkommen2.LinkLabel4.Text = Replace(SpracheGuiArray(713), "WAIK", "WADK")
@@ -141,6 +141,9 @@ Partial Public Class Startmenue_Instanz
                     If frmWillkommen2.optOfficeDVDVerzeichnis.Checked Then
                         If frmWillkommen2.txtVerzeichnisOffice.Text = "" Then
                             MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 1091), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
+                            GWC.IsRunnningTask = False
+                            frmWillkommen2.btnZurück.Enabled = True
+                            frmWillkommen2.btnWeiter.Enabled = True
                             Exit Sub
                         End If
 
@@ -368,12 +371,18 @@ Partial Public Class Startmenue_Instanz
                     If GWC.Installationsart = 0 Then
                         If frmWillkommen2.cmbAuswahlUSBStick.Text = "" Then
                             MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 437), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
+                            GWC.IsRunnningTask = False
+                            frmWillkommen2.btnZurück.Enabled = True
+                            frmWillkommen2.btnWeiter.Enabled = True
                             Exit Sub
                         Else
                             Dim infoVerzeichnis As New IO.DirectoryInfo(frmWillkommen2.cmbAuswahlUSBStick.Text)
                             If infoVerzeichnis.Exists = False Then
                                 MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 1104), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
                                 infoVerzeichnis = Nothing
+                                GWC.IsRunnningTask = False
+                                frmWillkommen2.btnZurück.Enabled = True
+                                frmWillkommen2.btnWeiter.Enabled = True
                                 Exit Sub
                             Else
                                 Tool.RegSchreiben("Software\Solvaren\GWC.NET", "USB-Stick", frmWillkommen2.cmbAuswahlUSBStick.Text)
@@ -583,6 +592,9 @@ Partial Public Class Startmenue_Instanz
                     If frmWillkommen2.txtKB.Text.ToString = "" Then
                         Dim antwort = MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 464), MsgBoxStyle.Information, "Information")
                         Tool.EventLog([SpracheGUI].GetText(SpracheDiesesSystem, 465))
+                        GWC.IsRunnningTask = False
+                        frmWillkommen2.btnZurück.Enabled = True
+                        frmWillkommen2.btnWeiter.Enabled = True
                         Exit Sub
                     Else
                         ' The KB numbers are split on commas. Each numeric part starts its own
@@ -724,9 +736,9 @@ Partial Public Class Startmenue_Instanz
                         Dim DateiExplorerErstellt As Boolean = True
 
                         ' In portable mode, a path containing spaces shows message 846 and skips
-                        ' creating the share, unless a file exists at the underscored path.
+                        ' creating the share, unless a folder exists at the underscored path.
                         If GWC.IsPortable Then
-                            If File.Exists(Ordner) = False Then
+                            If Directory.Exists(Ordner) = False Then
                                 If InStr(1, Verzeichnis, " ", CompareMethod.Text) > 0 Then
                                     MsgBox(Verzeichnis & vbCr & vbCr & [SpracheGUI].GetText(SpracheDiesesSystem, 846), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
                                     DateiExplorerErstellt = False
@@ -972,8 +984,8 @@ Partial Public Class Startmenue_Instanz
                         ' The two lists differ only in their language-specific files. DEU also
                         ' needs langpack_x86.exe and SCRIPTDE.CAB, while ENU needs SCRIPTEN.CAB
                         ' instead. Other languages skip the file check.
-                        Variable1 = New String() {"BRANDING.CAB", "CRLUPD.CAB", "dotnet_x86.exe", "ie6setup.exe", "IEEXINST.CAB", "IEEXINST.CAB", "IEW2K_1.CAB", "IEW2K_2.CAB", "IEW2K_2.CAB", "IEW2K_3.CAB", "IEW2K_4.CAB", "langpack_x86.exe", "MAILNEWS.CAB", "MPLAY2U.CAB", "msvcp60.dll", "OEEXCEP.CAB", "READfrmWillkommen2.CAB", "SCRIPTDE.CAB", "WAB.CAB", "windowsupdateagent30-x64.exe", "WindowsUpdateAgent30-x86.exe", "WinInstaller31.exe", "qchain.exe"}
-                        Variable2 = New String() {"BRANDING.CAB", "CRLUPD.CAB", "dotnet_x86.exe", "ie6setup.exe", "IEEXINST.CAB", "IEEXINST.CAB", "IEW2K_1.CAB", "IEW2K_2.CAB", "IEW2K_2.CAB", "IEW2K_3.CAB", "IEW2K_4.CAB", "MAILNEWS.CAB", "MPLAY2U.CAB", "msvcp60.dll", "OEEXCEP.CAB", "READfrmWillkommen2.CAB", "SCRIPTEN.CAB", "WAB.CAB", "windowsupdateagent30-x64.exe", "WindowsUpdateAgent30-x86.exe", "WinInstaller31.exe", "qchain.exe"}
+                        Variable1 = New String() {"BRANDING.CAB", "CRLUPD.CAB", "dotnet_x86.exe", "ie6setup.exe", "IEEXINST.CAB", "IEEXINST.CAB", "IEW2K_1.CAB", "IEW2K_2.CAB", "IEW2K_2.CAB", "IEW2K_3.CAB", "IEW2K_4.CAB", "langpack_x86.exe", "MAILNEWS.CAB", "MPLAY2U.CAB", "msvcp60.dll", "OEEXCEP.CAB", "README.CAB", "SCRIPTDE.CAB", "WAB.CAB", "windowsupdateagent30-x64.exe", "WindowsUpdateAgent30-x86.exe", "WinInstaller31.exe", "qchain.exe"}
+                        Variable2 = New String() {"BRANDING.CAB", "CRLUPD.CAB", "dotnet_x86.exe", "ie6setup.exe", "IEEXINST.CAB", "IEEXINST.CAB", "IEW2K_1.CAB", "IEW2K_2.CAB", "IEW2K_2.CAB", "IEW2K_3.CAB", "IEW2K_4.CAB", "MAILNEWS.CAB", "MPLAY2U.CAB", "msvcp60.dll", "OEEXCEP.CAB", "README.CAB", "SCRIPTEN.CAB", "WAB.CAB", "windowsupdateagent30-x64.exe", "WindowsUpdateAgent30-x86.exe", "WinInstaller31.exe", "qchain.exe"}
 
                         Dim Wert As String
                         Try
@@ -1009,11 +1021,18 @@ Partial Public Class Startmenue_Instanz
                                 Next
                             End If
                         Catch ex As Exception
-
+                            MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 1147), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
+                            GWC.ZusätzlicheKomponentenBereitsVorhanden = False
+                            Tool.RegSchreiben("Software\Solvaren\GWC.NET", "AlteZielsysteme", "0")
+                            frmWillkommen2.txtPfadKomponenten.Text = ""
+                            frmWillkommen2.txtPfadKomponenten.Enabled = False
+                            frmWillkommen2.Button50.Enabled = False
+                            frmWillkommen2.chkKomponentenVorhanden.Checked = False
+                            Exit Sub
                         End Try
 
-                        ' This line is reached when every file was found, when the language is
-                        ' neither DEU nor ENU, or when the check threw an exception.
+                        ' This line is reached when every file was found or when the language is
+                        ' neither DEU nor ENU.
                         GWC.ZusätzlicheKomponentenBereitsVorhanden = True
                         GWC.ZusätzlicheKomponentenBereitsVorhandenPfad = frmWillkommen2.txtPfadKomponenten.Text
                     End If
@@ -1091,12 +1110,13 @@ Partial Public Class Startmenue_Instanz
                     Liste.Sort()
 
 
-                    Dim LeseDatei1 As New StreamWriter(GWC.ExcludeKBTXT, False, System.Text.Encoding.UTF8)
+                    Using LeseDatei1 As New StreamWriter(GWC.ExcludeKBTXT, False, System.Text.Encoding.UTF8)
 
                     Dim x As Integer
                     Dim w As New BGW_Funktionen()
                     Dim Einlesen2 As String
                     For x = 0 To Liste.Count - 1
+                        Einlesen2 = vbNullString
                         LeseDatei1.WriteLine(Liste(x).ToString)
                         ' InfosTXT is reopened and read from the top for every excluded entry.
                         ' Field 1 is matched against the entry, and the file name from field 5 is
@@ -1130,6 +1150,7 @@ Partial Public Class Startmenue_Instanz
                     LeseDatei1.Flush()
                     LeseDatei1.Dispose()
                     LeseDatei1.Close()
+                    End Using
 
                     MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 1074), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
 
@@ -1479,7 +1500,7 @@ Partial Public Class Startmenue_Instanz
                     End If
 
                     If frmWillkommen2.txtPasswortFehlend.Text = "" Then
-                        MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 1156).ToString, MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
+                        MsgBox([SpracheGUI].GetText(SpracheDiesesSystem, 1157).ToString, MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
                         GWC.IsRunnningTask = False
                         frmWillkommen2.btnZurück.Enabled = True
                         frmWillkommen2.btnWeiter.Enabled = True
