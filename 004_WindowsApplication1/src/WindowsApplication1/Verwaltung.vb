@@ -75,7 +75,7 @@ Public Class Verwaltung
                         ' Only Datei is lowercased; the file name from field index 5 is compared
                         ' as stored, so it must be lowercase in Infos.txt to match.
                         If LCase(SourceDatei) = System.IO.Path.GetFileName(fields(5)) Then
-                            If fields(13) = SpracheGUI.GetText(SpracheDiesesSystem, 547) Or fields(12) = SpracheGUI.GetText(SpracheDiesesSystem, 547) Then
+                            If fields(12) = SpracheGUI.GetText(SpracheDiesesSystem, 547) OrElse (fields.Length > 13 AndAlso fields(13) = SpracheGUI.GetText(SpracheDiesesSystem, 547)) Then
                                 DefinitionUpdatesEtc = True
                                 Exit While
                             End If
