@@ -18,8 +18,8 @@ Public Class WMIQuery
         End Try
         Try
             Dim query As New ObjectQuery(e)
-            Dim objRemoterSearcher As New ManagementObjectSearcher(con, query)
-            Dim objRemoteCollection As ManagementObjectCollection = objRemoterSearcher.Get
+            Using objRemoterSearcher As New ManagementObjectSearcher(con, query)
+            Using objRemoteCollection As ManagementObjectCollection = objRemoterSearcher.Get
             For Each objRemotePatchManage As ManagementObject In objRemoteCollection
                 Try
                     ' Only the first result object is read. A missing or null property gives the
@@ -29,6 +29,8 @@ Public Class WMIQuery
                     Return SpracheGUI.GetText(SpracheDiesesSystem, 0)
                 End Try
             Next
+            End Using
+            End Using
         Catch ex As Exception
             Return SpracheGUI.GetText(SpracheDiesesSystem, 0)
         End Try
@@ -55,7 +57,7 @@ Public Class WMIQuery
         Try
             Dim Managementobject As ManagementObjectSearcher = New ManagementObjectSearcher(AbfrageString)
             For Each objremoteobject As ManagementObject In Managementobject.Get()
-                If InStr(objremoteobject("antecedent").ToString, "Disk #" & o, CompareMethod.Text) > 0 Then
+                If InStr(objremoteobject("antecedent").ToString, "Disk #" & o & ",", CompareMethod.Text) > 0 Then
                     ' The dependent path ends like Win32_LogicalDisk.DeviceID="C:", so the part
                     ' after "=" is "C:" with its quotes.
                     Dim Ergebnis As String = objremoteobject("dependent")
