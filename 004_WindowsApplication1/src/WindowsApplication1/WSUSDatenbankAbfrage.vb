@@ -26,7 +26,7 @@ Public Class WSUSDatenbankAbfrage
         Dim MsgBoxTimeOut As Integer = 1000
         Balloon.NotifyBalloon(TraymessageBox, "Information", SpracheGUI.GetText(SpracheDiesesSystem, 733) & My.Computer.Name, Balloon.BalloonMessageType.Info, MsgBoxTimeOut)
 
-        ' Any exception ends the whole program through End, so the file is then not opened.
+        ' Any exception is shown in a message box, and the file is then not opened.
         Try
             ' The file goes to the current working directory, which need not be the program
             ' folder, and an existing file is overwritten.
@@ -51,9 +51,10 @@ Public Class WSUSDatenbankAbfrage
                 Next
             Next
         Catch ex As Exception
-            End
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
+            Return Nothing
         Finally
-            objSWriter.Close()
+            If objSWriter IsNot Nothing Then objSWriter.Close()
         End Try
         objUpdatesSammlung = Nothing
         objSummary = Nothing
@@ -103,6 +104,7 @@ Public Class WSUSDatenbankAbfrage
         ContentDir = rkKey.GetValue("ContentDir")
         Servername = rkKey.GetValue("SqlServerName")
         Datenbankname = rkKey.GetValue("SqlDatabaseName")
+        rkKey.Close()
 
         ' Versions starting with 6 or 10 use the Windows Internal Database pipe through SqlClient.
         ' Every other version uses OLE DB with the server and database from the registry. The same
@@ -148,9 +150,9 @@ Public Class WSUSDatenbankAbfrage
                 objsqlreader = Nothing
 
                 'Updates sortieren
-                Array.Sort(Updates)
-                ' The array is sorted as strings. Its unused Nothing slots sort first, so the last
-                ' element is the greatest revisionid by text comparison, provided any row was
+                Array.Sort(Updates, New Comparison(Of String)(AddressOf RevisionVergleichen))
+                ' The array is sorted by numeric revisionid. Its unused Nothing slots sort first, so
+                ' the last element is the greatest revisionid, provided any row was
                 ' read.
                 update = (Updates(Updates.Length - 1))
 
@@ -218,10 +220,9 @@ Public Class WSUSDatenbankAbfrage
                 Dim anzahlSummenDateien As Integer = frmWillkommen2.lbVerstecktKopierenWSUS.Items.Count
                 For i = 0 To Dateien.GetUpperBound(0)
                     ' The content path is ContentDir\WsusContent\<last two hex digits>\<hex
-                    ' digest>.<last three characters of the file name>. For example, digest 0AFF3C
-                    ' with file a.cab gives ContentDir\WsusContent\3C\0AFF3C.cab. A longer
-                    ' extension is cut to its last three characters.
-                    Dim pfad As String = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(i), 2) & "\" & Zusammengebasterl(i) & "." & Right(Dateien(i), 3)
+                    ' digest><extension of the file name>. For example, digest 0AFF3C
+                    ' with file a.cab gives ContentDir\WsusContent\3C\0AFF3C.cab.
+                    Dim pfad As String = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(i), 2) & "\" & Zusammengebasterl(i) & System.IO.Path.GetExtension(Dateien(i))
                     If System.IO.File.Exists(pfad) Then
 
 
@@ -255,7 +256,7 @@ Public Class WSUSDatenbankAbfrage
                 objsqlreader = Nothing
 
                 'Updates sortieren
-                Array.Sort(Updates)
+                Array.Sort(Updates, New Comparison(Of String)(AddressOf RevisionVergleichen))
                 update = (Updates(Updates.Length - 1))
 
                 SQLBefehl = "SELECT [SUSDB].[dbo].[tbBundleDependency].[BundledRevisionID] from [SUSDB].[dbo].[tbBundleDependency] where [SUSDB].[dbo].[tbBundleDependency].[revisionid]='" & update & "'"
@@ -311,7 +312,7 @@ Public Class WSUSDatenbankAbfrage
                 Dim vorhanden As Integer = 0
                 Dim anzahlSummenDateien As Integer = frmWillkommen2.lbVerstecktKopierenWSUS.Items.Count
                 For i = 0 To Dateien.GetUpperBound(0)
-                    Dim pfad As String = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(i), 2) & "\" & Zusammengebasterl(i) & "." & Right(Dateien(i), 3)
+                    Dim pfad As String = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(i), 2) & "\" & Zusammengebasterl(i) & System.IO.Path.GetExtension(Dateien(i))
                     If System.IO.File.Exists(pfad) Then
                         objSWriter.WriteLine(UpdateID.ToString & ";" & Dateien(i))
                         objsw.WriteLine(pfad & ";" & Dateien(i))
@@ -343,7 +344,7 @@ Public Class WSUSDatenbankAbfrage
                 objreader = Nothing
 
                 'Updates sortieren
-                Array.Sort(Updates)
+                Array.Sort(Updates, New Comparison(Of String)(AddressOf RevisionVergleichen))
                 update = (Updates(Updates.Length - 1))
 
                 SQLBefehl = "SELECT [SUSDB].[dbo].[tbBundleDependency].[BundledRevisionID] from [SUSDB].[dbo].[tbBundleDependency] where [SUSDB].[dbo].[tbBundleDependency].[revisionid]='" & update & "'"
@@ -399,7 +400,7 @@ Public Class WSUSDatenbankAbfrage
                 Dim vorhanden As Integer = 0
                 Dim anzahlSummenDateien As Integer = frmWillkommen2.lbVerstecktKopierenWSUS.Items.Count
                 For i = 0 To Dateien.GetUpperBound(0)
-                    Dim pfad As String = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(i), 2) & "\" & Zusammengebasterl(i) & "." & Right(Dateien(i), 3)
+                    Dim pfad As String = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(i), 2) & "\" & Zusammengebasterl(i) & System.IO.Path.GetExtension(Dateien(i))
                     If System.IO.File.Exists(pfad) Then
                         objSWriter.WriteLine(UpdateID.ToString & ";" & Dateien(i))
                         objsw.WriteLine(pfad & ";" & Dateien(i))
@@ -437,6 +438,13 @@ Public Class WSUSDatenbankAbfrage
         End Try
 
         Return Nothing
+    End Function
+
+    ' Orders revision ids by numeric value. Empty slots come first.
+    Private Shared Function RevisionVergleichen(ByVal a As String, ByVal b As String) As Integer
+        If a Is Nothing OrElse b Is Nothing Then Return String.CompareOrdinal(a, b)
+        If a.Length <> b.Length Then Return a.Length.CompareTo(b.Length)
+        Return String.CompareOrdinal(a, b)
     End Function
 
     ''' <summary>
@@ -576,9 +584,9 @@ Public Class WSUSDatenbankAbfrage
             For z = 0 To Dateien.GetUpperBound(0) Step 1
 
 
-                ' For an empty slot, Right gives "", so the path ends in "\WsusContent\\." and
-                ' File.Exists is False.
-                Dateiinfos = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(z), 2) & "\" & Zusammengebasterl(z) & "." & Right(Dateien(z), 3)
+                ' For an empty slot, Right and GetExtension give "", so the path ends in
+                ' "\WsusContent\\" and File.Exists is False.
+                Dateiinfos = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(z), 2) & "\" & Zusammengebasterl(z) & System.IO.Path.GetExtension(Dateien(z))
 
                 If System.IO.File.Exists(Dateiinfos) Then
                     objsw.WriteLine(Dateiinfos & ";" & Dateien(z))
@@ -742,7 +750,7 @@ Public Class WSUSDatenbankAbfrage
 
                 ' The path is built the same way as in DateienErmitteln. Note that the name comes
                 ' first in each line here, the reverse of the other files.
-                Dateiinfos = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(z), 2) & "\" & Zusammengebasterl(z) & "." & Right(Dateien(z), 3)
+                Dateiinfos = ContentDir & "\WsusContent\" & Right(Zusammengebasterl(z), 2) & "\" & Zusammengebasterl(z) & System.IO.Path.GetExtension(Dateien(z))
                 Try
                     ' For the empty trailing slots, ToString on Nothing throws. The inner Catch
                     ' skips those entries, and the loop goes on.
@@ -803,12 +811,11 @@ Public Class WSUSDatenbankAbfrage
             For Each buUpdate As IUpdate In objUpdatesSammlung
                 objSummary = buUpdate.GetSummaryPerComputerTargetGroup()
 
-                ' DateienErmitteln runs once per target group summary, so the same update is
-                ' processed several times. Its lines are appended to Auflistung_WSUS.txt again
-                ' each time.
+                ' DateienErmitteln runs once for each update that has at least one target group
+                ' summary.
                 For Each buZusammenfassung As IUpdateSummary In objSummary
                     DateienErmitteln(buUpdate.Id.UpdateId.ToString())
-
+                    Exit For
                 Next
             Next
         Catch ex As Exception
