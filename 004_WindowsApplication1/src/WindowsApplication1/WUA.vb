@@ -151,6 +151,7 @@ Public Class WUA
                         fields = .ReadFields()
                         If fields(0).ToString = SourceDatei Then
                             If fields(2).ToString = Name Then
+                                Bereich = Nothing
                                 If fields(4) = "sp" Then Bereich = "SP.csv"
                                 If fields(4) = "prereq" Then Bereich = "Prereq.csv"
                                 If fields(4) = "update" Then Bereich = "Install.csv"
