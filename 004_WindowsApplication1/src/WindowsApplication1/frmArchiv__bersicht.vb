@@ -61,7 +61,10 @@ Public Class frmArchiv_Übersicht
             ' On a remote installation the leftover files and their registry entries are left as
             ' they are.
             If Not IsRemoteInstallation Then
-                System.IO.File.Delete(mytools.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
+                Try
+                    System.IO.File.Delete(mytools.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
+                Catch ex As Exception
+                End Try
                 Dim verz As New DirectoryInfo(mytools.RegLesen("Software\Solvaren\GWC.NET", "Temp"))
                 'löschen temp datei im archiv schreiben und Temp variable neu eintragen
                 Try
