@@ -209,7 +209,7 @@ Public Class frmAuswahl_DL_WUA
                             ' Field 8 must parse as a number. Otherwise the loop stops at the
                             ' catch, and the entries added so far stay.
                             lblVol.Text += CDbl(currentRow(8))
-                            lbKopieren.Items.Insert(i, lbGefunden.Items(i))
+                            lbKopieren.Items.Add(lbGefunden.Items(i))
                             Label6.Text = lbKopieren.Items.Count.ToString
 
                         End If
@@ -227,8 +227,8 @@ Public Class frmAuswahl_DL_WUA
     End Sub
 
     ''' <summary>
-    ''' Adds the selected entries. The duplicate check only looks at SelectedIndex, the lowest
-    ''' selected entry.
+    ''' Adds the selected entries. If the lowest selected entry is already listed nothing is added;
+    ''' other selected entries already listed are skipped.
     ''' </summary>
     Private Sub EinträgeÜbernehmen_Einzeln()
         Dim n, nMainLoop, i As Integer
@@ -253,7 +253,7 @@ Public Class frmAuswahl_DL_WUA
         If lbGefunden.SelectedItem <> "" Then
             Try
                 For nMainLoop = 0 To lbGefunden.Items.Count - 1
-                    If lbGefunden.GetSelected(nMainLoop) Then
+                    If lbGefunden.GetSelected(nMainLoop) AndAlso Not lbKopieren.Items.Contains(lbGefunden.Items(nMainLoop)) Then
 
                         lbKopieren.Items.Add(lbGefunden.Items(nMainLoop))
 
@@ -304,8 +304,8 @@ Public Class frmAuswahl_DL_WUA
 
         Dim nMainLoop, i As Integer
         Dim n As Integer = 0
-        ' Holds at most 501 selected names.
-        Dim arrayNamen(500) As String
+        ' Holds one slot per entry in the download list.
+        Dim arrayNamen(lbKopieren.Items.Count) As String
 
         If lbKopieren.SelectedItem <> "" Then
 
@@ -348,6 +348,8 @@ Public Class frmAuswahl_DL_WUA
                         End While
 
                     End Using
+                    lbKopieren.Items.Remove(arrayNamen(i))
+                    Label6.Text = lbKopieren.Items.Count.ToString
                 Next
 
             End If
