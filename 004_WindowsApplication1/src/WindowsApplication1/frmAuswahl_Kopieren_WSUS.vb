@@ -44,7 +44,7 @@ Public Class frmAuswahl_Kopieren_WSUS
                 Dim Tool As New Tools
                 Dim aList As New List(Of String)
                 Dim files As New FileInfo(CType(lbVersteckt.Items(lbGefunden.SelectedIndex.ToString), String))
-                lblErs.Text = files.LastWriteTime.ToString
+                lblErs.Text = files.CreationTime.ToString
                 lblGr.Text = Math.Round(files.Length / 1024 / 1024, 2)
                 lblUrspr.Text = Path.GetFileName(CType(lbVersteckt.Items(lbGefunden.SelectedIndex.ToString), String))
                 lblPFad.Text = Path.GetDirectoryName(CType(lbVersteckt.Items(lbGefunden.SelectedIndex.ToString), String))
@@ -137,8 +137,6 @@ Public Class frmAuswahl_Kopieren_WSUS
         lblZiel.Text = Path.GetDirectoryName(Updateverzeichnis)
 
         ' Tabelle in Listboxen einlesen
-        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 438) & lbGefunden.Items.Count)
-
         Try
 
             Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(AuflistungWSUS)
@@ -157,8 +155,12 @@ Public Class frmAuswahl_Kopieren_WSUS
                 End While
             End Using
         Catch ex As Exception
-
+            lbVersteckt.Items.Clear()
+            lbGefunden.Items.Clear()
+            Tool.EventLog(ex.Message)
+            MsgBox(ex.Message, vbCritical + vbSystemModal)
         End Try
+        Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 438) & lbGefunden.Items.Count)
 
         If InstArt = "0" Then lblInfo.Text = SpracheGUI.GetText(SpracheDiesesSystem, 439)
         If InstArt = "1" Then lblInfo.Text = SpracheGUI.GetText(SpracheDiesesSystem, 440)
@@ -199,7 +201,8 @@ Public Class frmAuswahl_Kopieren_WSUS
         Dim Pfad As String
         Dim Zusammenfassung As String
 
-        ' The form is hidden during the run. It comes back only when the copy list is empty.
+        ' The form is hidden during the run. It comes back only when the copy list is empty or
+        ' recording the download entries fails.
         Hide()
 
         Dim i, j As Integer
@@ -246,8 +249,8 @@ Public Class frmAuswahl_Kopieren_WSUS
                         ' version with a taskbar progress bar.
                         If New Version(My.Computer.Info.OSVersion) >= New Version(6, 1) Then
                             Dim taskbarInstance = TaskbarManager.Instance
-                            taskbarInstance.SetProgressState(TaskbarProgressBarState.Normal, Me.Handle)
-                            TaskbarManager.Instance.SetProgressValue(j, lbGefunden.Items.Count.ToString - 1, frmStatusDVD.Handle)
+                            taskbarInstance.SetProgressState(TaskbarProgressBarState.Normal, frmStatusDVD.Handle)
+                            TaskbarManager.Instance.SetProgressValue(i + 1, lbKopieren.Items.Count, frmStatusDVD.Handle)
                         End If
 
                         Dim files As New FileInfo(lbVersteckt.Items(j).ToString)
@@ -258,7 +261,10 @@ Public Class frmAuswahl_Kopieren_WSUS
                 Next
             Next
         Catch ex As Exception
-
+            Tool.EventLog(ex.Message)
+            MsgBox(ex.Message, vbCritical + vbSystemModal)
+            Show()
+            Exit Sub
         End Try
 
         ' Both lists are emptied and the form closed before WSUS_Kopieren starts copying.
@@ -293,7 +299,10 @@ Public Class frmAuswahl_Kopieren_WSUS
             Next
 
         Catch ex As Exception
-
+            lbKopieren.Items.Clear()
+            lblVolumen.Text = 0
+            Label8.Text = 0
+            MsgBox(ex.Message, vbCritical + vbSystemModal)
         End Try
 
     End Sub
@@ -321,7 +330,7 @@ Public Class frmAuswahl_Kopieren_WSUS
             Dim files As FileInfo
 
             For i = 0 To lbGefunden.Items.Count - 1
-                If lbGefunden.GetSelected(i) = True Then
+                If lbGefunden.GetSelected(i) = True AndAlso Not lbKopieren.Items.Contains(lbGefunden.Items(i)) Then
                     files = New FileInfo(lbVersteckt.Items(i))
                     lbKopieren.Items.Add(lbGefunden.Items(i))
                     Label8.Text = lbKopieren.Items.Count.ToString
@@ -344,7 +353,7 @@ Public Class frmAuswahl_Kopieren_WSUS
 
         If lbKopieren.SelectedItem <> "" Then
             ' Buffer for the unselected entries that stay, trimmed to j entries below.
-            Dim StrText() As String = New String(500) {}
+            Dim StrText() As String = New String(lbKopieren.Items.Count) {}
             Dim i As Integer = 0
             Dim j As Integer = 0
             Dim nItem As Integer = 0
@@ -375,6 +384,7 @@ Public Class frmAuswahl_Kopieren_WSUS
                     lblVolumen.Text += Math.Round(files.Length / 1024 / 1024, 2)
                     If lblVolumen.Text < 0 Then lblVolumen.Text = 0
                 Next
+                Label8.Text = lbKopieren.Items.Count.ToString
             End If
             StrText = Nothing
         End If
