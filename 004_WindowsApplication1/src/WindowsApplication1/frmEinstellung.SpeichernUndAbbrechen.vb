@@ -73,17 +73,16 @@ Partial Public Class frmEinstellung
             ' An empty text makes DirectoryInfo throw. The outer Catch then reloads the variables
             ' and shows the message, and nothing after this point is saved.
             Dim di As New DirectoryInfo(txtZiel.Text.ToString)
-            ' Ziel is written only when the folder had to be created; for an existing folder the
-            ' stored value stays as it was. A trailing backslash is enforced, e.g. "D:\Updates" is
-            ' stored as "D:\Updates\".
+            ' The folder is created if it is missing, and Ziel is written in either case. A
+            ' trailing backslash is enforced, e.g. "D:\Updates" is stored as "D:\Updates\".
             If Not di.Exists Then
                 di.Create()
-                If Strings.Right(txtZiel.Text, 1) = "\" Then
-                    regK.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", txtZiel.Text)
-                End If
-                If Strings.Right(txtZiel.Text, 1) <> "\" Then
-                    regK.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", txtZiel.Text & "\")
-                End If
+            End If
+            If Strings.Right(txtZiel.Text, 1) = "\" Then
+                regK.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", txtZiel.Text)
+            End If
+            If Strings.Right(txtZiel.Text, 1) <> "\" Then
+                regK.RegSchreiben("Software\Solvaren\GWC.NET", "Ziel", txtZiel.Text & "\")
             End If
             di = Nothing
 
@@ -146,9 +145,9 @@ Partial Public Class frmEinstellung
                 If InStr(1, Pfad, " ", vbTextCompare) > 0 Then Pfad = Replace(Pfad, " ", "_")
 
                 SubINST = True
-                ' In portable mode a path that contained spaces is not shared; the user is only
-                ' told so.
-                If IsPortable AndAlso Not File.Exists(Pfad) AndAlso InStr(1, ShareNameWithBlanks, " ", vbTextCompare) > 0 Then
+                ' In portable mode a path that contained spaces is not shared unless the
+                ' underscored folder already exists; the user is only told so.
+                If IsPortable AndAlso Not Directory.Exists(Pfad) AndAlso InStr(1, ShareNameWithBlanks, " ", vbTextCompare) > 0 Then
                     MsgBox(ShareNameWithBlanks & vbCr & vbCr & SpracheGUI.GetText(SpracheDiesesSystem, 846), MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information") '"Der Pfad kann nicht freigegeben werden, da der Pfadname bzw. der Computername Leerzeichen enthält! Evtl. Kann nach erstmaliger Installation darüber manuell eine Freigabe eingestellt werden.", vbSystemModal + vbInformation, "Information"
                     SubINST = False
                 End If
@@ -174,7 +173,7 @@ Partial Public Class frmEinstellung
                         End If
 
                         If Not dir.Exists Then '"Installation auf Netzlaufwerk" direkt unter "Updates":
-                            ' Errors from creating the folder or the share are swallowed here,
+                            ' Errors from creating the folder or the share are shown here,
                             ' leaving btnAbschluss False.
                             Try
                                 dir.Create()
@@ -191,10 +190,11 @@ Partial Public Class frmEinstellung
                                     Case 0
                                         btnAbschluss = True
                                     Case Else
-                                        btnAbschluss = True
-                                        regK.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 788)) '"Netzwerkinstallationsverzeichnis wurde erfolgreich freigegeben."
+                                        btnAbschluss = False
+                                        regK.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 788)) '"Freigabe konnte nicht eingerichtet werden."
                                 End Select
                             Catch ex As Exception
+                                MessageBox.Show(ex.Message)
                             End Try
                         End If
                     Catch ex As Exception
