@@ -200,16 +200,18 @@ Partial Public Class frmEinstellung
             B.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 405) & rk.GetValue("SqlServerName") & SpracheGUI.GetText(SpracheDiesesSystem, 406) & rk.GetValue("SqlDatabaseName"))
 
 
+            rk.Close()
             rk = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Update Services\Server\Setup\")
 
-            ' The first three characters are compared as text, so "6.3" counts as at or above
-            ' "6.2" and "3.0" does not.
-            If Microsoft.VisualBasic.Left(rk.GetValue("VersionString"), 3) >= "6.2" Then
+            ' The leading number of the version is compared, so "6.3" and "10.0" count as at or
+            ' above 6.2 and "3.0" (or a missing value) does not.
+            If Val(CStr(rk.GetValue("VersionString"))) >= 6.2 Then
 
                 LinkLabel15.Enabled = False
                 lnkListeUpdates.Enabled = False
 
             End If
+            rk.Close()
 
         End If
 
@@ -419,9 +421,9 @@ Partial Public Class frmEinstellung
 
         Catch ex As Exception
 
-            ' The version text is compared as text. For example, "5.1" is below "6.0", so the
+            ' The major version is compared as a number. For example, 5.1 is below 6, so the
             ' install offer appears only before Vista.
-            If Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString, 3) < "6.0" Then
+            If Environment.OSVersion.Version.Major < 6 Then
 
                 Dim Antwortbox As String
 
