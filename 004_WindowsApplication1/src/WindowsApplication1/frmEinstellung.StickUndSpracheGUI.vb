@@ -412,6 +412,7 @@ Partial Public Class frmEinstellung
         ' Clearing first keeps repeated clicks from adding the entries twice.
         cmbExperte.Items.Clear()
         cmbInfos.Items.Clear()
+        cmbUSB.Items.Clear()
 
         If Verfahren = "WUA" Then
             cmbExperte.Items.Add(SpracheGUI.GetText(SpracheDiesesSystem, 407)) ' Offline Source automationsbereit
