@@ -51,7 +51,9 @@ Public Class frmFehlendeUpdates
             End If
 
             Call BGW_Funktionen.FehlendeUpdates(Computername, False, False)
-        Catch : End Try
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Me.Close()
