@@ -24,18 +24,22 @@ Public Class frmIntegrationAuswahl
                 Dim Laufwerksbuchstaben() As String = {"D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
                 Dim LaufwerksbuchstabeInstallWim As String = ""
 
+                ' The box starts visible, checked and enabled; the loop below may lock it.
+                frmStatusDVD.chkProduktDVD.Visible = True
+                frmStatusDVD.chkProduktDVD.Checked = True
+                frmStatusDVD.chkProduktDVD.Enabled = True
                 For Each Laufwerksbuchstabe As String In Laufwerksbuchstaben
                     If IO.File.Exists(Laufwerksbuchstabe.ToString & ":\sources\Install.wim") = True Then
                         LaufwerksbuchstabeInstallWim = Laufwerksbuchstabe.ToString & ":"
                         aktuelleDateiInfoDVD = New IO.FileInfo(LaufwerksbuchstabeInstallWim & "\sources\Install.wim")
-                        ' Compares the last access times of the stored copy and the disc file. If
+                        ' Compares the last write times of the stored copy and the disc file. If
                         ' the stored copy is newer, the box is checked and locked, and the search
                         ' stops at that drive.
-                        If DateiInfoUpdate.LastAccessTime <= aktuelleDateiInfoDVD.LastAccessTime Then
+                        If DateiInfoUpdate.LastWriteTime <= aktuelleDateiInfoDVD.LastWriteTime Then
                             frmStatusDVD.chkProduktDVD.Visible = True
                             frmStatusDVD.chkProduktDVD.Enabled = True
                         End If
-                        If DateiInfoUpdate.LastAccessTime > aktuelleDateiInfoDVD.LastAccessTime Then
+                        If DateiInfoUpdate.LastWriteTime > aktuelleDateiInfoDVD.LastWriteTime Then
                             frmStatusDVD.chkProduktDVD.Visible = True
                             frmStatusDVD.chkProduktDVD.Checked = True
                             frmStatusDVD.chkProduktDVD.Enabled = False
@@ -43,12 +47,6 @@ Public Class frmIntegrationAuswahl
                         End If
                     End If
                 Next
-
-                ' These lines run after the loop whatever it found. The box therefore always ends
-                ' up visible, checked and enabled.
-                frmStatusDVD.chkProduktDVD.Visible = True
-                frmStatusDVD.chkProduktDVD.Checked = True
-                frmStatusDVD.chkProduktDVD.Enabled = True
             End If
 
             frmStatusDVD.lblStatus.Visible = False
@@ -80,11 +78,10 @@ Public Class frmIntegrationAuswahl
                     If IO.File.Exists(Laufwerksbuchstabe.ToString & ":\setup.exe") = True AndAlso IO.File.Exists(Laufwerksbuchstabe.ToString & ":\x86\setup.exe") = False Then
                         Dim versioninfo As FileVersionInfo
                         versioninfo = FileVersionInfo.GetVersionInfo(Laufwerksbuchstabe.ToString & ":\setup.exe")
-                        ' The version test compares text, not numbers: only the first two
-                        ' characters of FileVersion are checked against "12". For example
-                        ' "11.0.6255" gives "11" and stops with the message, while "14.0.4763"
-                        ' gives "14" and passes.
-                        If Strings.Left(versioninfo.FileVersion, 2) < "12" Then
+                        ' The version test compares the major part of the file version with 12
+                        ' as a number. For example "11.0.6255" stops with the message, while
+                        ' "14.0.4763" passes.
+                        If versioninfo.FileMajorPart < 12 Then
                             ' 4096 is MsgBoxStyle.SystemModal, which keeps the message above other
                             ' windows. Exit Sub returns before Me.Close, so this dialog stays
                             ' open, but KategorieIntegration is already set to "office".
@@ -127,15 +124,18 @@ Public Class frmIntegrationAuswahl
             If IO.File.Exists(SuchpfadOfficeDVD) = True Then
                 Dim DateiInfoUpdate As New IO.FileInfo(SuchpfadOfficeDVD)
                 Dim aktuelleDateiInfoDVD As IO.FileInfo
+                frmStatusDVD.chkProduktDVD.Visible = True
+                frmStatusDVD.chkProduktDVD.Checked = True
+                frmStatusDVD.chkProduktDVD.Enabled = True
                 For Each Laufwerksbuchstabe In Laufwerksbuchstaben
                     If IO.File.Exists(LaufwerksbuchstabeInstallerDatei) = True Then
                         LaufwerksbuchstabeDVD = Laufwerksbuchstabe.ToString & ":"
                         aktuelleDateiInfoDVD = New IO.FileInfo(LaufwerksbuchstabeInstallerDatei)
-                        If DateiInfoUpdate.LastAccessTime <= aktuelleDateiInfoDVD.LastAccessTime Then
+                        If DateiInfoUpdate.LastWriteTime <= aktuelleDateiInfoDVD.LastWriteTime Then
                             frmStatusDVD.chkProduktDVD.Visible = True
                             frmStatusDVD.chkProduktDVD.Enabled = True
                         End If
-                        If DateiInfoUpdate.LastAccessTime > aktuelleDateiInfoDVD.LastAccessTime Then
+                        If DateiInfoUpdate.LastWriteTime > aktuelleDateiInfoDVD.LastWriteTime Then
                             frmStatusDVD.chkProduktDVD.Visible = True
                             frmStatusDVD.chkProduktDVD.Checked = True
                             frmStatusDVD.chkProduktDVD.Enabled = False
@@ -144,10 +144,6 @@ Public Class frmIntegrationAuswahl
                     End If
                 Next
 
-                ' As with Windows, this overrides whatever state the loop left on chkProduktDVD.
-                frmStatusDVD.chkProduktDVD.Visible = True
-                frmStatusDVD.chkProduktDVD.Checked = True
-                frmStatusDVD.chkProduktDVD.Enabled = True
             End If
 
             frmStatusDVD.lblStatus.Visible = False
