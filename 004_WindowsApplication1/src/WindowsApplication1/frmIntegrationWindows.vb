@@ -110,7 +110,7 @@ Public Class frmIntegrationWindows
         Dim Tools As New Tools
 
         'Betriebssystem mit der Nummer 6.1.xxxx beginnen und größer sind als Windows 7
-        If Strings.Left(My.Computer.Info.OSVersion.ToString(), 3) >= "6.1" Then
+        If New Version(My.Computer.Info.OSVersion.ToString()).CompareTo(New Version(6, 1)) >= 0 Then
             ' Added first so that it becomes item 0, which the default selection below relies on.
             cmbSystem.Items.Add(SpracheGUI.GetText(SpracheDiesesSystem, 819))
         End If
@@ -126,7 +126,7 @@ Public Class frmIntegrationWindows
             cmbSystem.Text = cmbSystem.Items(3).ToString()
         End If
         ' On 6.1 and above, item 0 is the built-in entry (text 819), which needs no kit folder.
-        If Strings.Left(My.Computer.Info.OSVersion.ToString(), 3) >= "6.1" Then
+        If New Version(My.Computer.Info.OSVersion.ToString()).CompareTo(New Version(6, 1)) >= 0 Then
             cmbSystem.Text = cmbSystem.Items(0).ToString()
             txtWAIK.Text = ""
             txtWAIK.Enabled = False
@@ -288,11 +288,18 @@ Public Class frmIntegrationWindows
                 Exit Sub
             End If
 
+            Dim autorunDatei As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Updateverzeichnis), "DVD\autorun.inf")
+            If Not System.IO.File.Exists(autorunDatei) Then
+                tagesCfgMsg = MsgBox(autorunDatei & SpracheGUI.GetText(SpracheDiesesSystem, 557), MsgBoxStyle.Information, "Information")
+                Me.Show()
+                Exit Sub
+            End If
+
             Me.Hide()
             lblStatus.Text = 1
             Austausch_Modulübergreifend.WAIKVersion = Me.cmbSystem.Text                'System Definieren
             ' Reads autorun.inf from the DVD folder next to Updateverzeichnis, not inside it. A
-            ' missing file makes TextFieldParser throw. With ";" as delimiter, field 0 is the
+            ' missing file shows its path and the form again. With ";" as delimiter, field 0 is the
             ' whole line up to the first semicolon.
             Using textParse As New Microsoft.VisualBasic.FileIO.TextFieldParser(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Updateverzeichnis), "DVD\autorun.inf"))
                 textParse.TextFieldType = FileIO.FieldType.Delimited
