@@ -183,9 +183,9 @@ Public Class frmKopieren_WUA_fehlend
         If Not Tools.RegLesen("Software\Solvaren\GWC.NET", "Temp") = "Keine Angabe" Then
 
             If IsRemoteInstallation = False Then
-                System.IO.File.Delete(Tools.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
                 Dim DI As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(Tools.RegLesen("Software\Solvaren\GWC.NET", "Temp"))
                 Try
+                    System.IO.File.Delete(Tools.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
                     DI.Delete(True)
                     Tools.RegSchreiben("Software\Solvaren\GWC.NET", "Temp", "Keine Angabe")
                     Tools.RegSchreiben("Software\Solvaren\GWC.NET", "TempFile", "Keine Angabe")
@@ -281,7 +281,7 @@ Public Class frmKopieren_WUA_fehlend
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message.ToString, MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
         End Try
 
     End Sub
@@ -297,7 +297,7 @@ Public Class frmKopieren_WUA_fehlend
 
             For i = 0 To lbKopieren.Items.Count - 1
                 If lbKopieren.Items(i).ToString = lbGefunden.Items(geklickt).ToString Then
-                    Exit For
+                    Exit Sub
                 End If
             Next
 
@@ -331,8 +331,8 @@ Public Class frmKopieren_WUA_fehlend
     'Alle markierten Objekte löschen
     Private Sub EinträgeZurücknehmen_Einzeln()
 
-        ' Liste can hold at most 501 kept entries.
-        Dim i As Integer, Z As Integer = 0, Liste(500) As String
+        ' Liste is sized to hold every entry of the copy list.
+        Dim i As Integer, Z As Integer = 0, Liste(lbKopieren.Items.Count) As String
 
         If lbKopieren.SelectedItem <> "" AndAlso lbKopieren.SelectedIndex > -1 Then
 
