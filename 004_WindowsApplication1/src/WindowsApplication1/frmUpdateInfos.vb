@@ -168,6 +168,8 @@ Public Class frmUpdateInfos
                         lnkDownload.Text = Strings.Left(currentRow(5), 75) & "..."
                         lnkDownload2.Text = currentRow(5)
                         lblSchweregrad.Text = currentRow(11)
+                        lblProdukt.Text = currentRow(13)
+                        lblKlasse.Text = currentRow(12)
                         lblInstalliert.Text = currentRow(6)
 
                     End If
@@ -212,7 +214,7 @@ Public Class frmUpdateInfos
 
                 For i = 0 To Senderverzeichnis.GetUpperBound(0)
                     ' The empty piece from the trailing ";" is not offered as a KB.
-                    If Senderverzeichnis(i).ToString = "" Then Continue For
+                    If Senderverzeichnis(i).ToString = "" OrElse cmbKB.Items.Contains(Senderverzeichnis(i).ToString()) Then Continue For
 
                     cmbKB.Items.Add(Senderverzeichnis(i).ToString())
 
@@ -254,7 +256,6 @@ Public Class frmUpdateInfos
         Dim ANZAHL As String
         Dim LinkLabel2 As String
         Dim Infos As String()
-        Dim TempFile1 As New StreamWriter(System.Environment.GetEnvironmentVariable("temp").ToString & "\UpdateInfo.txt", False, System.Text.Encoding.UTF8)
 
         Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(InfosTXT)
 
@@ -285,6 +286,8 @@ Public Class frmUpdateInfos
                 End If
             End While
         End Using
+
+        Dim TempFile1 As New StreamWriter(System.Environment.GetEnvironmentVariable("temp").ToString & "\UpdateInfo.txt", False, System.Text.Encoding.UTF8)
 
         TempFile1.WriteLine("Get WSUS Content .NET " & My.Application.Info.Version.ToString)
         TempFile1.WriteLine()
