@@ -55,9 +55,10 @@ Public Class frmUpdates_WSUS_Übersicht
         Dim Reg As RegistryKey
         Dim Tools As New Tools
         Reg = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Update Services\Server\Setup\")
-        ' Compares the first three characters of the version as text, e.g. "6.3.9600" gives "6.3",
-        ' which is at least "6.2".
-        If Microsoft.VisualBasic.Left(Reg.GetValue("VersionString"), 3) >= "6.2" Then
+        ' Compares the leading number of the version, e.g. "6.3.9600" gives 6.3,
+        ' which is at least 6.2.
+        If Reg IsNot Nothing AndAlso Val(CStr(Reg.GetValue("VersionString"))) >= 6.2 Then
+            optZwischenablage.Checked = True
             optKB.Enabled = False
             optID.Enabled = False
             optHeruntergeladen.Enabled = False
@@ -67,7 +68,7 @@ Public Class frmUpdates_WSUS_Übersicht
         ' This runs after the version check, so for WSUS 3 these settings are applied on top of
         ' it.
         If WSUSVersion = "3" Then
-            If Reg.GetValue("SqlServerName") = Nothing Then
+            If Reg Is Nothing OrElse Reg.GetValue("SqlServerName") = Nothing Then
                 optID.Enabled = False
                 optKB.Enabled = False
                 ' optKB is checked by default but has just been disabled, so the clipboard option
@@ -77,6 +78,7 @@ Public Class frmUpdates_WSUS_Übersicht
             End If
             optZwischenablage.Enabled = True
         End If
+        If Reg IsNot Nothing Then Reg.Close()
 
     End Sub
 
