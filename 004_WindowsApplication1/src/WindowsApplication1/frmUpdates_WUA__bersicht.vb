@@ -54,15 +54,15 @@ Public Class frmUpdates_WUA_Übersicht
                             dlg.RestoreDirectory = True
                         End Try
 
-                        dlg.ShowDialog() ' Dateidialog modal anzeigen
+                        If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub ' Dateidialog modal anzeigen
 
                         If dlg.FileName.ToString <> "" Then
                             AnzeigeSpeicherort = dlg.FileName.ToString
                             _datei = dlg.FileName.ToString
 
-                            ' This check is case-sensitive, so "infos.TXT" shows message 508 and
+                            ' This check ignores case; any other extension shows message 508 and
                             ' the dialog reopens until the name ends in ".txt".
-                            If Strings.Right(System.IO.Path.GetFileName(AnzeigeSpeicherort), 4) <> ".txt" Then
+                            If LCase(Strings.Right(System.IO.Path.GetFileName(AnzeigeSpeicherort), 4)) <> ".txt" Then
                                 MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 508), MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
                             End If
                         End If
@@ -72,7 +72,7 @@ Public Class frmUpdates_WUA_Übersicht
                             Exit Sub
                         End If
 
-                    Loop Until Strings.Right(System.IO.Path.GetFileName(dlg.FileName.ToString), 4) = ".txt"
+                    Loop Until LCase(Strings.Right(System.IO.Path.GetFileName(dlg.FileName.ToString), 4)) = ".txt"
                 End Using
 
                 Tools.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 509) & AnzeigeSpeicherort)
