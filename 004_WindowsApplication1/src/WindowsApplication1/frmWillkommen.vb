@@ -172,7 +172,7 @@ Public Class frmWillkommen
 
         If optOptionen.Checked = True Then
             Dim nTime As Integer = 3000
-            Balloon.NotifyBalloon(NotifyIcon1, SpracheGUI.GetText(SpracheDiesesSystem, 52), SpracheGUI.GetText(SpracheDiesesSystem, 525), Balloon.BalloonMessageType.Info, nTime)
+            Balloon.NotifyBalloon(NotifyIcon1, SpracheGUI.GetText(SpracheDiesesSystem, 524), SpracheGUI.GetText(SpracheDiesesSystem, 525), Balloon.BalloonMessageType.Info, nTime)
             Dim Sprache_GUI As New Sprache_GUI
             Sprache_GUI.SpracheGUIAuswahlEintragen()
             frmEinstellung.Show()
@@ -445,19 +445,18 @@ Public Class frmWillkommen
                                             End If
 
                                             ' If WUVersion throws, installing the update agent is
-                                            ' offered. The check compares the first three
-                                            ' characters of the OS version as text, not as a
-                                            ' number.
+                                            ' offered. The check compares the major version of
+                                            ' the OS as a number.
                                             Try
                                                 WindowsUpdate.WUVersion()
                                             Catch ex As Exception
-                                                If Microsoft.VisualBasic.Left((My.Computer.Info.OSVersion.ToString), 3) < "6.0" Then
+                                                If Environment.OSVersion.Version.Major < 6 Then
                                                     Antwort = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 531), MsgBoxStyle.YesNo + MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
                                                     If Antwort = vbYes Then
                                                         NotifyIcon1.Text = SpracheGUI.GetText(SpracheDiesesSystem, 532)
                                                         Balloon.NotifyBalloon(NotifyIcon1, "Information", SpracheGUI.GetText(SpracheDiesesSystem, 532), Balloon.BalloonMessageType.Info, 3000)
                                                         Try
-                                                            If Microsoft.VisualBasic.Left((My.Computer.Info.OSVersion.ToString), 3) < "6.0" Then
+                                                            If Environment.OSVersion.Version.Major < 6 Then
                                                                 ' IntPtr.Size gives the bitness of this process, not
                                                                 ' of Windows, so a 32-bit process picks the x86
                                                                 ' installer.
@@ -627,7 +626,7 @@ Public Class frmWillkommen
                                     Try
                                         WindowsUpdate.WUVersion()
                                     Catch ex As Exception
-                                        If Microsoft.VisualBasic.Left((My.Computer.Info.OSVersion.ToString), 3) < "6.0" Then
+                                        If Environment.OSVersion.Version.Major < 6 Then
                                             Dim Antwort2 As String
                                             Antwort2 = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 531), MsgBoxStyle.YesNo + MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
                                             If Antwort2 = vbYes Then
@@ -693,6 +692,7 @@ Public Class frmWillkommen
 
 
         If Verfahren = "WSUS" Then
+            frmUpdates_WSUS_Übersicht.Show()
             Exit Sub
         End If
         Me.Hide()
@@ -747,6 +747,7 @@ Public Class frmWillkommen
         UpTemp = "C:\Updates"
 
 
+        Try
         Using parser As New FileIO.TextFieldParser(InfosTXT)
             parser.TextFieldType = FileIO.FieldType.Delimited
             parser.SetDelimiters(";")
@@ -756,10 +757,13 @@ Public Class frmWillkommen
             Do While Not parser.EndOfData
                 currentRow = parser.ReadFields()
 
-                ' A row with fewer than six fields throws here, and nothing catches it.
+                ' A row with fewer than six fields throws here, and the error is shown.
                 Tools.ProgrammAusführen(Chr(34) & My.Application.Info.DirectoryPath & "\download.exe" & Chr(34), currentRow(5) & " /output:" & Chr(34) & UpTemp & Chr(34))
             Loop
         End Using
+        Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+        End Try
     End Sub
 
     Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem2.Click
