@@ -165,10 +165,10 @@ Partial Public Class frmWillkommen2
     End Sub
     Private Sub Button13_Click(sender As System.Object, e As System.EventArgs)
 
-        If Strings.Left(My.Computer.Info.OSVersion.ToString(), 3) < "6.0" Then
+        If (New Version(My.Computer.Info.OSVersion)).Major < 6 Then
             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 435), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         Else
-            If Strings.Left(My.Computer.Info.OSVersion.ToString(), 3) >= "6.0" Then
+            If (New Version(My.Computer.Info.OSVersion)).Major >= 6 Then
                 Try
                     ' The size check runs only when the copied media already has
                     ' sources\Install.wim under the update directory. If the file is missing, the
@@ -764,7 +764,8 @@ Partial Public Class frmWillkommen2
     End Sub
     Private Sub optWAIKnutzen_Click(sender As System.Object, e As System.EventArgs) Handles optWAIKnutzen.Click
 
-        ' Items are appended on each click. The list is emptied only in optLokalesDISM_Click.
+        ' The list is emptied and refilled on each click.
+        cmbSystem.Items.Clear()
         cmbSystem.Items.Add("Windows 11 / Server 2022")
         cmbSystem.Items.Add("Windows 10 / Server 2016")
         cmbSystem.Items.Add("Windows 8.1 / Server 2012 R2")
