@@ -373,27 +373,28 @@ Partial Public Class frmWillkommen2
         ' at 0.
         If Not lbKopierenNeu.Items.Count < 1 Then
             lbKopierenNeu.Items.Clear()
+            Label61.Text = 0
             Label62.Text = 0
         End If
         Dim i As Integer
         Dim iFileSize As Double
 
-        ' Any failure, such as a file missing from the update folder, ends the loop. Entries added
-        ' before it stay in the list and in the totals.
-        Try
-            For i = 0 To lbGefundenNeu.Items.Count.ToString - 1
+        ' An entry whose size cannot be read, such as a file missing from the update folder, is
+        ' skipped and the loop goes on with the next entry. Only listed entries are counted.
+        For i = 0 To lbGefundenNeu.Items.Count.ToString - 1
+            Try
                 Dim fi As System.IO.FileInfo
                 fi = New System.IO.FileInfo(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, lbGefundenNeu.Items.Item(i)))
-                lbKopierenNeu.Items.Insert(i, lbGefundenNeu.Items.Item(i))
+                iFileSize = Math.Round(fi.Length / 1024 / 1024, 1)
+                lbKopierenNeu.Items.Add(lbGefundenNeu.Items.Item(i))
                 Label61.Text = lbKopierenNeu.Items.Count.ToString
                 ' With a numeric operand, + adds numerically, so the label text is read as a
                 ' number. Each file is rounded to 0.1 MB before it is added: 1,572,864 bytes gives
                 ' 1.5, so "0" becomes 1.5.
-                Label62.Text = Label62.Text + (Math.Round(fi.Length / 1024 / 1024, 1))
-            Next
-
-        Catch ex As Exception
-        End Try
+                Label62.Text = Label62.Text + iFileSize
+            Catch ex As Exception
+            End Try
+        Next
     End Sub
 
     ''' <summary>
@@ -417,11 +418,16 @@ Partial Public Class frmWillkommen2
         If lbGefundenNeu.SelectedItem <> "" Then
             For i = 0 To lbGefundenNeu.Items.Count - 1
                 If lbGefundenNeu.GetSelected(i) = True Then
-                    lbKopierenNeu.Items.Add(lbGefundenNeu.Items.Item(i))
-                    Label61.Text = lbKopierenNeu.Items.Count.ToString()
-                    Dim fi As System.IO.FileInfo
-                    fi = New System.IO.FileInfo(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, lbGefundenNeu.Items.Item(i)))
-                    Label62.Text = Label62.Text + (Math.Round(fi.Length / 1024 / 1024, 1))
+                    Try
+                        Dim fi As System.IO.FileInfo
+                        fi = New System.IO.FileInfo(System.IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, lbGefundenNeu.Items.Item(i)))
+                        Dim dGroesse As Double = Math.Round(fi.Length / 1024 / 1024, 1)
+                        lbKopierenNeu.Items.Add(lbGefundenNeu.Items.Item(i))
+                        Label61.Text = lbKopierenNeu.Items.Count.ToString()
+                        Label62.Text = Label62.Text + dGroesse
+                    Catch ex As Exception
+                        MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+                    End Try
                 End If
             Next
         End If
@@ -439,11 +445,11 @@ Partial Public Class frmWillkommen2
 
     ''' <summary>
     ''' Rebuilds the copy list from the entries that are not selected, then recomputes count and
-    ''' size from scratch instead of subtracting. The buffer holds at most 501 kept entries (indices
-    ''' 0 to 500).
+    ''' size from scratch instead of subtracting. The buffer has room for every entry in the copy
+    ''' list.
     ''' </summary>
     Private Sub EinträgeZurücknehmen_Einzeln_Kopieren()
-        Dim ss(500) As String
+        Dim ss(lbKopierenNeu.Items.Count) As String
         Dim i As Integer
         Dim y As Integer = 0
         If lbKopierenNeu.SelectedItem <> "" Then
