@@ -495,9 +495,11 @@ Partial Public Class frmWillkommen2
         End Using
 
         Label114.Text = SpracheGUI.GetText(SpracheDiesesSystem, 399) & Austausch_Modulübergreifend.Computer & " (" & lvBericht.Items.Count & " " & SpracheGUI.GetText(SpracheDiesesSystem, 1328) & ")"
-        ' Drops the trailing ", " after the last entry. If no row matched, it cuts the last two
-        ' characters of the heading text instead.
-        EventLog.Remove(EventLog.Length.ToString - 2, 2)
+        ' Drops the trailing ", " after the last entry. If no row matched, the heading text is
+        ' left as it is.
+        If lvBericht.Items.Count > 0 Then
+            EventLog.Remove(EventLog.Length.ToString - 2, 2)
+        End If
         Tool.EventLog(EventLog.ToString)
     End Sub
 
@@ -562,8 +564,10 @@ Partial Public Class frmWillkommen2
         End Using
 
         Label114.Text = SpracheGUI.GetText(SpracheDiesesSystem, 399) & Austausch_Modulübergreifend.Computer & " (" & lvBericht.Items.Count & " " & SpracheGUI.GetText(SpracheDiesesSystem, 1328) & ")"
-        ' Drops the trailing ", ". With no match it cuts the end of the heading text.
-        EventLog.Remove(EventLog.Length.ToString - 2, 2)
+        ' Drops the trailing ", ". If no row matched, the heading text is left as it is.
+        If lvBericht.Items.Count > 0 Then
+            EventLog.Remove(EventLog.Length.ToString - 2, 2)
+        End If
         Tool.EventLog(EventLog.ToString)
     End Sub
 
