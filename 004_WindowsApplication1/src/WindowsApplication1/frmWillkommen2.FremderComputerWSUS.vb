@@ -369,7 +369,7 @@ Partial Public Class frmWillkommen2
 			Try
 				If (fdlg.FileName.ToString = "") Then Exit Sub
 			Catch ex As Exception
-
+				Exit Sub
 			End Try
 
 		End Using
