@@ -445,12 +445,12 @@ Partial Public Class frmWillkommen2
 
                             Dim DateiinfoNETZLW As New System.IO.FileInfo(DVDLaufwerk & "\sources\Install.wim")
 
-                            If DateiinfoGUI2.LastAccessTime <= DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime <= DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Enabled = True
                             End If
 
-                            If DateiinfoGUI2.LastAccessTime > DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime > DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Checked = True
                                 optProduktDVDbereitsKopiert.Enabled = False
@@ -461,9 +461,11 @@ Partial Public Class frmWillkommen2
                         End If
 
                     Next
-                    optProduktDVDbereitsKopiert.Visible = True
-                    optProduktDVDbereitsKopiert.Checked = True
-                    optProduktDVDbereitsKopiert.Enabled = True
+                    If DVDLaufwerk = String.Empty Then
+                        optProduktDVDbereitsKopiert.Visible = True
+                        optProduktDVDbereitsKopiert.Checked = True
+                        optProduktDVDbereitsKopiert.Enabled = True
+                    End If
 
                 End If
                 ' This is the same handling as the block above, for Install.esd. When both image
@@ -484,12 +486,12 @@ Partial Public Class frmWillkommen2
 
                             Dim DateiinfoNETZLW As New System.IO.FileInfo(DVDLaufwerk & "\sources\Install.esd")
 
-                            If DateiinfoGUI2.LastAccessTime <= DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime <= DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Enabled = True
                             End If
 
-                            If DateiinfoGUI2.LastAccessTime > DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime > DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Checked = True
                                 optProduktDVDbereitsKopiert.Enabled = False
@@ -500,9 +502,11 @@ Partial Public Class frmWillkommen2
                         End If
 
                     Next
-                    optProduktDVDbereitsKopiert.Visible = True
-                    optProduktDVDbereitsKopiert.Checked = True
-                    optProduktDVDbereitsKopiert.Enabled = True
+                    If DVDLaufwerk = String.Empty Then
+                        optProduktDVDbereitsKopiert.Visible = True
+                        optProduktDVDbereitsKopiert.Checked = True
+                        optProduktDVDbereitsKopiert.Enabled = True
+                    End If
 
                 End If
 
@@ -581,12 +585,12 @@ Partial Public Class frmWillkommen2
 
                             Dim DateiinfoNETZLW As New System.IO.FileInfo(DVDLaufwerk & "\sources\Install.wim")
 
-                            If DateiinfoGUI2.LastAccessTime <= DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime <= DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Enabled = True
                             End If
 
-                            If DateiinfoGUI2.LastAccessTime > DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime > DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Checked = True
                                 optProduktDVDbereitsKopiert.Enabled = False
@@ -597,9 +601,11 @@ Partial Public Class frmWillkommen2
                         End If
 
                     Next
-                    optProduktDVDbereitsKopiert.Visible = True
-                    optProduktDVDbereitsKopiert.Checked = True
-                    optProduktDVDbereitsKopiert.Enabled = True
+                    If DVDLaufwerk = String.Empty Then
+                        optProduktDVDbereitsKopiert.Visible = True
+                        optProduktDVDbereitsKopiert.Checked = True
+                        optProduktDVDbereitsKopiert.Enabled = True
+                    End If
 
                 End If
 
@@ -620,12 +626,12 @@ Partial Public Class frmWillkommen2
 
                             Dim DateiinfoNETZLW As New System.IO.FileInfo(DVDLaufwerk & "\sources\Install.esd")
 
-                            If DateiinfoGUI2.LastAccessTime <= DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime <= DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Enabled = True
                             End If
 
-                            If DateiinfoGUI2.LastAccessTime > DateiinfoNETZLW.LastAccessTime Then
+                            If DateiinfoGUI2.LastWriteTime > DateiinfoNETZLW.LastWriteTime Then
                                 optProduktDVDbereitsKopiert.Visible = True
                                 optProduktDVDbereitsKopiert.Checked = True
                                 optProduktDVDbereitsKopiert.Enabled = False
@@ -636,9 +642,11 @@ Partial Public Class frmWillkommen2
                         End If
 
                     Next
-                    optProduktDVDbereitsKopiert.Visible = True
-                    optProduktDVDbereitsKopiert.Checked = True
-                    optProduktDVDbereitsKopiert.Enabled = True
+                    If DVDLaufwerk = String.Empty Then
+                        optProduktDVDbereitsKopiert.Visible = True
+                        optProduktDVDbereitsKopiert.Checked = True
+                        optProduktDVDbereitsKopiert.Enabled = True
+                    End If
 
                 End If
 
