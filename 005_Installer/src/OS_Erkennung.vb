@@ -38,7 +38,11 @@ Public Class OS_Erkennung
                     Return True
                 End If
                 'Laufen wir mit einem Service Pack kleiner als 2?
-                sExecOS = Microsoft.VisualBasic.Right(Tool.LokaleWMIAbfrage("SELECT * FROM Win32_OperatingSystem", "CSDVersion"), 1)
+                Dim sCSDVersion As String = Tool.LokaleWMIAbfrage("SELECT * FROM Win32_OperatingSystem", "CSDVersion")
+                If (sCSDVersion = "") Then
+                    Return True
+                End If
+                sExecOS = Microsoft.VisualBasic.Right(sCSDVersion, 1)
                 ' The last character of CSDVersion is taken as the service pack number. "Service
                 ' Pack 1" gives 1 and returns True; "Service Pack 3" gives 3 and falls through to
                 ' False. A last character that is not a digit makes the Byte conversion throw and
@@ -299,7 +303,7 @@ Public Class OS_Erkennung
 
         'Versionserkennung
         'WINDOWS 10/Server 2016/2019
-        If (Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.19") Then
+        If (Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.19" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.10" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.15" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.16" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.18") Then
             'Windows 10
             If (InStr(My.Computer.Info.OSFullName, "Server", CompareMethod.Text) = 0) Then
                 ' Matches builds such as "10.0.19045", whose first seven characters are "10.0.19".
