@@ -97,6 +97,7 @@ Public MustInherit Class ProgramInitializationBase
             Dim run = My.Computer.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run\")
             Prog.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 62))
             run.SetValue("GWC", "C:\GWC\GWC_Neustart.cmd")
+            run.Close()
             Prog.RegSchreiben("Software\Solvaren\GWC.NET\", "ExklInst", "dotnetfx;ndp451")
 
             If VistaUndHöher = False Then
@@ -141,6 +142,7 @@ Public MustInherit Class ProgramInitializationBase
                 If IsPassiveInstallation = True Then
                     run.SetValue("GWC", "C:\GWC\GWC_Neustart.cmd")
                 End If
+                run.Close()
 
 
                 If VistaUndHöher = False Then
