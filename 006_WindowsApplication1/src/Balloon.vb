@@ -42,7 +42,7 @@ Public Class Balloon
     Public Const NIM_MODIFY As Integer = &H1
     Public Const NIM_DELETE As Integer = &H2
     Public Const NIM_SETVERSION As Integer = &H4
-    Public Const NOTIFYICON_VERSION As Integer = 5
+    Public Const NOTIFYICON_VERSION As Integer = 3
     Public Const NIIF_ERROR As Integer = &H3
     Public Const NIIF_INFO As Integer = &H1
     Public Const NIIF_NONE As Integer = &H0
