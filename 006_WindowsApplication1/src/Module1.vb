@@ -39,13 +39,13 @@ Module Module1
             Austausch_Modulübergreifend_Setup.IsDeutschesOS = False
         End If
 
-        ' This is a string comparison of the first three characters, e.g. "6.1" >= "6.0" is True
-        ' and "5.1" < "6.0" is True.
-        If Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0" Then
+        ' This is a numeric comparison of the major version, e.g. 10 >= 6 is True
+        ' and 5 < 6 is True.
+        If New Version(My.Computer.Info.OSVersion).Major >= 6 Then
             VistaUndHöher = True
         End If
 
-        If Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString, 3) < "6.0" Then
+        If New Version(My.Computer.Info.OSVersion).Major < 6 Then
             VistaUndHöher = False
         End If
 
