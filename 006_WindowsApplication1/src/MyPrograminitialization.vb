@@ -1,7 +1,9 @@
 Public Class MyPrograminitialization
     Inherits ProgramInitializationBase
+    Private ReadOnly splashForm As Form
     Sub New(splashscreen As Form, mainwindow As Form)
         MyBase.New(splashscreen, mainwindow)
+        splashForm = splashscreen
     End Sub
     Protected Overrides Sub DoProgramInitialization()
         ' Runs 101 steps from 0 to 100; when each step sleeps 20 ms, the loop takes about 2
@@ -13,9 +15,9 @@ Public Class MyPrograminitialization
             Try
                 ' The shell TaskbarList object.
                 uiContext = New TaskbarLib.TaskbarList
-                ' Compares the first three characters of the version as text, not as a number.
-                If Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString(), 3) >= "6.1" Then
-                    uiContext.SetProgressValue(CInt(frmBegrüßung.Handle), CULng(loader), 100)
+                ' Compares the version numerically against 6.1.
+                If New Version(My.Computer.Info.OSVersion) >= New Version(6, 1) Then
+                    uiContext.SetProgressValue(CInt(DirectCast(splashForm.Invoke(New Func(Of IntPtr)(Function() splashForm.Handle)), IntPtr)), CULng(loader), 100)
                     System.Threading.Thread.Sleep(20)
                 End If
 
