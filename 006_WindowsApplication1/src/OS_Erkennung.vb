@@ -404,8 +404,11 @@ Public Class OS_Erkennung
                     ' computer. If the key is missing, OpenSubKey returns Nothing, reading
                     ' SubKeyCount throws, and the inner handler sets 32. Computer is used only for
                     ' this registry access.
-                    Dim regKey64Bit As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + p_Workstation).OpenSubKey("software\Wow6432Node")
-                    Dim BitCounter As Byte = regKey64Bit.SubKeyCount
+                    Using regBase As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + p_Workstation)
+                        Using regKey64Bit As Microsoft.Win32.RegistryKey = regBase.OpenSubKey("software\Wow6432Node")
+                            Dim BitCounter As Byte = regKey64Bit.SubKeyCount
+                        End Using
+                    End Using
                     BSBitVersion = 64
                 Catch exs As Exception
                     MajVersion = WMIConnection.LokaleWMIAbfrage("SELECT * FROM Win32_OperatingSystem", "Version")
