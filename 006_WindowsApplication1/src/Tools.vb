@@ -29,7 +29,10 @@ Public Class Tools
         'Proc starten und auf Beendigung warten
         Proc = System.Diagnostics.Process.Start(ProcInfo)
         ' Blocks the calling thread, including the UI thread, for the whole run.
-        Proc.WaitForExit()
+        If Proc IsNot Nothing Then
+            Proc.WaitForExit()
+            Proc.Dispose()
+        End If
 
     End Function
     Public Function RegSchreiben(ByVal Schlüssel As String, ByVal Zeichenfolge As String, ByVal Wert As String) As Boolean
@@ -37,8 +40,9 @@ Public Class Tools
         Dim SubKey = Schlüssel.TrimEnd("\"c)
         ' CreateSubKey opens the key under HKLM or creates it; writing there needs administrator
         ' rights. The value is stored as a string.
-        Dim Key = My.Computer.Registry.LocalMachine.CreateSubKey(SubKey)
-        Key.SetValue(Zeichenfolge, Wert)
+        Using Key = My.Computer.Registry.LocalMachine.CreateSubKey(SubKey)
+            Key.SetValue(Zeichenfolge, Wert)
+        End Using
     End Function
 
     Public Function RegLesen(ByVal Schlüssel As String, ByVal Zeichenfolge As String) As String
@@ -47,8 +51,9 @@ Public Class Tools
         Dim SubKey = Schlüssel.TrimEnd("\"c)
         ' OpenSubKey returns Nothing for a missing key, so the next line then throws
         ' NullReferenceException. A missing value returns Nothing.
-        Dim Key = My.Computer.Registry.LocalMachine.OpenSubKey(SubKey)
-        Return Key.GetValue(Zeichenfolge)
+        Using Key = My.Computer.Registry.LocalMachine.OpenSubKey(SubKey)
+            Return Key.GetValue(Zeichenfolge)
+        End Using
     End Function
 
     Public Function Protokoll(ByVal Text As String, ByVal LeereZeile As Boolean) As Boolean
@@ -100,6 +105,8 @@ Public Class Tools
         Dim oWSH As Object = CreateObject("WScript.Shell")
         Dim oShellLink As Object = oWSH.CreateShortcut(sLinkFile)
         oShellLink.TargetPath = sTargetFile
+        oShellLink.Arguments = sArguments
+        oShellLink.Description = sDescription
         oShellLink.WindowStyle = 1
         ' Web targets take their icon from the folder in frmSchritt1.txtZiel; all other targets
         ' use the first icon of the target file.

@@ -31,6 +31,24 @@ Namespace IWshRuntimeLibrary
             End Set
         End Property
 
+        Public Property Arguments As String
+            Get
+                Return Link.Werte("Arguments")
+            End Get
+            Set(value As String)
+                Link.Werte("Arguments") = value
+            End Set
+        End Property
+
+        Public Property Description As String
+            Get
+                Return Link.Werte("Description")
+            End Get
+            Set(value As String)
+                Link.Werte("Description") = value
+            End Set
+        End Property
+
         Public Property WorkingDirectory As String
             Get
                 Return Link.Werte("WorkingDirectory")
