@@ -6,7 +6,7 @@ Public Class frmSchritt1
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim Durchsuchen As New FolderBrowserDialog
-        Durchsuchen.ShowDialog()
+        If Durchsuchen.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' The chosen folder gets a GWC subfolder, e.g. C:\Tools becomes C:\Tools\GWC.
         txtZiel.Text = Durchsuchen.SelectedPath.ToString & "\GWC"
     End Sub
@@ -26,6 +26,7 @@ Public Class frmSchritt1
                 End If
             Next
             Ziel.Delete(True)
+            Ziel.Refresh()
         End If
         ' If the folder still exists, the user is told and the wizard stays on this step.
         If Ziel.Exists = True Then
@@ -57,7 +58,7 @@ Public Class frmSchritt1
 
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
         Dim Durchsuchen As New FolderBrowserDialog
-        Durchsuchen.ShowDialog()
+        If Durchsuchen.ShowDialog() <> DialogResult.OK Then Exit Sub
         txtUpdate.Text = Durchsuchen.SelectedPath.ToString
     End Sub
 
