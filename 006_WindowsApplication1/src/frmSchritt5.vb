@@ -31,13 +31,13 @@ Public Class frmSchritt5
 
                 Try
                     ' Any failing move ends the loop. The remaining files stay in the temp folder
-                    ' and the error is swallowed.
+                    ' and the error is passed on to the outer handler.
                     For Each Temporärefile In Temporärefiles
                         ' Temporäre Dateien in das Verzeichnis des exes kopieren und danach löschen
                         My.Computer.FileSystem.MoveFile(Temporärefile.FullName.ToString, Installationsverzeichnis.FullName.ToString & "\" & Temporärefile.Name.ToString, True)
                     Next Temporärefile
                 Catch ex As Exception
-
+                    Throw
                 End Try
 
                 Try
@@ -78,7 +78,7 @@ Public Class frmSchritt5
                 frmSchritt6.Show()
             Catch ex As Exception
                 MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
-                Me.Show()
+                My.Forms.frmSchritt5.Show()
                 Exit Sub
             End Try
 
@@ -107,7 +107,7 @@ Public Class frmSchritt5
             ZielVerzeichnisexistiert = Installationsverzeichnis.Exists
 
             ' The folder is created only when the portable option is off. Otherwise a missing
-            ' folder makes every move fail silently.
+            ' folder makes the first move fail, and the installation stops with its message.
             If frmWillkommen.optPortable.Checked = False Then
                 If ZielVerzeichnisexistiert = False Then
                     Installationsverzeichnis.Create()
@@ -123,7 +123,9 @@ Public Class frmSchritt5
                     My.Computer.FileSystem.MoveFile(Temporärefile.FullName.ToString, Installationsverzeichnis.FullName.ToString & "\" & Temporärefile.Name.ToString, True)
                 Next
             Catch ex As Exception
-
+                MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+                My.Forms.frmSchritt5.Show()
+                Exit Sub
             End Try
 
             Try
@@ -141,8 +143,8 @@ Public Class frmSchritt5
 
 
             ' Copies every top-level file of the program folder into the install folder,
-            ' overwriting. Three of them are also copied into %windir%. A failure skips all
-            ' remaining files without a message.
+            ' overwriting. Three of them are also copied into %windir%. A failure shows a message
+            ' and stops the installation.
             Try
                 Dim sourcedir As New System.IO.DirectoryInfo(My.Application.Info.DirectoryPath)
                 Dim filex As Object = sourcedir.GetFiles
@@ -164,7 +166,9 @@ Public Class frmSchritt5
 
                 Next
             Catch ex As Exception
-
+                MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+                My.Forms.frmSchritt5.Show()
+                Exit Sub
             End Try
 
             Dim Facebook As String
@@ -277,25 +281,32 @@ Public Class frmSchritt5
                 Dim Registrykey As Microsoft.Win32.RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey(Registrypath)
                 Registrykey.SetValue("System.Software.TasksFileUrl", ZielOrdner & "\GWC.CplAppletTasks.xml")
                 Registrykey.SetValue("InfoTip", SpracheGUI.GetText(SpracheDiesesSystem, 837))
+                Registrykey.Close()
                 Registrypath = "CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\DefaultIcon"
                 Registrykey = My.Computer.Registry.ClassesRoot.CreateSubKey(Registrypath)
                 Registrykey.SetValue("", ZielOrdner & "\GWC.exe")
+                Registrykey.Close()
                 Registrypath = "CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\Shell\Open\Command"
                 Registrykey = My.Computer.Registry.ClassesRoot.CreateSubKey(Registrypath)
                 Registrykey.SetValue("", ZielOrdner & "\GWC.exe")
+                Registrykey.Close()
                 Registrypath = "SOFTWARE\Classes\CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}"
                 Registrykey = My.Computer.Registry.LocalMachine.CreateSubKey(Registrypath)
                 Registrykey.SetValue("System.Software.TasksFileUrl", ZielOrdner & "\GWC.CplAppletTasks.xml")
                 Registrykey.SetValue("InfoTip", SpracheGUI.GetText(SpracheDiesesSystem, 837))
+                Registrykey.Close()
                 Registrypath = "SOFTWARE\Classes\CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\DefaultIcon"
                 Registrykey = My.Computer.Registry.LocalMachine.CreateSubKey(Registrypath)
                 Registrykey.SetValue("", ZielOrdner & "\GWC.exe")
+                Registrykey.Close()
                 Registrypath = "SOFTWARE\Classes\CLSID\{13cbb86c-1f3c-478f-9898-c378e011d954}\Shell\Open\Command"
                 Registrykey = My.Computer.Registry.LocalMachine.CreateSubKey(Registrypath)
                 Registrykey.SetValue("", ZielOrdner & "\GWC.exe")
+                Registrykey.Close()
                 Registrypath = "SOFTWARE\Microsoft\Windows\CurrentVersion\explorer\ControlPanel\NameSpace\{13cbb86c-1f3c-478f-9898-c378e011d954}"
                 Registrykey = My.Computer.Registry.LocalMachine.CreateSubKey(Registrypath)
                 Registrykey.SetValue("", "Get WSUS Content .NET")
+                Registrykey.Close()
             End If
 
             ' The path is stored with a trailing backslash.
