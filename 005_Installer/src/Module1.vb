@@ -30,7 +30,7 @@ Module Module1
             SpracheDiesesSystem = Split(IO.File.ReadAllText(My.Application.Info.DirectoryPath & "\GUI.txt").Trim, ";")(0)
         End If
 
-        If Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 0) Then
             VistaUndHöher = True
         End If
 

@@ -69,7 +69,7 @@ Public Class OS_Erkennung
         Dim sArc As String
 
         'Betriebssystem
-        If (Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0") Then
+        If (New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 0)) Then
             ' WMI is only queried from 6.0 on. On 5.x systems sArc stays unset and BSVersionWMI
             ' keeps its previous value, so those branches use the process pointer size instead.
             ' The ">=" here compares strings, e.g. "6.1" >= "6.0". sArc is built from the first

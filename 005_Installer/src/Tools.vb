@@ -41,12 +41,12 @@ Public Class Tools
         Dim CompArch As String
         ' From 6.0 on the architecture comes from WMI. Earlier versions use the pointer size of
         ' the running process, where 4 bytes means 32-bit and 8 bytes means 64-bit.
-        If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 0) Then
             Dim CompWMI As New WMIQuery
             CompArch = CompWMI.LokaleWMIAbfrage("SELECT * FROM Win32_OperatingSystem", "OSArchitecture")
             SystemBezeichnung = My.Computer.Info.OSFullName & " (" & CompArch & ")"
         End If
-        If Left(My.Computer.Info.OSVersion.ToString, 3) < "6.0" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 0) Then
             If IntPtr.Size = 4 Then
                 SystemBezeichnung = My.Computer.Info.OSFullName & " (32-bit)"
             End If
@@ -69,7 +69,7 @@ Public Class Tools
 
     Sub SandboxAnlegen()
         ' C:\Sandbox is only created from version 6.0 on.
-        If Not Left(My.Computer.Info.OSVersion.ToString, 3) < "6.0" Then
+        If Not New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 0) Then
             Dim SandboxVerzeichnis As DirectoryInfo
             SandboxVerzeichnis = New DirectoryInfo("C:\Sandbox")
             If Not SandboxVerzeichnis.Exists Then SandboxVerzeichnis.Create()
@@ -662,7 +662,7 @@ Public Class Tools
 
             ' Taskbar progress is used from version 6.1 on. All errors are swallowed, so a missing
             ' taskbar only loses the display.
-            If Not Left(My.Computer.Info.OSVersion.ToString, 3) < "6.1" Then
+            If Not New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 1) Then
                 Dim TaskbarList As TaskbarLib.TaskbarList = New TaskbarLib.TaskbarList
                 ' "inst" drives frmInstallation and "wua" drives frmStatusWUA. Other values do
                 ' nothing.

@@ -410,7 +410,7 @@ Public Class Klasse_BGW
     End Sub
 
     Sub TaskbarAnzeige(ByVal Verfahren As String, ByVal Anzeigeart As String, ByVal Wert As Integer, ByVal Maximum As Integer)
-        If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.1" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 1) Then
 
             Dim tb As TaskbarManager = TaskbarManager.Instance
             Try
@@ -421,7 +421,7 @@ Public Class Klasse_BGW
                 Dim Anz_Eintraege As Integer = Maximum
 
 
-                If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.1" Then
+                If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 1) Then
                     If LCase(Quelle) = "wua" Then
                         If LCase(Anzeige) = "marquee" Then
                             tb.SetProgressState(TaskbarProgressBarState.Indeterminate, frmStatusWUA.Handle)

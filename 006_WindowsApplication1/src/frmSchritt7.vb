@@ -64,7 +64,7 @@ Public Class frmSchritt7
         ' --------------------------------------------------------------------------------------------------------------------------------------------------------------
         ' Vor Windows Vista muss der Windows-Update-Agent installiert werden
         ' --------------------------------------------------------------------------------------------------------------------------------------------------------------
-        If Not Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0" Then 'Bei Vista und Neueres ist die Installation des WUA's schon vorhanden, man braucht sie nicht mehr zu installieren
+        If Not New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 0) Then 'Bei Vista und Neueres ist die Installation des WUA's schon vorhanden, man braucht sie nicht mehr zu installieren
             ' On pre-Vista systems, a bundled installer under the install path counts as the agent
             ' being available.
             If File.Exists(Path.Combine(Installationspfad, "windowsupdateagent30-x64.exe")) Then Datei_Existiert = True
@@ -82,7 +82,7 @@ Public Class frmSchritt7
                     Try
                         WUA.WUVersion()
                     Catch ex As Exception
-                        If Not Microsoft.VisualBasic.Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0" Then
+                        If Not New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 0) Then
                             ' --------------------------------------------------------------------------------------------------------------------------------------------------------------
                             ' Vor Windows Vista muss der Windows-Update-Agent installiert werden
                             ' --------------------------------------------------------------------------------------------------------------------------------------------------------------

@@ -349,7 +349,7 @@ Partial Class BGW_Funktionen
     '=======================================================================================================================
     Public Sub TaskbarAnzeige(ByVal Verfahren As String, ByVal Anzeigeart As String, ByVal Wert As Integer, ByVal Maximum As Integer)
         'geht erst ab Windows 7
-        If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.1" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 1) Then
             ' CObj makes the calls in this block late bound, so they are resolved at run time.
             With CObj(Microsoft.WindowsAPICodePack.Taskbar.TaskbarManager.Instance)
                 Dim Anzeiggeart As String = Anzeigeart 'marquee; continuous; ende
@@ -358,7 +358,7 @@ Partial Class BGW_Funktionen
                 Dim Grenzwert As Integer = Maximum
 
                 Try
-                    If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.1" Then
+                    If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 1) Then
                         ' The wua, download and dvd branches behave the same. A purpose or display
                         ' mode other than the listed ones changes nothing, and the comparison
                         ' ignores case.
@@ -422,7 +422,7 @@ Partial Class BGW_Funktionen
                 Catch ex As Exception
                     Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 1355))
                     Tool.EventLog(ex.Message.ToString)
-                    If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.1" Then
+                    If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 1) Then
                         If LCase(Zweck) = "wua" Then 'Verfahren
                             If LCase(Anzeiggeart) = "marquee" Then
                                 'nicht verfügbar
@@ -480,7 +480,7 @@ Partial Class BGW_Funktionen
             End With
         End If
 
-        If Left(My.Computer.Info.OSVersion.ToString, 3) < "6.1" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 1) Then
             'Aufräumungsmaßnahmen
             GWC.IsRunnningTask = False
             frmWillkommen2.btnZurück.Enabled = True

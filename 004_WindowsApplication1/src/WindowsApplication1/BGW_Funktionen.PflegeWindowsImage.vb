@@ -208,10 +208,9 @@ Partial Class BGW_Funktionen
 
         frmWillkommen2.Label1.Text = SpracheGuiArray(198) '"Wenn fertig, wird eine neue Image-Datei für die Weiterverarbeitung geklont."
 
-        ' Takes the first three characters of the OS version string and compares them as text,
-        ' e.g. "6.1" from "6.1.7601". At or below that value, the link text names WAIK instead of
-        ' WADK.
-        If Left(My.Computer.Info.OSVersion.ToString, 3) <= "6.1" Then
+        ' Compares the OS version as a number, e.g. 6.1.7601. Below 6.2, the link text names WAIK
+        ' instead of WADK.
+        If New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 2) Then
             frmWillkommen2.LinkLabel4.Text = Replace(SpracheGuiArray(199), "WADK", "WAIK")
         Else
             frmWillkommen2.LinkLabel4.Text = SpracheGuiArray(199)    '"Lade das Windows 8 WADK herunter. Doppelklick bitte!"
@@ -284,9 +283,9 @@ Partial Class BGW_Funktionen
             frmWillkommen2.cmbAktion.Text = frmWillkommen2.cmbAktion.Items(0).ToString
         End If
 
-        ' Uses the same three-character text comparison. When it holds, the kit selection, folder
-        ' box, button and link are disabled and the WAIK prompt below is skipped.
-        If Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.1" Then
+        ' From version 6.1 on, the kit selection, folder box, button and link are disabled and the
+        ' WAIK prompt below is skipped.
+        If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 1) Then
 
             frmWillkommen2.cmbSystem.Items.Clear()
             frmWillkommen2.cmbSystem.Enabled = False

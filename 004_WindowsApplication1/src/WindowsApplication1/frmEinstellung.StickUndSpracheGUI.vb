@@ -82,16 +82,16 @@ Partial Public Class frmEinstellung
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
-        ' This is a string comparison on the first three characters of OSVersion. For example,
-        ' "6.1.7601.65536" gives "6.1", which passes.
-        If Strings.Left(My.Computer.Info.OSVersion.ToString, 3) < "6.0" Then
+        ' The OS version is compared as a number. For example, 6.1.7601.65536 and 10.0.19045
+        ' pass.
+        If New Version(My.Computer.Info.OSVersion.ToString) < New Version(6, 0) Then
             MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 435), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
 
             Exit Sub
         End If
 
 
-        If Strings.Left(My.Computer.Info.OSVersion.ToString, 3) >= "6.0" Then
+        If New Version(My.Computer.Info.OSVersion.ToString) >= New Version(6, 0) Then
 
             ' Any error while reading the image size is swallowed, and preparation continues as if
             ' the size check passed.
