@@ -319,8 +319,8 @@ Partial Class BGW_Funktionen
 
     Private Sub bgw_Auflisten_WSUS_Ende(ByVal sender_wsus_dateien As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Dim bgw_AuflistenWSUS As BackgroundWorker = CType(sender_wsus_dateien, BackgroundWorker)
-        RemoveHandler bgw_AuflistenWSUS.DoWork, AddressOf bgw_Auflisten
-        RemoveHandler bgw_AuflistenWSUS.RunWorkerCompleted, AddressOf bgw_Auflisten_Ende
+        RemoveHandler bgw_AuflistenWSUS.DoWork, AddressOf bgw_Auflisten_WSUS
+        RemoveHandler bgw_AuflistenWSUS.RunWorkerCompleted, AddressOf bgw_Auflisten_WSUS_Ende
 
         ' ListView.Clear removes the columns as well as the items, so both columns are added again
         ' here.
