@@ -267,11 +267,11 @@ Partial Class BGW_Funktionen
                         Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s -d \\" & Computer + " net.exe start remoteregistry")
                     End If
 
-                    ' The value is written as a string (REG_SZ), not as a DWORD.
+                    ' The value is written as a DWORD.
                     Dim RegValue As String = "365"
                     Using remoteHKLM As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Computer)
                         Using remoteKey2 As Microsoft.Win32.RegistryKey = remoteHKLM.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
-                            remoteKey2.SetValue("DeferFeatureUpdatesPeriodInDays", RegValue, Microsoft.Win32.RegistryValueKind.String)
+                            remoteKey2.SetValue("DeferFeatureUpdatesPeriodInDays", RegValue, Microsoft.Win32.RegistryValueKind.DWord)
                         End Using
                     End Using
                 End If

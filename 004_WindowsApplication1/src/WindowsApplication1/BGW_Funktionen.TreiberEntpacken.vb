@@ -33,7 +33,7 @@ Partial Friend Class BGW_Funktionen
                     Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d \\" & Austausch.Computer & " net.exe start remoteregistry")
                     Using regInstance As RegistryKey = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch.Computer)
                         Using regInstance2 As RegistryKey = regInstance.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
-                            regInstance2.SetValue("DeferFeatureUpdatesPeriodInDays", "0", RegistryValueKind.String)
+                            regInstance2.SetValue("DeferFeatureUpdatesPeriodInDays", "0", RegistryValueKind.DWord)
                         End Using
                     End Using
                 End If
