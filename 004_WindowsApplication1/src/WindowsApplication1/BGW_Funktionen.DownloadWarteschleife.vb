@@ -229,37 +229,37 @@ Partial Friend Class BGW_Funktionen
 
         If Austausch_Modulübergreifend.WAIKVersion = SpracheGUI.GetText(SpracheDiesesSystem, 819) Then
             strBefehl = Path.Combine(Environment.GetEnvironmentVariable("windir").ToString, "system32\dism.exe")
-            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:" & Austausch_Modulübergreifend.WAIKWeitereDateien & " /recurse /forceunsigned"
+            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:""" & Austausch_Modulübergreifend.WAIKWeitereDateien & """ /recurse /forceunsigned"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 11 / Server 2022" Then
             strBefehl = Austausch_Modulübergreifend.PfadWaik & "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:" & Austausch_Modulübergreifend.WAIKWeitereDateien & " /recurse /forceunsigned"
+            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:""" & Austausch_Modulübergreifend.WAIKWeitereDateien & """ /recurse /forceunsigned"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 10 / Server 2016" Then
             strBefehl = Austausch_Modulübergreifend.PfadWaik & "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:" & Austausch_Modulübergreifend.WAIKWeitereDateien & " /recurse /forceunsigned"
+            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:""" & Austausch_Modulübergreifend.WAIKWeitereDateien & """ /recurse /forceunsigned"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 8.1 / Server 2012 R2" Then
             strBefehl = Austausch_Modulübergreifend.PfadWaik & "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:" & Austausch_Modulübergreifend.WAIKWeitereDateien & " /recurse /forceunsigned"
+            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:""" & Austausch_Modulübergreifend.WAIKWeitereDateien & """ /recurse /forceunsigned"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 8 / Server 2012" Then
             strBefehl = Austausch_Modulübergreifend.PfadWaik & "\Assessment and Deployment Kit\Deployment Tools\x86\DISM\Dism.exe"
-            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:" & Austausch_Modulübergreifend.WAIKWeitereDateien & " /recurse /forceunsigned"
+            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:""" & Austausch_Modulübergreifend.WAIKWeitereDateien & """ /recurse /forceunsigned"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows 7 / Server 2008 R2" Then
             strBefehl = Austausch_Modulübergreifend.PfadWaik & "\Tools\Servicing\Dism.exe"
-            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:" & Austausch_Modulübergreifend.WAIKWeitereDateien & " /recurse /forceunsigned"
+            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:""" & Austausch_Modulübergreifend.WAIKWeitereDateien & """ /recurse /forceunsigned"
         End If
 
         If Austausch_Modulübergreifend.WAIKVersion = "Windows Vista / Server 2008" Then
             strBefehl = Austausch_Modulübergreifend.PfadWaik & "\Tools\Servicing\Dism.exe"
-            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:" & Austausch_Modulübergreifend.WAIKWeitereDateien & " /recurse /forceunsigned"
+            strBefehlParameter = "/Image:" & strNameBenutzerdefinierterParameter & " /add-driver /driver:""" & Austausch_Modulübergreifend.WAIKWeitereDateien & """ /recurse /forceunsigned"
         End If
 
         swBatch.WriteLine("@echo off")
