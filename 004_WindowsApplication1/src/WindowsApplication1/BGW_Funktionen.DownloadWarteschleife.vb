@@ -339,7 +339,7 @@ Partial Friend Class BGW_Funktionen
                         Austausch_Modulübergreifend.PasswortFürFreigabe = frmWillkommen2.txtKennwortGastkonto.Text
                         Austausch_Modulübergreifend.LaufwerkFürFreigabe = Microsoft.VisualBasic.Left(frmWillkommen2.txtNetzlaufwerkZielsystem.Text, 1)
 
-                        Dim swFreigabe As New IO.StreamWriter(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "Remote.txt"), False, System.Text.Encoding.UTF8)
+                        Dim swFreigabe As New IO.StreamWriter(IO.Path.Combine(Replace(IO.Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786)), " ", "_"), "Remote.txt"), False, System.Text.Encoding.UTF8)
                         swFreigabe.WriteLine(frmWillkommen2.txtZielcomputer.Text & ";" & frmWillkommen2.txtBenutzer.Text & ";" & frmWillkommen2.txtKennwortNeustart.Text)
                         swFreigabe.Flush() : swFreigabe.Dispose() : swFreigabe.Close()
 

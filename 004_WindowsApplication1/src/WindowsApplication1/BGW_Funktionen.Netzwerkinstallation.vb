@@ -58,7 +58,7 @@ Partial Class BGW_Funktionen
             Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 318) & " " & OSSPVersion)
             Tool.EventLog(SpracheGUI.GetText(SpracheDiesesSystem, 159) & " " & OS_Architecture)
 
-            UpdatesInstallierenOrdner = Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786))
+            UpdatesInstallierenOrdner = Replace(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786)), " ", "_")
             GWCOrdner = "GWC"
             DateinameFürdieVerbindungsdaten = SpracheGUI.GetText(SpracheDiesesSystem, 787)
             ' The progress handler reads this shared field instead of the reported percentage, so
@@ -70,7 +70,7 @@ Partial Class BGW_Funktionen
             'Updates zusammensuchen
             Try
                 Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser _
-    (Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "SP.csv"))
+    (Path.Combine(UpdatesInstallierenOrdner, "SP.csv"))
                     parser.TextFieldType = FileIO.FieldType.Delimited
                     parser.SetDelimiters(";")
                     Dim currentRow As String()
@@ -111,7 +111,7 @@ hier_gehts_weiter2:
 
             Try
                 Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser _
-        (Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "Prereq.csv"))
+        (Path.Combine(UpdatesInstallierenOrdner, "Prereq.csv"))
                     parser.TextFieldType = FileIO.FieldType.Delimited
                     parser.SetDelimiters(";")
                     Dim currentRow As String()
@@ -145,7 +145,7 @@ hier_gehts_weiter3:
 
             Try
                 Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser _
-        (Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "Install.csv"))
+        (Path.Combine(UpdatesInstallierenOrdner, "Install.csv"))
                     parser.TextFieldType = FileIO.FieldType.Delimited
                     parser.SetDelimiters(";")
                     Dim currentRow As String()
@@ -245,9 +245,8 @@ hier_gehts_weiter4:
             ' net use line.
             Dim writerGWCFiles As New StreamWriter(UpdatesInstallierenOrdner + "\GWC_Start_" & GWC_Start + ".bat", True, System.Text.Encoding.UTF8)
 
-            Dim CSV_Pfad As String = SpracheGUI.GetText(SpracheDiesesSystem, 786)
             For Each CSV_Datei As String In GWCFiles
-                If System.IO.File.Exists(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, CSV_Pfad, CSV_Datei.ToString())) = True Then
+                If System.IO.File.Exists(Path.Combine(UpdatesInstallierenOrdner, CSV_Datei.ToString())) = True Then
                     writerGWCFiles.WriteLine("copy " & Austausch_Modulübergreifend.LaufwerkFürFreigabe + ":" + "\" & CSV_Datei.ToString() & " c:\GWC")
                 End If
             Next
@@ -349,12 +348,12 @@ hier_gehts_weiter4:
                 ' -i runs the batch interactively, -d returns without waiting for it, and -c
                 ' copies it to the target first. The visible run is followed by storing "1", so
                 ' later runs start hidden.
-                Tool.ProgrammAusführenSichtbar(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "GWC_Start_" & GWC_Start + ".bat"))
+                Tool.ProgrammAusführenSichtbar(Path.Combine(UpdatesInstallierenOrdner, "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(UpdatesInstallierenOrdner, "GWC_Start_" & GWC_Start + ".bat"))
                 Tool.RegSchreiben("Software\Solvaren\GWC.NET", "PsExecEULA", "1")
             End If
 
             If PsExecEULA = True Then
-                Tool.ProgrammAusführen(Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(GWC.UpdateverzeichnisMitBackShlash, SpracheGUI.GetText(SpracheDiesesSystem, 786), "GWC_Start_" & GWC_Start + ".bat"))
+                Tool.ProgrammAusführen(Path.Combine(UpdatesInstallierenOrdner, "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(UpdatesInstallierenOrdner, "GWC_Start_" & GWC_Start + ".bat"))
             End If
 
         Catch ex As Exception
