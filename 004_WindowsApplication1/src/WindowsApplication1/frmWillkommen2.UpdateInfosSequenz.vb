@@ -306,11 +306,11 @@ Partial Public Class frmWillkommen2
                 Dim AnzZeile As Integer
                 For AnzZeile = 0 To HilfsArray.GetUpperBound(0)
                     ' Empty elements are left out of the combo. They come from the trailing
-                    ' separator or from rows with an empty name. Duplicate names are added once
-                    ' per row.
+                    ' separator or from rows with an empty name. A name that several rows share is
+                    ' added once.
                     If HilfsArray(AnzZeile).ToString = "" Then
 
-                    Else
+                    ElseIf Not cmbKB.Items.Contains(HilfsArray(AnzZeile).ToString) Then
                         cmbKB.Items.Add(HilfsArray(AnzZeile).ToString)
                     End If
                 Next
