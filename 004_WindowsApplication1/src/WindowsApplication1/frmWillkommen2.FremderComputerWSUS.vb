@@ -47,7 +47,7 @@ Partial Public Class frmWillkommen2
 						FilePath_Infos = fdlg.FileName.ToString
 						FilePath_Exchange = fdlg.FileName.ToString
 
-						Dim Datei_ende As String = Strings.Right(Path.GetFileName(FilePath_Infos), 4)
+						Dim Datei_ende As String = LCase(Strings.Right(Path.GetFileName(FilePath_Infos), 4))
 						If Datei_ende <> ".txt" Then MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 508), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
 					End If
 				Catch ex As Exception
@@ -59,7 +59,7 @@ Partial Public Class frmWillkommen2
 				Catch ex As Exception
 
 				End Try
-			Loop While Strings.Right(Path.GetFileName(fdlg.FileName.ToString), 4) <> ".txt"
+			Loop While LCase(Strings.Right(Path.GetFileName(fdlg.FileName.ToString), 4)) <> ".txt"
 		End Using
 
 		' The chosen path is logged before the file is read.
