@@ -319,9 +319,9 @@ Partial Class BGW_Funktionen
             ' "Keine Angabe" marks that no temp location is recorded. Only another value leads to
             ' deleting the recorded file and folder.
             If Tool.RegLesen("Software\Solvaren\GWC.NET", "Temp") <> "Keine Angabe" Then
-                System.IO.File.Delete(Tool.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
                 Dim TempDir As New System.IO.DirectoryInfo(Tool.RegLesen("Software\Solvaren\GWC.NET", "Temp"))
                 Try
+                    System.IO.File.Delete(Tool.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
                     TempDir.Delete(True)
                     ' The registry values go back to "Keine Angabe" whether or not the delete
                     ' succeeded. A temp folder that could not be removed is therefore not tried

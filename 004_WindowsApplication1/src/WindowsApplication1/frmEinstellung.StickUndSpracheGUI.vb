@@ -32,10 +32,11 @@ Partial Public Class frmEinstellung
             Dim werkzeug As New Tools
             ' Left with Len minus one drops the last character of the stored installation path
             ' before it is opened.
-            Dim pfad As String = Strings.Left(werkzeug.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad"), (Len(werkzeug.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad")) - 1))
+            Dim pfad As String
 
 
             Try
+                pfad = Strings.Left(werkzeug.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad"), (Len(werkzeug.RegLesen("Software\Solvaren\GWC.NET\", "Installationspfad")) - 1))
                 Process.Start(pfad)
             Catch ex As Exception
                 MsgBox(ex.Message.ToString(), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")

@@ -350,9 +350,9 @@ Public Class frmKopieren
     End Sub
 
     Private Sub EinträgeZurücknehmen_Einzeln()
-        ' Holds at most 501 kept entries; it collects the entries that are not selected, and the
+        ' Has room for every entry; it collects the entries that are not selected, and the
         ' list is rebuilt from them.
-        Dim s_Übertragen(500) As String
+        Dim s_Übertragen(lbKopieren.Items.Count) As String
         Dim i_übertragen As Integer = 0
 
         If lbKopieren.SelectedItem <> "" Then

@@ -353,10 +353,10 @@ Public Class frmVerwaltung
         'HIER AUSNAHMEUPDDTES INS EXCLUDE SCHREIBEN
         '#########################################
         If chkAusschluss.Checked = True Then
-            ' This holds at most 501 unselected names, indices 0 to 500, and is then trimmed to j.
+            ' This has room for every unselected name and is then trimmed to j.
             ' For example, 3 items with 1 selected gives j = 2, a resize to 2 and an upper bound
             ' of 1.
-            Dim Verwaltung(500) As String
+            Dim Verwaltung(lbUpdatesVerarbeiten.Items.Count) As String
             Dim j As Integer
 
             ' Selected names are appended one per line. A name already in ExcludeTXT is written
@@ -566,9 +566,9 @@ Public Class frmVerwaltung
         If settings.RegLesen("Software\Solvaren\GWC.NET", "Temp") <> "Keine Angabe" Then
             ' Temporary files are removed only for a local installation.
             If IsRemoteInstallation = False Then
-                File.Delete(settings.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
                 Dim Dir As New DirectoryInfo(settings.RegLesen("Software\Solvaren\GWC.NET", "Temp"))
                 Try
+                    File.Delete(settings.RegLesen("Software\Solvaren\GWC.NET", "TempFile"))
                     Dir.Delete(True)
                     settings.RegSchreiben("Software\Solvaren\GWC.NET", "Temp", "Keine Angabe")
                     settings.RegSchreiben("Software\Solvaren\GWC.NET", "TempFile", "Keine Angabe")
