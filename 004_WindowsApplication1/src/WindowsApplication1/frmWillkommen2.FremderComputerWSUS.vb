@@ -460,11 +460,11 @@ Partial Public Class frmWillkommen2
 			Dim i As Integer
 			For i = 0 To lbGefundenWSUS.Items.Count - 1
 				Dim fi_ As FileInfo = New FileInfo(CStr(lbVerstecktKopierenWSUS.Items(i)))
-				lbKopierenWSUS.Items.Add((lbGefundenWSUS.Items(i)))
 				' The label text is converted to a number and the file size in MB is added to it.
 				' Example: files of 1,048,576 and 3,145,728 bytes give 4, which the N format shows
 				' as "4.00" with culture-dependent separators.
 				lblVolumen.Text += fi_.Length / 1024 / 1024
+				lbKopierenWSUS.Items.Add((lbGefundenWSUS.Items(i)))
 			Next
 			lblVolumen.Text = String.Format("{0:N}", CDbl(lblVolumen.Text))
 			Label135.Text = lbKopierenWSUS.Items.Count
@@ -494,9 +494,9 @@ Partial Public Class frmWillkommen2
 					If lbGefundenWSUS.GetSelected(i) = True Then
 						Dim fi_WSUS As FileInfo = New FileInfo(CStr(lbVerstecktKopierenWSUS.Items(i)))
 
-						lbKopierenWSUS.Items.Add((lbGefundenWSUS.Items(i)))
-
 						lblVolumen.Text += fi_WSUS.Length / 1024 / 1024
+
+						lbKopierenWSUS.Items.Add((lbGefundenWSUS.Items(i)))
 					End If
 				Next
 				lblVolumen.Text = String.Format("{0:N}", CDbl(lblVolumen.Text))
