@@ -610,10 +610,11 @@ Public Class OS_Erkennung
                     WMILanguage = WMI.RemoteWMIAbfrage("SELECT * FROM Win32_OperatingSystem", PrüfenAufCom, "OSLanguage")
                     ' Only the existence of this key matters. OpenSubKey returns Nothing for a
                     ' missing key, SubKeyCount then throws, and the inner Catch records 32 bits.
-                    Dim OSProgramm = OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & PrüfenAufCom).OpenSubKey("software\Wow6432Node")
-                    Dim OSAnzahlDateien As Byte
-                    OSAnzahlDateien = OSProgramm.SubKeyCount
-                    BSBitVersion = 64
+                    Using OSBasis = OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & PrüfenAufCom), OSProgramm = OSBasis.OpenSubKey("software\Wow6432Node")
+                        Dim OSAnzahlDateien As Byte
+                        OSAnzahlDateien = OSProgramm.SubKeyCount
+                        BSBitVersion = 64
+                    End Using
                 Catch ex1 As Exception
                     ' Last resort, which assumes 32 bits. If these queries fail too, the exception
                     ' reaches the outer handler and is rethrown.
