@@ -577,12 +577,13 @@ Partial Class BGW_Funktionen
                 Try
                     ' This is the fallback when WMI fails. The bit count depends only on whether
                     ' the remote Wow6432Node key can be opened.
-                    _RegistryKey_Remote = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Austausch_Modulübergreifend.Computer).OpenSubKey("software\Wow6432Node")
-                    ' The value of SubKeyCount is never used. Reading it makes a missing
-                    ' Wow6432Node throw, because OpenSubKey then returns Nothing, and the catch
-                    ' below sets 32. If the key opens, the system counts as 64-bit.
-                    Dim _Rechner As Byte = _RegistryKey_Remote.SubKeyCount
-                    _Bitversion = 64
+                    Using _Basis = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" & Austausch_Modulübergreifend.Computer), _Wow = _Basis.OpenSubKey("software\Wow6432Node")
+                        ' The value of SubKeyCount is never used. Reading it makes a missing
+                        ' Wow6432Node throw, because OpenSubKey then returns Nothing, and the catch
+                        ' below sets 32. If the key opens, the system counts as 64-bit.
+                        Dim _Rechner As Byte = _Wow.SubKeyCount
+                        _Bitversion = 64
+                    End Using
                 Catch ex_Systemtyp_Remote_Autarke As Exception
                     ' Any error, including an unreachable computer, results in 32.
                     _Bitversion = 32
