@@ -361,6 +361,7 @@ Public Class Tools
 
             T = Process.Start(TI)
             T.WaitForExit()
+            T.Dispose()
         Catch ex As Exception
             EventLog.EventLog(ex.Message.ToString)
         End Try
@@ -388,6 +389,7 @@ Public Class Tools
 
             T = Process.Start(TI)
             T.WaitForExit()
+            T.Dispose()
         Catch ex As Exception
             EventLog.EventLog(ex.Message.ToString)
         End Try
@@ -406,6 +408,7 @@ Public Class Tools
         ' to HKLM.
         RegSchlüssel = My.Computer.Registry.LocalMachine.CreateSubKey(SchlüsselwertArt1)
         RegSchlüssel.SetValue(Zeichenfolge, Wert)
+        RegSchlüssel.Close()
     End Sub
 
     Function RegLesen(ByVal Schlüssel As String, _
@@ -417,7 +420,9 @@ Public Class Tools
         ' The key must exist. OpenSubKey yields Nothing for a missing key and GetValue then
         ' throws. A missing value returns Nothing.
         RegSchlüssel = My.Computer.Registry.LocalMachine.OpenSubKey(SchlüsselwertArt1)
-        Return RegSchlüssel.GetValue(Zeichenfolge)
+        Using RegSchlüssel
+            Return RegSchlüssel.GetValue(Zeichenfolge)
+        End Using
     End Function
 
     Function IsAdmin() As Boolean
@@ -761,13 +766,17 @@ Public Class Tools
             searcher = New ManagementObjectSearcher(WMIQueryString)
             ' Only the first result's property is returned. With no result or an error the
             ' function returns Nothing.
-            For Each queryResult In searcher.Get()
+            Using Ergebnisse As ManagementObjectCollection = searcher.Get()
+            For Each queryResult In Ergebnisse
                 result = queryResult
                 Ergebnis = result(WMIInfo).ToString
                 Return Ergebnis
             Next
+            End Using
         Catch
 
+        Finally
+            If searcher IsNot Nothing Then searcher.Dispose()
         End Try
     End Function
 

@@ -10,13 +10,14 @@ Public Class WMIQuery
         Dim mQueryString As String = QueryString
         Dim mGesuchteInformation As String = GesuchteInformation
         Try
-            Dim Search As New ManagementObjectSearcher(mQueryString)
             Dim Info As ManagementObject
-            For Each Info In Search.Get
+            Using Search As New ManagementObjectSearcher(mQueryString), Ergebnisse As ManagementObjectCollection = Search.Get
+            For Each Info In Ergebnisse
                 LokaleWMIAbfrage = Info(mGesuchteInformation).ToString
                 ' Only the first result counts, even when the query matches several objects.
                 Exit For
             Next
+            End Using
 
         Catch ex As Exception
         End Try
