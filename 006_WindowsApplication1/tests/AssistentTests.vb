@@ -216,6 +216,21 @@ Public Class AssistentTests
         Assert.Equal(Programme & "\", Wert("Installationspfad"))
     End Sub
 
+    ''' <summary>A portable copy whose files cannot be moved reports the error and shows the step again.</summary>
+    <Fact>
+    Public Sub Installation_PortableOhneTempordnerMeldetDasUndBleibtImSchritt()
+        Austausch_Modulübergreifend.TempVerzeichnis = Path.Combine(Lauf, "fehlt")
+        Austausch_Modulübergreifend.Verwendungsart = "portable"
+        Dim Meldungen As New List(Of String)
+        Schritt(Sub()
+                    F.frmSchritt5.Show()
+                    Klicken(F.frmSchritt5.Button1, Meldungen)
+                    Assert.True(F.frmSchritt5.Visible)
+                    Assert.False(F.frmSchritt6.Visible)
+                End Sub)
+        Assert.Single(Meldungen)
+    End Sub
+
     <Fact>
     Public Sub Modus_ExperteSpeichertDieWahlUndZeigtDieProduktauswahl()
         Austausch_Modulübergreifend.Quelle = "Windows Update Agent"
