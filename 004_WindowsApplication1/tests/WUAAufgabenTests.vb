@@ -25,7 +25,8 @@ Public Class WUAAufgabenTests
     <Fact>
     Public Sub Scan_DieserPC_SchreibtInfosUndListetWasImUpdateordnerFehlt()
         Dim Ordner = Laufordner()
-        Katalog(Ordner, Update(1), Update(2))
+        ' Update 2 has no severity rating: its row keeps the same columns.
+        Katalog(Ordner, Update(1), Update(2).Replace("MsrcSeverity=""Important""", "MsrcSeverity="""""))
         Dim Fenster = Hauptfenster(Ordner)
         Datei(Path.Combine(Ordner, "Updates"), "windows6.1-kb1-x64_ab1.msu", "")
         Aufgabe(Fenster, "Updates_herunterladen")
