@@ -44,10 +44,12 @@ Public Class AbbildUndQuerschnittTests
         Dim Ordner = Laufordner()
         Dim Fenster = Hauptfenster(Ordner)
         Tool.EventLog("Eintrag A")
+        ' A message of several lines stays one row.
+        Tool.EventLog("Eintrag B" & vbCrLf & "Zeile 2")
         Aufgabe(Fenster, "ergebnisprotokoll")
         Weiter(Fenster)
         Dim Zeilen = Element(Of ListView)(Fenster, "lvEreignisprotokoll").Items.Cast(Of ListViewItem).ToArray
-        Assert.Equal("Eintrag A", Zeilen.Single.SubItems(1).Text)
+        Assert.Equal({"Eintrag A", "Eintrag B Zeile 2"}, Zeilen.Select(Function(Zeile) Zeile.SubItems(1).Text).OrderBy(Function(Text) Text))
         Fenster.Dispose()
     End Sub
 
