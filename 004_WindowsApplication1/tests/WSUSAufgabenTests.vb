@@ -48,6 +48,18 @@ Public Class WSUSAufgabenTests
         Fenster.Dispose()
     End Sub
 
+    ''' <summary>Without a WSUS server the KB query shows the error, and the copy page opens with no files.</summary>
+    <Fact>
+    Public Sub KBNummern_OhneServerZeigtDenFehlerUndEndetAufDerKopierseite()
+        Dim Fenster = Hauptfenster(Laufordner(), "WSUS")
+        Aufgabe(Fenster, "KB_Nummern")
+        Element(Of TextBox)(Fenster, "txtKB").Text = "5"
+        Weiter(Fenster)
+        Assert.Equal(26, Seite(Fenster))
+        Assert.Equal(0, Element(Of ListBox)(Fenster, "lbGefundenWSUS").Items.Count)
+        Fenster.Dispose()
+    End Sub
+
     ''' <summary>Step 3 declines the titles that step 2 found (all saved patterns, all product families).</summary>
     <Fact>
     Public Sub Ablehnen_Schritt3LehntDieGefundenenUpdatesAb()
