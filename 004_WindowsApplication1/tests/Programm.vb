@@ -219,6 +219,8 @@ Public MustInherit Class Aufräumen
 
     Private ReadOnly Windir As String = Environment.GetEnvironmentVariable("windir")
     Private ReadOnly Vorher As String() = Directory.GetFiles(Programmordner)
+    ' The setup rewrites the control panel's task list beside GWC.exe from this template.
+    Private ReadOnly Aufgaben As Byte() = File.ReadAllBytes(Path.Combine(Programmordner, "GWC.CplAppletTasks.xml"))
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.SetEnvironmentVariable("windir", Windir)
@@ -228,5 +230,6 @@ Public MustInherit Class Aufräumen
         For Each Neu In Directory.GetFiles(Programmordner).Except(Vorher)
             File.Delete(Neu)
         Next
+        File.WriteAllBytes(Path.Combine(Programmordner, "GWC.CplAppletTasks.xml"), Aufgaben)
     End Sub
 End Class

@@ -51,6 +51,8 @@ Public Class SetupKomponentenUndISOTests
         Assert.Equal("DEU;ENU", Tool.RegLesen(Schlüssel, "Sprachen"))
         Assert.True(File.Exists(Path.Combine(Programm, "GWC.exe")))
         Assert.True(File.Exists(Path.Combine(Windows, "GWC_Deinstaller.exe")))
+        ' The control panel's task list names the program once, in place of its placeholder.
+        Assert.DoesNotContain("<sh:name>yy", File.ReadAllText(Path.Combine(Programm, "GWC.CplAppletTasks.xml")))
         For Each Name In {"Exclude.txt", "Exclude_KB.txt", "Windows_7_Update_Agent_x86.seq", "Windows_7_Update_Agent_x64.seq", "Updates.csv"}
             Assert.True(File.Exists(Path.Combine(Updates, Name)), Name)
         Next
