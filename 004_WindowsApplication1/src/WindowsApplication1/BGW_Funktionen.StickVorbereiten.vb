@@ -194,8 +194,7 @@ Partial Friend Class BGW_Funktionen
         End If 'ENDE USB Drive Prüfung
 
       Catch ex As Exception
-        ' 4096 is the system modal style.
-        MsgBox(ex.Message.ToString, 4096, "Information")
+        MsgBox(ex.Message.ToString, MsgBoxStyle.SystemModal, "Information")
         Tool.EventLog(ex.Message.ToString)
         Austausch.Sonstiges = "ende"
       End Try
