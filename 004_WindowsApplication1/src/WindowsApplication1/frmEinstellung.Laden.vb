@@ -427,8 +427,7 @@ Partial Public Class frmEinstellung
 
                 Dim Antwortbox As String
 
-                ' Style 4 adds Yes and No buttons and 4096 makes the box system modal.
-                Antwortbox = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 426), MsgBoxStyle.Information + 4 + 4096, "Information")
+                Antwortbox = MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 426), MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.SystemModal, "Information")
 
                 If Antwortbox = vbYes Then
 
@@ -445,7 +444,7 @@ Partial Public Class frmEinstellung
 
                     Catch ex2 As Exception
 
-                        MsgBox(ex2.Message.ToString, MsgBoxStyle.Information + 4096, "Information")
+                        MsgBox(ex2.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
 
                     End Try
 

@@ -82,10 +82,10 @@ Public Class frmIntegrationAuswahl
                         ' as a number. For example "11.0.6255" stops with the message, while
                         ' "14.0.4763" passes.
                         If versioninfo.FileMajorPart < 12 Then
-                            ' 4096 is MsgBoxStyle.SystemModal, which keeps the message above other
-                            ' windows. Exit Sub returns before Me.Close, so this dialog stays
-                            ' open, but KategorieIntegration is already set to "office".
-                            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 452), 4096 + MsgBoxStyle.Information, "Information")
+                            ' The system modal style keeps the message above other windows. Exit
+                            ' Sub returns before Me.Close, so this dialog stays open, but
+                            ' KategorieIntegration is already set to "office".
+                            MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 452), MsgBoxStyle.SystemModal + MsgBoxStyle.Information, "Information")
                             Exit Sub
                         End If
                         LaufwerksbuchstabeInstallerDatei = Laufwerksbuchstabe.ToString & ":\setup.exe"
