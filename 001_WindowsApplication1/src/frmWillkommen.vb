@@ -220,12 +220,7 @@ Public Class frmWillkommen
             bgw.ReportProgress(Austausch.Anzahl)
             System.Threading.Thread.Sleep(1000)
 
-            Try
-                dirInfo.Delete(True)
-            Catch ex As Exception
-                Throw
-
-            End Try
+            dirInfo.Delete(True)
 
             Austausch.Anzahl = 4
             bgw.ReportProgress(Austausch.Anzahl)

@@ -303,7 +303,7 @@ Public Class OS_Erkennung
 
         'Versionserkennung
         'WINDOWS 10/Server 2016/2019
-        If (Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.19" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.10" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.15" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.16" Or Microsoft.VisualBasic.Left(BSVersionWMI, 7) = "10.0.18") Then
+        If {"10.0.19", "10.0.10", "10.0.15", "10.0.16", "10.0.18"}.Contains(Microsoft.VisualBasic.Left(BSVersionWMI, 7)) Then
             'Windows 10
             If (InStr(My.Computer.Info.OSFullName, "Server", CompareMethod.Text) = 0) Then
                 ' Matches builds such as "10.0.19045", whose first seven characters are "10.0.19".

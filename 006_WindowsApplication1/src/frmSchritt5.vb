@@ -29,16 +29,12 @@ Public Class frmSchritt5
                 Dim Temporärefiles() As System.IO.FileInfo = TempDir.GetFiles
                 Dim Temporärefile As System.IO.FileInfo
 
-                Try
-                    ' Any failing move ends the loop. The remaining files stay in the temp folder
-                    ' and the error is passed on to the outer handler.
-                    For Each Temporärefile In Temporärefiles
-                        ' Temporäre Dateien in das Verzeichnis des exes kopieren und danach löschen
-                        My.Computer.FileSystem.MoveFile(Temporärefile.FullName.ToString, Installationsverzeichnis.FullName.ToString & "\" & Temporärefile.Name.ToString, True)
-                    Next Temporärefile
-                Catch ex As Exception
-                    Throw
-                End Try
+                ' Any failing move ends the loop. The remaining files stay in the temp folder and
+                ' the error goes to the outer handler.
+                For Each Temporärefile In Temporärefiles
+                    ' Temporäre Dateien in das Verzeichnis des exes kopieren und danach löschen
+                    My.Computer.FileSystem.MoveFile(Temporärefile.FullName.ToString, Installationsverzeichnis.FullName.ToString & "\" & Temporärefile.Name.ToString, True)
+                Next Temporärefile
 
                 Try
 
