@@ -32,7 +32,10 @@ Public Class NetzwerkinstallationTests
 
         Weiter(Fenster, Function() File.Exists(Path.Combine(Ordner, "psexec.txt")) AndAlso New FileInfo(Path.Combine(Ordner, "psexec.txt")).Length > 0)
         Assert.StartsWith("-u admin -p kw1 -i -d ", File.ReadAllText(Path.Combine(Ordner, "psexec.txt")))
+        ' The share password reaches the script as its argument and is not stored in it.
+        Assert.EndsWith(".bat g1", File.ReadAllText(Path.Combine(Ordner, "psexec.txt")).TrimEnd())
         Dim Batch = File.ReadAllLines(Directory.GetFiles(Netzwerk, "GWC_Start_*.bat").Single())
+        Assert.Contains("net use Z: \\" & My.Computer.Name & "\GWC /user:" & My.Computer.Name & "\gast %1", Batch)
         Assert.Single(Batch, Function(Zeile) Zeile = "copy Z:\windows10.0-kb1-x64.msu c:\GWC")
         Assert.Equal({"c:\GWC\Installer2.exe"}, Batch.Where(Function(Zeile) Zeile.StartsWith("c:\GWC\")))
         Fenster.Dispose()

@@ -223,7 +223,9 @@ hier_gehts_weiter4:
             ' Removes every existing mapping on the target so that the drive letter used next is
             ' free.
             writern5.WriteLine("net use * /d /yes")
-            writern5.WriteLine("net use " & Austausch_Modulübergreifend.LaufwerkFürFreigabe + ":" + " \\" + My.Computer.Name.ToString + "\" & GWCOrdner & " /user:" & BenutzerFürFreigabe & " " & PasswortFürFreigabe & "")
+            ' The share password is not written into the script: psexec hands it over as the
+            ' script's first argument (%1, quoted) when it starts the script below.
+            writern5.WriteLine("net use " & Austausch_Modulübergreifend.LaufwerkFürFreigabe + ":" + " \\" + My.Computer.Name.ToString + "\" & GWCOrdner & " /user:" & BenutzerFürFreigabe & " %1")
             writern5.WriteLine("")
             writern5.Flush()
             writern5.Dispose()
@@ -348,12 +350,12 @@ hier_gehts_weiter4:
                 ' -i runs the batch interactively, -d returns without waiting for it, and -c
                 ' copies it to the target first. The visible run is followed by storing "1", so
                 ' later runs start hidden.
-                Tool.ProgrammAusführenSichtbar(Path.Combine(UpdatesInstallierenOrdner, "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(UpdatesInstallierenOrdner, "GWC_Start_" & GWC_Start + ".bat"))
+                Tool.ProgrammAusführenSichtbar(Path.Combine(UpdatesInstallierenOrdner, "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(UpdatesInstallierenOrdner, "GWC_Start_" & GWC_Start + ".bat") & " " & Chr(34) & PasswortFürFreigabe & Chr(34))
                 Tool.RegSchreiben("Software\Solvaren\GWC.NET", "PsExecEULA", "1")
             End If
 
             If PsExecEULA = True Then
-                Tool.ProgrammAusführen(Path.Combine(UpdatesInstallierenOrdner, "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(UpdatesInstallierenOrdner, "GWC_Start_" & GWC_Start + ".bat"))
+                Tool.ProgrammAusführen(Path.Combine(UpdatesInstallierenOrdner, "psexec.exe"), AuthentifizierungAnPSEXEC & " -i -d \\" & Computer & " -c " & Path.Combine(UpdatesInstallierenOrdner, "GWC_Start_" & GWC_Start + ".bat") & " " & Chr(34) & PasswortFürFreigabe & Chr(34))
             End If
 
         Catch ex As Exception
