@@ -163,6 +163,9 @@ public partial class App
     /// </summary>
     private void OnStartup(object sender, StartupEventArgs e)
     {
+        // Set once the registered GWC.exe is found. Only a start without it runs the first-run
+        // setup below; an installed copy keeps its settings.
+        var installiert = false;
         try
         {
             // Base registry path under HKLM where all settings live. Writing to it needs rights to
@@ -192,6 +195,7 @@ public partial class App
             // These two paths decide the flow. If they are equal, this is the installed copy and
             // starts normally. If they differ, a version comparison decides whether to upgrade.
             doesthefileexists = Path.Combine(zielpfad, "GWC.exe");
+            installiert = File.Exists(doesthefileexists);
             doesthefileexists1 = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly().Location), "GWC.exe");
 
 
@@ -215,7 +219,7 @@ public partial class App
                 {
                     // Only the first line is read: field 0 is the root path, field 1 the update
                     // path (a backslash is appended), and field 3 the unpack flag. A line with
-                    // fewer than four fields throws here and drops into the first-run catch.
+                    // fewer than four fields throws here, and the error is shown (last catch).
                     var parts = line.Split(",");
                     zielpfadroot = parts[0];
                     zielpfadbackslash = $"{parts[1]}\\";
@@ -325,8 +329,8 @@ public partial class App
                 FileVersionInfo fileVersionStartup =
                     FileVersionInfo.GetVersionInfo(doesthefileexists1);
 
-                // new Version throws on an empty or malformed FileVersion, which also leads into
-                // the first-run catch.
+                // new Version throws on an empty or malformed FileVersion, which shows the error
+                // (last catch).
                 var fileVersionInstalled1 = new Version(fileVersionInstalled.FileVersion);
                 var fileVersionStartup1 = new Version(fileVersionStartup.FileVersion);
 
@@ -605,10 +609,10 @@ public partial class App
                 }
             }
         }
-        catch (Exception)
+        catch (Exception) when (!installiert)
         {
-            // First-run setup: reached after any exception above, including a missing registry
-            // key, a missing GWC.exe or a malformed Parameter.txt.
+            // First-run setup: reached after an exception above when no registered GWC.exe was
+            // found, that is a missing registry key or value or a missing GWC.exe.
             var zielpfad = string.Empty;
             var updatepfad = string.Empty;
             var language = string.Empty;
@@ -1128,6 +1132,13 @@ public partial class App
 
             // The host is started on every path through this catch, even when parts of the setup
             // failed.
+            _host.Start();
+        }
+        catch (Exception exception)
+        {
+            // An installed copy, e.g. with failing start tasks or a malformed Parameter.txt: the
+            // error is shown, the settings stay, and the host starts as above.
+            System.Windows.MessageBox.Show(exception.Message);
             _host.Start();
         }
     }
