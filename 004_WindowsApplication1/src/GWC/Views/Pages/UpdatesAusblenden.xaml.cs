@@ -44,7 +44,9 @@ namespace GWC.Views.Pages
 
         private byte n = 1;
 
-        private string _debug = string.Empty;
+        // The Debug setting, read at each use: "0" downloads the catalog, "1" takes the path
+        // stored in DebugWsussc2n.
+        private string _debug => RegLesen(@"SOFTWARE\Solvaren\GWC.NET", "Debug");
 
 
 

@@ -146,6 +146,9 @@ public partial class UpdateverzeichnisAufgaben : Page, INavigableView<Updateverz
 			// keeps duplicates.
 			if ((string)ctk39.GetValue("DownloadDoublicates") == "0") { Downloaddoppelte = false; }
 			if ((string)ctk39.GetValue("DownloadDoublicates") == "1") { Downloaddoppelte = true; }
+			// The Debug setting picks the offline catalog: "0" downloads it, "1" takes the path
+			// stored in DebugWsussc2n.
+			OfflineCatalog2017ESD = (string)ctk39.GetValue("Debug");
 
 			string SpracheDiesesSystem = string.Empty;
 			SpracheDiesesSystem = Klassen.Tool.SpracheDiesesSystem();
