@@ -62,6 +62,12 @@ Public Class frmKopieren
                     INFO_USB = Nothing
                 End If
             Catch ex As Exception
+                ' A root that was read but is no drive, e.g. a network share, ends here with the
+                ' message that the drive is no valid stick.
+                If USBLW <> Nothing Then
+                    MsgBox(SpracheGUI.GetText(SpracheDiesesSystem, 471) & USBLW & SpracheGUI.GetText(SpracheDiesesSystem, 472), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
+                    Exit Sub
+                End If
                 ' The dialog is offered again only when no drive was read yet; a cancel here also
                 ' shows the welcome form.
                 If USBLW = Nothing Then
