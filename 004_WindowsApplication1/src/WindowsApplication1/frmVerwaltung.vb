@@ -180,7 +180,7 @@ Public Class frmVerwaltung
                                 If currentRow(12).ToString = SpracheGUI.GetText(Module1.SpracheDiesesSystem, 512) Then optSp.Checked = True
                                 If currentRow(12).ToString = SpracheGUI.GetText(Module1.SpracheDiesesSystem, 513) Then optPrereq.Checked = True
 
-                                If currentRow(12).ToString = SpracheGUI.GetText(Module1.SpracheDiesesSystem, 513) Then optPrereq.Checked = True Else optInstall.Checked = True
+                                If currentRow(12).ToString <> SpracheGUI.GetText(Module1.SpracheDiesesSystem, 512) And currentRow(12).ToString <> SpracheGUI.GetText(Module1.SpracheDiesesSystem, 513) Then optInstall.Checked = True
 
                             End If
 
