@@ -51,6 +51,31 @@ Public Class ListenUndVerwaltungTests
         Assert.Equal({"a.msu;/quiet;w7;DEU;update;Beschreibung"}, File.ReadAllLines(GWC.UpdatesCSV))
         Assert.Equal({"b.msu"}, Einträge(Liste))
         Assert.Equal({"b.msu"}, Einträge(Versteckt))
+
+        ' With suggestions on, a row that names a service pack (text 512) suggests the kind "sp".
+        Tool.RegSchreiben(Schlüssel, "Vorschlagswerte", "1")
+        Dim Zeile = Enumerable.Repeat("", 27).ToArray()
+        Zeile(5) = "/U/sp1.exe" : Zeile(12) = SpracheGUI.GetText("DEU", 512)
+        File.WriteAllLines(GWC.InfosTXT, {String.Join(";", Zeile)})
+        Liste.Items.Add("sp1.exe")
+        Liste.ClearSelected()
+        Liste.SetSelected(1, True)
+        Assert.Equal("sp", Element(Of TextBox)(Form, "txtArt").Text)
+    End Sub
+
+    <Fact>
+    Public Sub Kopieren_AufEineFreigabeMeldetDasUndKopiertNicht()
+        Laufordner()
+        ModulSetzen("InstArt", "0")
+        Tool.RegSchreiben(Schlüssel, "USB-Stick", "\\server\share\")
+        Dim Form = Standardform("frmKopieren")
+        Element(Of ListBox)(Form, "lbKopieren").Items.Add("a.msu")
+        Austausch.Einlesen = "vorher"
+        Using Meldungsuhr()
+            Aufrufen(Form, "Button5_Click", Form, EventArgs.Empty)
+        End Using
+        Assert.Equal("vorher", Austausch.Einlesen)
+        Form.Dispose()
     End Sub
 
     <Fact>
