@@ -444,9 +444,9 @@ Public Class OS_Erkennung
     End Function
 
     ''' <summary>
-    ''' This receives the first three characters of the version. Only 5.0 to 6.3 are known; "10.0.x"
-    ''' arrives as "10." and returns the index-0 text, as does any other version. The caller appends
-    ''' the 64-bit suffix.
+    ''' This receives the first three characters of the version. 5.0 to 6.3 are known, and "10.0.x"
+    ''' arrives as "10." and gives "win10"; any other version returns the index-0 text. The caller
+    ''' appends the 64-bit suffix.
     ''' </summary>
     Public Function OSGrobErmitteln(ByVal Version As String) As String
         Try
@@ -467,6 +467,8 @@ Public Class OS_Erkennung
                     Return "win8"
                 Case "6.3"
                     Return "win81"
+                Case "10."
+                    Return "win10"
             End Select
         Catch ex As Exception
         End Try
