@@ -83,6 +83,12 @@ Public Class StartUndNavigationTests
         Dim Favorit = Baum.Nodes(8).Nodes(0)
         Assert.Equal("Updates_herunterladen", Favorit.Tag)
         Assert.Equal(Baum.Nodes(1).Nodes(0).Nodes(1).Text, Favorit.Text)
+
+        ' A task whose branch fails (no program here opens the web page) leaves the tree usable.
+        Using Meldungsuhr()
+            Aufgabe(Fenster, "wua_rückgabewerte_anzeigen")
+        End Using
+        Assert.True(Baum.Enabled)
         Fenster.Dispose()
     End Sub
 End Class

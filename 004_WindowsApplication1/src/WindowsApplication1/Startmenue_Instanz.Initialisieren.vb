@@ -10,9 +10,8 @@ Partial Public Class Startmenue_Instanz
     ''' Prepares frmWillkommen2 for one start menu task. It clears shared input fields and fills
     ''' captions from the language tables. It sets Aktion, and for some tasks AktionVorher or
     ''' AktionEinstiegsbild, and selects the tab page. TreeView1 is disabled on entry, and in this
-    ''' method only Case Else enables it again. The outer Catch swallows every exception without a
-    ''' message. A failure halfway through a branch therefore leaves the form partly filled, the tab
-    ''' unchanged and the tree disabled.
+    ''' method only Case Else and the outer Catch enable it again. The Catch shows the message of a
+    ''' failure halfway through a branch, so another task can be chosen.
     ''' </summary>
     Public Sub AufgabeInitialisieren(ByVal Aufgabe As String)
 
@@ -1771,7 +1770,8 @@ Partial Public Class Startmenue_Instanz
                 Case "wua_rückgabewerte_anzeigen"
 
                     ' This opens a fixed web page in the default browser. There is no Try here, so
-                    ' if the shell cannot start it, the outer Catch skips SperreStartmenüAufheben.
+                    ' if the shell cannot start it, the outer Catch shows the message and releases
+                    ' the tree instead of SperreStartmenüAufheben.
                     System.Diagnostics.Process.Start("http://technet.microsoft.com/en-us/library/cc720442.aspx")
 
                     Tool.SperreStartmenüAufheben()
@@ -2143,6 +2143,8 @@ Partial Public Class Startmenue_Instanz
 
             End Select
         Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, "Information")
+            frmWillkommen2.TreeView1.Enabled = True
         End Try
 
     End Sub
