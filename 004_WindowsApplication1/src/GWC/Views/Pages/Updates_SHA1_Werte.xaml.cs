@@ -61,11 +61,10 @@ public partial class UpdatesSHA1Werte : Page, Wpf.Ui.Controls.INavigableView<Upd
         string KB = Path.GetFileNameWithoutExtension(openFileDialog.FileName);
         string[] value = KB.Split("_");
 
-        // The hash is computed before the try, so a read failure in SHA1 is not handled by the
-        // catch below.
-        lbl_Lokale_Datei_Details.Content = GWC_Functions.GWC_Functions.SHA1(openFileDialog.FileName);
         try
         {
+            // A file that cannot be read throws here, and the catch below shows the error.
+            lbl_Lokale_Datei_Details.Content = GWC_Functions.GWC_Functions.SHA1(openFileDialog.FileName);
             lbl_Datei.Content = openFileDialog.FileName;
             // A name without "_" yields a single element and throws IndexOutOfRangeException here,
             // which the catch turns into the error text and a toast.
