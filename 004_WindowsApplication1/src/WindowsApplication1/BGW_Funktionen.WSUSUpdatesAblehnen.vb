@@ -164,8 +164,8 @@ Partial Class BGW_Funktionen
         RemoveHandler rp.DoWork, AddressOf bgw_WSUS_Updates_ablehnen_Schritt_1
         RemoveHandler rp.ProgressChanged, AddressOf bgw_WSUS_Updates_ablehnen__Schritt_1_Fortschritt
         RemoveHandler rp.RunWorkerCompleted, AddressOf bgw_WSUS_Updates_ablehnen_Schritt_1_Ende
-        ' GefundeneElementeSuchmuster holds the saved patterns at this point. Step 2 adds matching
-        ' titles to the same list.
+        ' GefundeneElementeSuchmuster holds the saved patterns at this point. Step 2 runs on a new
+        ' BGW_Funktionen (AufgabeStarten makes one per step), so its list of titles starts empty.
         For Each i In GefundeneElementeSuchmuster
             frmWillkommen2.lbGespeicherteSuchkriterien.Items.Add(i.ToString)
         Next
