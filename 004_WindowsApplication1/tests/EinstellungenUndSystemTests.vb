@@ -26,6 +26,37 @@ Public Class EinstellungenUndSystemTests
         Fenster.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The folder chosen in the dialog of the page's button gets the program's lists and files; an
+    ''' Exclude.txt that it already holds is kept.
+    ''' </summary>
+    <Fact>
+    Public Sub Allgemein_ZielwahlBehältDieAusschlusslisteDesZiels()
+        Dim Ordner = Laufordner()
+        Dim Ziel = Directory.CreateDirectory(Path.Combine(Ordner, "Ziel")).FullName
+        Datei(Ziel, "Exclude.txt", "KB1")
+        For Each Name In {"Installer.exe.manifest", "Starter.exe.manifest", "PsExec.exe"}
+            Datei(Programmordner, Name)
+        Next
+        Dim Fenster = Hauptfenster(Ordner)
+        Aufgabe(Fenster, "Allgemein")
+        Dim Auswahl As New Timer With {.Interval = 200}
+        AddHandler Auswahl.Tick, Sub()
+                                     For Each Dialog In Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList()
+                                         Dim Baum = Dialog.Controls.OfType(Of TreeView).First()
+                                         CType(Baum.GetType().GetField("parentDialog", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Baum), FolderBrowserDialog).SelectedPath = Ziel
+                                         Dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                     Next
+                                 End Sub
+        Auswahl.Start()
+        Klick(Fenster, "Button37")
+        Auswahl.Dispose()
+        Assert.Equal(Ziel, Element(Of TextBox)(Fenster, "txtZiel").Text)
+        Assert.True(File.Exists(Path.Combine(Ziel, "Updates.csv")))
+        Assert.Equal("KB1", File.ReadAllText(Path.Combine(Ziel, "Exclude.txt")))
+        Fenster.Dispose()
+    End Sub
+
     <Fact>
     Public Sub WUA_WeiterSchreibtQuelleUndScanart()
         Dim Fenster = Hauptfenster(Laufordner())

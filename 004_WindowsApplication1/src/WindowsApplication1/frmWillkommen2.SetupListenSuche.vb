@@ -174,9 +174,8 @@ Partial Public Class frmWillkommen2
                 FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\Installer.exe.manifest"), FolderBrowserDialog1.SelectedPath.ToString & "\Installer.exe.manifest")
                 FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\Starter.exe.manifest"), FolderBrowserDialog1.SelectedPath.ToString & "\Starter.exe.manifest")
                 FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\Interop.WUApiLib.dll"), FolderBrowserDialog1.SelectedPath.ToString & "\Interop.WUApiLib.dll")
-                ' This copy runs whenever a folder was chosen and replaces any Exclude.txt already
-                ' in the target, unlike the conditional copy above.
-                FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\Exclude.txt"), FolderBrowserDialog1.SelectedPath.ToString & "\Exclude.txt")
+                ' As above, an Exclude.txt already in the target is kept.
+                If Not File.Exists(FolderBrowserDialog1.SelectedPath.ToString & "\Exclude.txt") Then FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\Exclude.txt"), FolderBrowserDialog1.SelectedPath.ToString & "\Exclude.txt")
                 FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\Lang.dll"), FolderBrowserDialog1.SelectedPath.ToString & "\Lang.dll")
                 FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\LangInstaller.dll"), FolderBrowserDialog1.SelectedPath.ToString & "\LangInstaller.dll")
                 FileSystem.FileCopy((My.Application.Info.DirectoryPath.ToString & "\PsExec.exe"), FolderBrowserDialog1.SelectedPath.ToString & "\PsExec.exe")
