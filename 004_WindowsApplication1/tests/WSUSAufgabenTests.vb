@@ -85,12 +85,13 @@ Public Class WSUSAufgabenTests
         Dim Ordner = Laufordner()
         Datei(Ordner, "computers.xml", "<Computers>" &
             "<Computer FullDomainName=""PC1.example.local"" IPAddress=""10.0.0.1"" OSDescription=""Windows 10"" OSVersion=""10.0.19045"" OSArchitecture=""AMD64"" ClientVersion=""10.0"" Model=""M1""/>" &
-            "<Computer FullDomainName=""pc2.example.local"" IPAddress=""10.0.0.2"" OSDescription=""Windows 7"" OSVersion=""6.1.7601"" ServicePackMajor=""1"" OSArchitecture=""X86"" ClientVersion=""7.6"" Model=""M2""/></Computers>")
+            "<Computer FullDomainName=""pc2.example.local"" IPAddress=""10.0.0.2"" OSDescription=""Windows 7"" OSVersion=""6.1.7601"" ServicePackMajor=""1"" OSArchitecture=""X86"" ClientVersion=""7.6"" Model=""M2""/>" &
+            "<Computer FullDomainName=""pc3.example.local"" OSDescription=""Windows 11"" OSVersion=""10.0.22631"" OSArchitecture=""AMD64"" ClientVersion=""10.0""/></Computers>")
         Updates(Ordner)
         Dim Fenster = Hauptfenster(Ordner, "WSUS")
         Aufgabe(Fenster, "Computer")
         Warten(Function() Seite(Fenster) = 24)
-        Assert.Equal({"pc1.example.local;10.0.0.1;Windows 10;10.0.19045;0;AMD64;10.0;M1", "pc2.example.local;10.0.0.2;Windows 7;6.1.7601;1;X86;7.6;M2"},
+        Assert.Equal({"pc1.example.local;10.0.0.1;Windows 10;10.0.19045;0;AMD64;10.0;M1", "pc2.example.local;10.0.0.2;Windows 7;6.1.7601;1;X86;7.6;M2", "pc3.example.local;;Windows 11;10.0.22631;0;AMD64;10.0;"},
                      File.ReadAllLines(Path.Combine(Ordner, "Computer.txt")))
         Dim Rechner = Element(Of ComboBox)(Fenster, "cmdComputer")
         Assert.Equal("pc1.example.local", Rechner.Text)

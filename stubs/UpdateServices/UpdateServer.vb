@@ -350,13 +350,15 @@ Namespace Microsoft.UpdateServices.Administration
 
         Public ReadOnly Property IPAddress As Net.IPAddress Implements IComputerTarget.IPAddress
             Get
+                ' A computer that has not reported yet has no address and no model.
+                If Wert("IPAddress") = "" Then Return Nothing
                 Return Net.IPAddress.Parse(Wert("IPAddress"))
             End Get
         End Property
 
         Public ReadOnly Property Model As String Implements IComputerTarget.Model
             Get
-                Return Wert("Model")
+                Return CStr(Eintrag.Attribute("Model"))
             End Get
         End Property
 

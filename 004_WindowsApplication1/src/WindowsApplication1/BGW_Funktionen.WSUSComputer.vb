@@ -25,8 +25,9 @@ Partial Class BGW_Funktionen
                 ' An empty service pack value is written as "0", so field 4 is never blank.
                 If CompSP = "" Then CompSP = "0"
                 ' Each record is a ";"-separated line. Field 0, the lower-cased full domain name,
-                ' is the only field the completion handler reads back.
-                SWTemp.WriteLine(ComputerTarget.FullDomainName.ToLower + ";" + ComputerTarget.IPAddress.ToString + ";" + ComputerTarget.OSDescription.ToString + ";" + ComputerTarget.OSInfo.Version.Major.ToString + "." + ComputerTarget.OSInfo.Version.Minor.ToString + "." + ComputerTarget.OSInfo.Version.Build.ToString + ";" + CompSP + ";" + ComputerTarget.OSArchitecture.ToString + ";" + ComputerTarget.ClientVersion.ToString + ";" + ComputerTarget.Model.ToString)
+                ' is the only field the completion handler reads back. A value that a computer has
+                ' not reported yet (Nothing) is written as an empty field.
+                SWTemp.WriteLine(ComputerTarget.FullDomainName.ToLower + ";" + Convert.ToString(ComputerTarget.IPAddress) + ";" + ComputerTarget.OSDescription + ";" + ComputerTarget.OSInfo.Version.Major.ToString + "." + ComputerTarget.OSInfo.Version.Minor.ToString + "." + ComputerTarget.OSInfo.Version.Build.ToString + ";" + CompSP + ";" + ComputerTarget.OSArchitecture + ";" + ComputerTarget.ClientVersion + ";" + ComputerTarget.Model)
             Next
             SWTemp.Close()
         Catch EX As Exception
