@@ -261,10 +261,10 @@ Partial Class BGW_Funktionen
                     ' The name check guards only the psexec argument string. The registry write
                     ' below is still attempted when the name does not match.
                     If System.Text.RegularExpressions.Regex.IsMatch(If(Computer, ""), "^[A-Za-z0-9._-]+$") Then
-                        ' psexec -d does not wait, so the remote registry service may still be
-                        ' starting when the remote key is opened below. A failure then ends in the
-                        ' catch and is only written to the event log.
-                        Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s -d \\" & Computer + " net.exe start remoteregistry")
+                        ' psexec waits until net.exe has started the remote registry service that
+                        ' the remote key below needs. A failure ends in the catch and is only
+                        ' written to the event log.
+                        Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s \\" & Computer + " net.exe start remoteregistry")
                     End If
 
                     ' The value is written as a DWORD.

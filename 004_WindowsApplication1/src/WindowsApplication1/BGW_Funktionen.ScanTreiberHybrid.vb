@@ -183,10 +183,9 @@ Partial Class BGW_Funktionen
                 ' Update server, not a WSUS server.
                 If Austausch.Updateserver = "Default" Or Austausch.Updateserver = "WindowsUpdate" Then
                     ' OpenRemoteBaseKey needs the Remote Registry service running on the target,
-                    ' so psexec starts it first as SYSTEM. "-d" returns without waiting, so the
-                    ' registry call may race the service start; any failure lands in the Catch and
-                    ' is only logged.
-                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s -d \\" + Computer + " net.exe start remoteregistry")
+                    ' so psexec starts it first as SYSTEM and waits for the start; any failure lands
+                    ' in the Catch and is only logged.
+                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s \\" + Computer + " net.exe start remoteregistry")
                     Dim UpdatesVerzögernNachWievielenTagen As String = "365"
                     Dim hklm_Remote As RegistryKey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + Computer)
                     Dim key_UpdatesVerzögert As RegistryKey = hklm_Remote.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
@@ -249,7 +248,7 @@ Partial Class BGW_Funktionen
         If LCase(Computer) <> LCase(My.Computer.Name) Then
             Try
                 If Austausch.Updateserver = "Default" Or Austausch.Updateserver = "WindowsUpdate" Then
-                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s -d \\" + Computer + " net.exe start remoteregistry")
+                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s \\" + Computer + " net.exe start remoteregistry")
                     Dim UpdatesVerzögernNachWievielenTagen As String = "365"
                     Dim hklm_Remote As RegistryKey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + Computer)
                     Dim key_UpdatesVerzögert As RegistryKey = hklm_Remote.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
@@ -290,7 +289,7 @@ Partial Class BGW_Funktionen
         If LCase(ZielComputer) <> LCase(My.Computer.Name) Then
             Try
                 If Austausch.Updateserver = "Default" Or Austausch.Updateserver = "WindowsUpdate" Then
-                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s -d \\" + ZielComputer + " net.exe start remoteregistry")
+                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath + "\psexec.exe", "-s \\" + ZielComputer + " net.exe start remoteregistry")
                     Dim hklm_Remote As RegistryKey = RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "\\" + ZielComputer)
                     Dim key_UpdatesVerzögert As RegistryKey = hklm_Remote.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
                     ' Sets the deferral back to 0 days once the offline pass has finished. The

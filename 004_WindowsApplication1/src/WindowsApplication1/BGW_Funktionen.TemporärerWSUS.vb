@@ -48,10 +48,9 @@ Partial Class BGW_Funktionen
                     Thread.Sleep(2000)
                 End If
 
-                ' Remote Registry must be running before OpenRemoteBaseKey can connect. With -d,
-                ' psexec returns without waiting for net.exe, so the service may still be starting
-                ' when the next line runs.
-                Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d " & "\\" & Austausch_Modulübergreifend.WSUS_Computer & " net.exe start remoteregistry")
+                ' Remote Registry must be running before OpenRemoteBaseKey can connect, so psexec
+                ' waits until net.exe has started it.
+                Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s " & "\\" & Austausch_Modulübergreifend.WSUS_Computer & " net.exe start remoteregistry")
                 regServer = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch_Modulübergreifend.WSUS_Computer)
                 ' Every policy value goes to both the native and the Wow6432Node path, so both
                 ' registry views hold the same settings.
@@ -287,7 +286,7 @@ Partial Class BGW_Funktionen
             End If
 
             Try
-                Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d " & "\\" & Austausch_Modulübergreifend.WSUS_Computer & " net.exe start remoteregistry")
+                Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s " & "\\" & Austausch_Modulübergreifend.WSUS_Computer & " net.exe start remoteregistry")
 
                 ' One remote base key is opened. It and the returned subkeys are kept and
                 ' closed later.

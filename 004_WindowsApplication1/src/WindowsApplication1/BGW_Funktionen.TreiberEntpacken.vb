@@ -25,12 +25,12 @@ Partial Friend Class BGW_Funktionen
 
         ' The remote branch runs only when the target is not this machine; the names are compared
         ' without regard to case. psexec starts the remote registry service first, because
-        ' OpenRemoteBaseKey needs it. -d does not wait for the start to finish. Any failure is
+        ' OpenRemoteBaseKey needs it, and waits for the start to finish. Any failure is
         ' only logged, and the rest of the handler still runs.
         If LCase(Austausch.Computer) <> LCase(My.Computer.Name) Then
             Try
                 If Austausch.Updateserver = "Default" Or Austausch.Updateserver = "WindowsUpdate" Then
-                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d \\" & Austausch.Computer & " net.exe start remoteregistry")
+                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s \\" & Austausch.Computer & " net.exe start remoteregistry")
                     Using regInstance As RegistryKey = RegistryKey.OpenRemoteBaseKey(RegistryHive.LocalMachine, "\\" & Austausch.Computer)
                         Using regInstance2 As RegistryKey = regInstance.CreateSubKey("SOFTWARE\Microsoft\WindowsUpdate\UX\Settings\")
                             regInstance2.SetValue("DeferFeatureUpdatesPeriodInDays", "0", RegistryValueKind.DWord)

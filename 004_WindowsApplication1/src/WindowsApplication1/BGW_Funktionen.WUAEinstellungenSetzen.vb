@@ -551,14 +551,14 @@ Partial Class BGW_Funktionen
                 Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
 
                 'Bestätigung durch "-s" wird übergangen
-                Tool.ProgrammAusführen(_psexec, "-s -d \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
+                Tool.ProgrammAusführen(_psexec, "-s \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
             Catch ex As Exception
 
                 'Remoteregistry muss Aktiv sein auf dem Remote-Computer
                 Tool.ProgrammAusführen(Environment.GetEnvironmentVariable("windir").ToString & "\system32\net.exe", "start remoteregistry")
 
                 'Bestätigung durch "-s" wird übergangen
-                Tool.ProgrammAusführen(_psexec, "-s -d \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
+                Tool.ProgrammAusführen(_psexec, "-s \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
                 ' Starting the service is tried a second time before the error is rethrown. The
                 ' remote part then ends here, and nothing is changed on the target.
                 Throw ex
@@ -610,7 +610,7 @@ Partial Class BGW_Funktionen
             ' These calls use the remote administrator account. The password goes through
             ' ArgumentQuotieren, so quotes, backslashes or spaces in it reach PsExec as one
             ' argument.
-            Tool.ProgrammAusführen(_Befehlszeile, "-s -d -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
+            Tool.ProgrammAusführen(_Befehlszeile, "-s -u " & Austausch_Modulübergreifend.Computer & "\administrator -p " & ArgumentQuotieren(Austausch_Modulübergreifend.PasswortFürRemoteWMI) & " \\" & Austausch_Modulübergreifend.Computer & " net.exe start remoteregistry")
 
             Try
 

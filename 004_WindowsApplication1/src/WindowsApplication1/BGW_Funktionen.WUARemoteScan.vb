@@ -155,7 +155,7 @@ Partial Class BGW_Funktionen
 
                 If FirstStartPSEXEC = True Then
 
-                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s -d \\" & Austausch.Computer & " net.exe start remoteregistry")
+                    Tool.ProgrammAusführen(My.Application.Info.DirectoryPath & "\psexec.exe", "-s \\" & Austausch.Computer & " net.exe start remoteregistry")
 
                 End If
 
