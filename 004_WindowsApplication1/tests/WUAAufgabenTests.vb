@@ -25,13 +25,14 @@ Public Class WUAAufgabenTests
     <Fact>
     Public Sub Scan_DieserPC_SchreibtInfosUndListetWasImUpdateordnerFehlt()
         Dim Ordner = Laufordner()
-        ' Update 2 has no severity rating: its row keeps the same columns.
-        Katalog(Ordner, Update(1), Update(2).Replace("MsrcSeverity=""Important""", "MsrcSeverity="""""))
+        ' Update 2 has no severity rating, a ";" in its title and a line break in its description:
+        ' its row keeps the same columns.
+        Katalog(Ordner, Update(1), Update(2).Replace("MsrcSeverity=""Important""", "MsrcSeverity=""""").Replace("Update 2""", "Update;2""").Replace("Text 2", "Text&#13;&#10;2"))
         Dim Fenster = Hauptfenster(Ordner)
         Datei(Path.Combine(Ordner, "Updates"), "windows6.1-kb1-x64_ab1.msu", "")
         Aufgabe(Fenster, "Updates_herunterladen")
         Weiter(Fenster, Function() Seite(Fenster) = 1)
-        Assert.Equal({"u1;1;Update 1;Security Updates;Windows 7", "u2;2;Update 2;Security Updates;Windows 7"},
+        Assert.Equal({"u1;1;Update 1;Security Updates;Windows 7", "u2;2;Update:2;Security Updates;Windows 7"},
                      File.ReadAllLines(GWC.InfosTXT).Select(Function(Zeile) String.Join(";", Zeile.Split(";"c).Where(Function(f, i) {0, 1, 3, 12, 13}.Contains(i)))))
         Assert.Equal({"windows6.1-kb2-x64_ab2.msu"}, Einträge(Element(Of ListBox)(Fenster, "lbGefunden")))
         Fenster.Dispose()

@@ -1191,7 +1191,7 @@ Public Class Klasse_BGW
 
                             Try
 
-                                Qualifizierer.Append(objUpdatesNeu.Updates.Item(i).Title.ToString)
+                                Qualifizierer.Append(objUpdatesNeu.Updates.Item(i).Title.ToString.Replace(";", ":"))
                                 Qualifizierer.Append(";")
 
 
@@ -1202,7 +1202,7 @@ Public Class Klasse_BGW
                             End Try
 
                             Try
-                                Version_der_Datei = objUpdatesNeu.Updates.Item(i).Description.ToString
+                                Version_der_Datei = objUpdatesNeu.Updates.Item(i).Description.ToString.Replace(vbCr, "").Replace(";", ":")
 
 
                                 Qualifizierer.Append(Version_der_Datei.Replace(vbLf, ""))

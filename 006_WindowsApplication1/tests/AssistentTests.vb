@@ -280,7 +280,7 @@ Public Class AssistentTests
     <Fact>
     Public Sub Produktauswahl_ScanErgänztUndKürztDieUpdateliste()
         File.WriteAllText(Path.Combine(Lauf, "wua", "catalog.xml"), "<Catalog ProductVersionString=""7.6.7601.24085"">" &
-            "<Update UpdateID=""a1"" Type=""Software"" Title=""Security Update for Windows 10"" Description=""Security Update for Windows 10 (KB5034441)"" KBArticleIDs=""5034441"" Categories=""Windows 10|Security Updates"" " &
+            "<Update UpdateID=""a1"" Type=""Software"" Title=""Security Update;Windows 10"" Description=""Security Update for Windows 10 &#13;&#10;(KB5034441)"" KBArticleIDs=""5034441"" Categories=""Windows 10|Security Updates"" " &
             "DownloadUrls=""http://download.windowsupdate.com/d/windows10.0-kb5034441-x64_60a8b3.msu""/></Catalog>")
         Dim Ergebnis = Produktwahl("ENU", {"Windows10.0-KB5034441-x64.msu;KB5034441;win1064;DEU;Cbs;Sicherheitsupdate",
                                            "Windows6.1-KB2533552-x64.msu;KB2533552;win764;ENU;Cbs;Update for Windows 7"}, "Windows 10 64bit")

@@ -332,7 +332,7 @@ Namespace WindowsApplication1
                             End Try
 
                             Try
-                                oTextWriter.Append(objResults.Updates.Item(Zaehler).Title.ToString)     'Title, element 3
+                                oTextWriter.Append(objResults.Updates.Item(Zaehler).Title.ToString.Replace(";", ":"))     'Title, element 3
                                 oTextWriter.Append(";")
                             Catch
                                 oTextWriter.Append(SpracheGUI.GetText(SpracheDiesesSystem, 0))
@@ -340,10 +340,11 @@ Namespace WindowsApplication1
                             End Try
 
                             Try
-                                Dim strJCP_Description As String = objResults.Updates.Item(Zaehler).Description.ToString   'Description, element 4
-                                ' Line feeds are removed so the description doesn't break the
-                                ' one-line-per-entry layout of the info file. The same text goes
-                                ' to the CSV entries.
+                                Dim strJCP_Description As String = objResults.Updates.Item(Zaehler).Description.ToString.Replace(vbCr, "").Replace(";", ":")   'Description, element 4
+                                ' Line breaks are removed and semicolons become colons, as in the
+                                ' title, so the description doesn't break the one-line-per-entry
+                                ' layout of the info file or its fields. The same text goes to the
+                                ' CSV entries.
                                 oTextWriter.Append(strJCP_Description.Replace(vbLf, ""))
                                 strDescriptionToCalculate = strJCP_Description.Replace(vbLf, "")
                                 oTextWriter.Append(";")
