@@ -621,6 +621,7 @@ Public Class Klasse_BGW
             Next
 
         Catch ex As Exception
+            MsgBox(ex.Message.ToString, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, "Information")
         End Try
 
         anzahl = 22

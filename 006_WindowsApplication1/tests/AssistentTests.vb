@@ -316,6 +316,11 @@ Public Class AssistentTests
 
         Assert.DoesNotContain("nicht beendet", Kind(Registrierung, "abschluss", Ziel, Programme, "start"))
         Assert.Equal("gestartet", Lesen(Path.Combine(Lauf, "gwc.txt")))
+
+        ' A target folder that cannot be made (its parent is a file) is reported, not passed over.
+        File.WriteAllText(Path.Combine(Lauf, "Datei10"), "")
+        Dim Ausgabe = Kind(Registrierung, "abschluss", Path.Combine(Lauf, "Datei10", "Ziel"), Programme, "start")
+        Assert.Contains("Datei10", Ausgabe)
     End Sub
 
     <Fact>

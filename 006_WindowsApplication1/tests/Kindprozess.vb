@@ -1,12 +1,14 @@
 ''' <summary>
 ''' Entry point of SetupTests.exe as a child process, for the steps that end the whole program with End:
 ''' "start" (Module1.Main), "abschluss ziel programmordner neustart|start", "abbrechen formular knopf".
-''' It writes what it sees to standard output; "nicht beendet" means the program did not end.
+''' It writes what it sees to standard output ("abschluss": the texts of its message boxes); "nicht beendet" means the
+''' program did not end.
 ''' </summary>
 Module Kindprozess
     Sub Main(args() As String)
         Dim Formulare = WindowsApplication1.My.MyProject.Forms
-        Dim Uhr = Meldungsuhr(Nothing)
+        Dim Meldungen As New List(Of String)
+        Dim Uhr = Meldungsuhr(Meldungen)
         Select Case args(0)
             Case "start"
                 AddHandler Uhr.Tick, Sub()
@@ -18,6 +20,10 @@ Module Kindprozess
                                      End Sub
                 Module1.Main()
             Case "abschluss"
+                AddHandler Uhr.Tick, Sub()
+                                         Meldungen.ForEach(AddressOf Console.WriteLine)
+                                         Meldungen.Clear()
+                                     End Sub
                 Neustart = (args(3) = "neustart")
                 SpracheOSFürUpdatesEinlesen = "DEU"
                 SpracheDiesesSystem = "DEU"
