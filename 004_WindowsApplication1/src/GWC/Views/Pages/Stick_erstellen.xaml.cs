@@ -353,9 +353,15 @@ public partial class StickErstellen : INavigableView<Stick_erstellen>
                 pgr_DateienKopieren.Progress = _prozent * 100;
                 win.TaskbarItemInfo.ProgressValue = _prozent;
             }
-            catch (Exception)
+            catch (Exception ex)
             {
-                // ignored
+                // A file that cannot be copied is reported, and the next file is tried.
+                EventLog.WriteEntry("Get WSUS Content .NET", ex.Message, EventLogEntryType.Information);
+                new ToastContentBuilder()
+                    .AddArgument("action", "viewConversation")
+                    .AddArgument("conversationId", 9813)
+                    .AddText(ex.Message)
+                    .Show();
             }
 
         // Final setup runs only after every data file has been tried; the product key may be empty
